@@ -1,0 +1,569 @@
+Option Strict Off
+Option Explicit On
+
+Imports Microsoft.VisualBasic.Compatibility
+
+Imports ESRI.ArcGIS.Framework
+
+Imports System.Runtime.InteropServices
+
+Imports ESRI.ArcGIS.Display
+Imports ESRI.ArcGIS.esriSystem
+
+
+Partial Friend Class frmSettings
+	Inherits System.Windows.Forms.Form
+	
+	''' <summary>
+	''' Fills every tab either from the registry or from defaults, chosen by CallMethod. Combo lists
+	''' are filled on the first call only, and later calls just reselect items.
+	''' </summary>
+	Private Sub PopulateTabs(ByVal CallMethod As PopulateTabsMethod)
+		' Stops the TextChanged handlers from writing values back while the controls are being
+		' filled. It is cleared again at the end of this method.
+		m_bDontSetValues = True
+		
+		' Keeps its value between calls, so it is False only on the first run. That run is the one
+		' that fills the combo lists.
+		Static bTabsPopulated As Boolean
+		
+		Dim lIndex As Integer
+		Dim lCounter As Integer
+		Dim vName As Object 'Name of Spatial Reference object
+		Dim colSpatialReferences As Collection
+		Dim colSpatialReferenceObjects As Collection
+		
+		Dim eMaxVerticesType As PrintAndExport.MaxVerticesTypes
+		
+		Dim colDefaultRampNames As Collection
+		Dim colDefaultSchemes As Collection
+		Dim colLineFeedbackStyles As Collection
+		Dim aColor() As String
+		
+		Dim eTOCPath As SystemPaths.SystemPathTypes
+		
+		Dim colLinePatches As Collection
+		Dim colAreaPatches As Collection
+		
+		'Data Frame Tab
+		With m_oDataFrame
+			If CallMethod = PopulateTabsMethod.RegReadAll Then
+				Call .RegReadAll()
+			Else
+				Call .SetDefaults()
+			End If
+			txtDataFrame.Item(0).Text = .RefreshRate
+			txtDataFrame.Item(1).Text = .DensificationDistanceInDegrees
+			txtDataFrame.Item(2).Text = .RotationAlpha
+			chkDataFrame.Item(3).CheckState = IIf(.RotateWithTransform, CheckState.Checked, CheckState.Unchecked)
+		End With
+		
+		vName = Nothing
+		
+		'Linear Referencing
+		With m_oLinearReferencing
+			If bTabsPopulated = False Then
+				colSpatialReferences = .NumberPrecisionStrings()
+				
+				cboLinearReferencing.Item(7).Items.Clear()
+				cboLinearReferencing.Item(10).Items.Clear()
+				For Each vName In colSpatialReferences
+					cboLinearReferencing.Item(7).Items.Add((vName))
+					cboLinearReferencing.Item(10).Items.Add((vName))
+				Next vName
+				
+				colSpatialReferences = Nothing
+			End If
+			
+			If CallMethod = PopulateTabsMethod.RegReadAll Then
+				Call .RegReadAll()
+			Else
+				Call .SetDefaults()
+			End If
+			txtLinearReferencing.Item(0).Text = .RouteField
+			txtLinearReferencing.Item(1).Text = .FromField
+			txtLinearReferencing.Item(2).Text = .ToField
+			txtLinearReferencing.Item(3).Text = .MField
+			txtLinearReferencing.Item(4).Text = .OffsetField
+			txtLinearReferencing.Item(5).Text = .XField
+			txtLinearReferencing.Item(6).Text = .YField
+			' The stored decimal places value is used directly as a list index, so it must be
+			' below the number of precision strings.
+			cboLinearReferencing.Item(7).SelectedIndex = .IdentifyDecimalPlaces
+			
+			If .ShowIdentifyRouteLabels Then
+				optLinearReferencing.Item(8).Checked = True
+			Else
+				optLinearReferencing.Item(9).Checked = True
+			End If
+			
+			cboLinearReferencing.Item(10).SelectedIndex = .HatchDefaultPrecision
+		End With
+		
+		'Editor
+		With m_oEditor
+			If CallMethod = PopulateTabsMethod.RegReadAll Then
+				Call .RegReadAll()
+			Else
+				Call .SetDefaults()
+			End If
+			chkEditor.Item(0).CheckState = IIf(.EmptyStringIsNull, CheckState.Checked, CheckState.Unchecked)
+			chkEditor.Item(1).CheckState = IIf(.WarnOnSubtypeChange, CheckState.Checked, CheckState.Unchecked)
+			chkEditor.Item(2).CheckState = IIf(.InitDefaultsOnSubtypeChange, CheckState.Checked, CheckState.Unchecked)
+			chkEditor.Item(3).CheckState = IIf(.ShowFollowWarning, CheckState.Checked, CheckState.Unchecked)
+			chkEditor.Item(4).CheckState = IIf(.CreateFeatUsingTemplts, CheckState.Checked, CheckState.Unchecked)
+			
+			txtEditor.Item(5).Text = .VertexSearchFactor
+			txtEditor.Item(6).Text = .ZControlWidth
+			txtEditor.Item(7).Text = .MaxLocksPerFile
+		End With
+		
+		'Advanced Editing
+		With m_oAdvancedEditing
+			If CallMethod = PopulateTabsMethod.RegReadAll Then
+				Call .RegReadAll()
+			Else
+				Call .SetDefaults()
+			End If
+			txtAdvancedEditing.Item(0).Text = .Angle
+			txtAdvancedEditing.Item(1).Text = .Distance
+			txtAdvancedEditing.Item(2).Text = .Radius
+			txtAdvancedEditing.Item(3).Text = .Delta
+			txtAdvancedEditing.Item(4).Text = .Tangent
+			txtAdvancedEditing.Item(5).Text = .ArcLength
+			txtAdvancedEditing.Item(6).Text = .Side
+			chkAdvancedEditing.Item(7).CheckState = IIf(.ClearCOGOAttributes, CheckState.Checked, CheckState.Unchecked)
+			chkAdvancedEditing.Item(8).CheckState = IIf(.ShowDirtyAreas, CheckState.Checked, CheckState.Unchecked)
+			
+			txtAdvancedEditing.Item(9).Text = .PointErrorZoomFactor
+			txtAdvancedEditing.Item(10).Text = .TopologyControlWidth
+		End With
+		
+		'Miscellaneous
+		With m_oMiscellaneous
+			If bTabsPopulated = False Then
+				colSpatialReferenceObjects = .ProcessingSpatialReferences()
+				cboMiscellaneous.Item(9).Items.Clear()
+				For Each vName In colSpatialReferenceObjects
+					cboMiscellaneous.Item(9).Items.Add((vName))
+				Next vName
+			End If
+			
+			If CallMethod = PopulateTabsMethod.RegReadAll Then
+				Call .RegReadAll()
+			Else
+				Call .SetDefaults()
+			End If
+			
+			txtMiscellaneous.Item(0).Text = .MonitorHeight
+			txtMiscellaneous.Item(1).Text = .MonitorWidth
+			chkMiscellaneous.Item(3).CheckState = IIf(.HyperlinkBase, CheckState.Checked, CheckState.Unchecked)
+			
+			If .MouseWheelScroll Then
+				optMiscellaneous.Item(4).Checked = True
+			Else
+				optMiscellaneous.Item(5).Checked = True
+			End If
+			
+			txtMiscellaneous.Item(6).Text = .ScrollDelay
+			' The compare ignores case. Any value other than "Disks", including an empty one,
+			' selects option 7.
+			If StrComp(.RingShapeType, "Disks", CompareMethod.Text) = 0 Then
+				optMiscellaneous.Item(8).Checked = True
+			Else
+				optMiscellaneous.Item(7).Checked = True
+			End If
+			' The stored value is used as an index into the processing spatial reference list.
+			cboMiscellaneous.Item(9).SelectedIndex = .ProcessingSpatialReference
+			chkMiscellaneous.Item(10).CheckState = IIf(.SimplifyShapesDuringProcessing, CheckState.Checked, CheckState.Unchecked)
+			chkMiscellaneous.Item(11).CheckState = IIf(.TimeoutWarning, CheckState.Checked, CheckState.Unchecked)
+			' Enabled only when stored monitor settings exist.
+			btnMiscellanous.Item(2).Enabled = .MonitorSettingsExist()
+		End With
+		
+		'Print and Export
+		With m_oPrintAndExport
+			If CallMethod = PopulateTabsMethod.RegReadAll Then
+				Call .RegReadAll()
+			Else
+				Call .SetDefaults()
+			End If
+			txtPrintAndExport.Item(0).Text = .OutputSizeLimitMB
+			' Shows the byte limit with thousands separators, for example 1048576 becomes
+			' "1,048,576", in place of "#1" in resource string 12140.
+			lblPrintAndExportByteValue.Text = i18N.ResolveResString(12140, "#1", CStr(VB6.Format(.OutputSizeLimitBytes, "###,###,##0")))
+			txtPrintAndExport.Item(1).Text = .ESRIExportRasterBufferSizeMB
+			
+			' Each type's text box index is the enum value plus 2, so type 3 fills box 5. Boxes 0
+			' and 1 keep the size limits.
+			For eMaxVerticesType = PrintAndExport.MaxVerticesTypes.AI To 3
+				txtPrintAndExport.Item(eMaxVerticesType + 2).Text = .Item(eMaxVerticesType)
+			Next eMaxVerticesType
+		End With
+		
+		
+		'Raster
+		With m_oRaster
+			If CallMethod = PopulateTabsMethod.RegReadAll Then
+				Call .RegReadAll()
+			Else
+				Call .SetDefaults()
+			End If
+			
+			' The resample mode value is itself the option button index.
+			optRaster.Item(.ResampleMode).Checked = True
+			' Drawing mode buttons start at index 3, so DrawingMode 0 checks button 3.
+			optRaster.Item(.DrawingMode + 3).Checked = True
+			txtRaster.Item(6).Text = .UniqueValueDefaultRendererValuesLimit
+			txtRaster.Item(7).Text = .MaxGridAttributeTableRange
+			txtRaster.Item(8).Text = .TMPDIR
+		End With
+		
+		'Symbols and Graphics
+		With m_oSymbolsAndGraphics
+			colDefaultRampNames = .DefaultRamps()
+			colDefaultSchemes = .DefaultSchemes()
+			colLineFeedbackStyles = .LineFeedbackStyles()
+			
+			If CallMethod = PopulateTabsMethod.RegReadAll Then
+				Call .RegReadAll()
+			Else
+				Call .SetDefaults()
+			End If
+			'Theme
+			With cboSymbolsAndGraphics.Item(0)
+				' On the first call the list is built and searched. Later calls only search and
+				' stop at the first match.
+				If bTabsPopulated = False Then .Items.Clear()
+				lIndex = -1
+				lCounter = 0
+				For Each vName In colDefaultRampNames
+					If bTabsPopulated = False Then .Items.Add((vName))
+					' The names are compared late-bound as Objects. If nothing matches, lIndex
+					' stays -1 and the selection is cleared.
+					If (m_oSymbolsAndGraphics.DefaultRamp = vName) Then
+						lIndex = lCounter
+						' Only stops early once the list already holds every name. On the first
+						' call the loop must run to the end to add all items.
+						If bTabsPopulated Then Exit For
+					End If
+					lCounter = lCounter + 1
+				Next vName
+				colDefaultRampNames = Nothing
+				.SelectedIndex = lIndex
+			End With
+			
+			'Default Color Scheme
+			With cboSymbolsAndGraphics.Item(1)
+				If bTabsPopulated = False Then .Items.Clear()
+				lIndex = -1
+				lCounter = 0
+				For Each vName In colDefaultSchemes
+					If bTabsPopulated = False Then .Items.Add((vName))
+					If (m_oSymbolsAndGraphics.DefaultScheme) = vName Then
+						lIndex = lCounter
+						If bTabsPopulated Then Exit For
+					End If
+					lCounter = lCounter + 1
+				Next vName
+				colDefaultSchemes = Nothing
+				.SelectedIndex = lIndex
+			End With
+			
+			'linefeedbackstyles
+			With cboSymbolsAndGraphics.Item(5)
+				If bTabsPopulated = False Then
+					.Items.Clear()
+					For Each vName In colLineFeedbackStyles
+						.Items.Add((vName))
+					Next vName
+				End If
+				' The stored style value is used as an index into the feedback style list.
+				.SelectedIndex = m_oSymbolsAndGraphics.LineFeedbackStyle
+			End With
+			
+			
+			' BackgroundRGB holds three space-separated parts, such as "255 255 255".
+			aColor = Split(.BackgroundRGB, " ")
+			' The color is applied only when there are exactly three parts. Otherwise the button
+			' keeps its current color.
+			If UBound(aColor) = 2 Then btnSymbolsAndGraphics.Item(2).BackColor = System.Drawing.ColorTranslator.FromOle(RGB(aColor(0), aColor(1), aColor(2)))
+			txtSymbolsAndGraphics.Item(3).Text = .MarkerSize
+			txtSymbolsAndGraphics.Item(4).Text = .LineWidth
+			txtSymbolsAndGraphics.Item(6).Text = .LineFeedbackWidth
+			
+			' LineFeedbackColor is an OLE color value.
+			btnSymbolsAndGraphics.Item(7).BackColor = System.Drawing.ColorTranslator.FromOle(.LineFeedbackColor)
+			chkSymbolsAndGraphics.Item(8).CheckState = IIf(.RotateSymbolsOnTheFly, CheckState.Checked, CheckState.Unchecked)
+			chkSymbolsAndGraphics.Item(9).CheckState = IIf(.RotateSymbolsOnConvert, CheckState.Checked, CheckState.Unchecked)
+			chkSymbolsAndGraphics.Item(10).CheckState = IIf(.DensifyAnnoBaseline, CheckState.Checked, CheckState.Unchecked)
+		End With
+		
+		'System Paths
+		With m_oSystemPaths
+			If CallMethod = PopulateTabsMethod.RegReadAll Then
+				Call .RegReadAll()
+			Else
+				Call .SetDefaults()
+			End If
+			' The text box index equals the path type value, up to 4.
+			For eTOCPath = SystemPaths.SystemPathTypes.StyleDir To 4
+				txtSystemPaths.Item(eTOCPath).Text = .Item(eTOCPath)
+			Next eTOCPath
+		End With
+		
+		'Data and TOC
+		With m_oTOCAndData
+			colLinePatches = .LinePatches()
+			colAreaPatches = .AreaPatches()
+			
+			If CallMethod = PopulateTabsMethod.RegReadAll Then
+				Call .RegReadAll()
+			Else
+				Call .SetDefaults()
+			End If
+			txtTOCAndData.Item(0).Text = .PatchWidth
+			txtTOCAndData.Item(1).Text = .PatchHeight
+			
+			With cboTOCAndData.Item(2)
+				If bTabsPopulated = False Then .Items.Clear()
+				lIndex = -1
+				lCounter = 0
+				For Each vName In colLinePatches
+					If bTabsPopulated = False Then .Items.Add((vName))
+					If (m_oTOCAndData.LinePatch = vName) Then
+						lIndex = lCounter
+						If bTabsPopulated Then Exit For
+					End If
+					lCounter = lCounter + 1
+				Next vName
+				.SelectedIndex = lIndex
+			End With
+			
+			
+			With cboTOCAndData.Item(3)
+				If bTabsPopulated = False Then .Items.Clear()
+				lIndex = -1
+				lCounter = 0
+				For Each vName In colAreaPatches
+					If bTabsPopulated = False Then .Items.Add((vName))
+					If (m_oTOCAndData.AreaPatch = vName) Then
+						lIndex = lCounter
+						If bTabsPopulated Then Exit For
+					End If
+					lCounter = lCounter + 1
+				Next vName
+				.SelectedIndex = lIndex
+			End With
+			
+			
+			chkTOCAndData.Item(4).CheckState = IIf(.SkipDatumCheck, CheckState.Checked, CheckState.Unchecked)
+			chkTOCAndData.Item(5).CheckState = IIf(.SkipUnknownSpatialRefWarning, CheckState.Checked, CheckState.Unchecked)
+			chkTOCAndData.Item(6).CheckState = IIf(.WarnSpatialRefMismatch, CheckState.Checked, CheckState.Unchecked)
+			txtTOCAndData.Item(7).Text = .MaxNumOverflowLabels
+			txtTOCAndData.Item(8).Text = .MaxNumCachedImages
+			txtTOCAndData.Item(9).Text = .MaximumLegendCount
+			' This box is inverted: it is checked when SuppressDrawingErrors is False.
+			chkTOCAndData.Item(10).CheckState = IIf(.SuppressDrawingErrors, CheckState.Unchecked, CheckState.Checked)
+		End With
+		
+		' Only a registry read shows the restart warning and disables Apply. Resetting to defaults
+		' leaves both alone.
+		If CallMethod = PopulateTabsMethod.RegReadAll Then
+			Call ShowRestartWarning(True)
+			btnApply.Enabled = False 'No sense fooling with things now
+		End If
+		
+		
+		
+		' Must run last, or typing would no longer update the settings objects.
+		m_bDontSetValues = False
+		bTabsPopulated = True
+	End Sub
+	
+	Private Sub tabSettings_SelectedIndexChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles tabSettings.SelectedIndexChanged
+		' Holds the last shown tab index between calls, so that only its container is hidden.
+		Static nCurrTab As Short = tabSettings.SelectedIndex
+		
+		
+		picContainer(nCurrTab).Visible = False
+		' Brought to the front so other containers do not cover the chosen one.
+		picContainer(tabSettings.SelectedIndex).BringToFront()
+		picContainer(tabSettings.SelectedIndex).Visible = True
+		nCurrTab = tabSettings.SelectedIndex
+	End Sub
+	
+	
+	
+	
+	Private Sub txtAdvancedEditing_TextChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles txtAdvancedEditing.TextChanged
+		Dim Index As Short = txtAdvancedEditing.GetIndex(eventSender)
+		' Skips the write-back while PopulateTabs is filling the boxes.
+		If m_bDontSetValues Then Exit Sub
+		
+		With txtAdvancedEditing.Item(Index)
+			Select Case Index
+				Case 0
+					' The COGO fields are passed on as raw text.
+					m_oAdvancedEditing.Angle = .Text
+				Case 1
+					m_oAdvancedEditing.Distance = .Text
+				Case 2
+					m_oAdvancedEditing.Radius = .Text
+				Case 3
+					m_oAdvancedEditing.Delta = .Text
+				Case 4
+					m_oAdvancedEditing.Tangent = .Text
+				Case 5
+					m_oAdvancedEditing.ArcLength = .Text
+				Case 6
+					m_oAdvancedEditing.Side = .Text
+				Case 9
+					' Val takes only the leading number, so "12abc" gives 12 and empty or
+					' non-numeric text gives 0.
+					m_oAdvancedEditing.PointErrorZoomFactor = Val(.Text)
+				Case 10
+					m_oAdvancedEditing.TopologyControlWidth = Val(.Text)
+			End Select
+		End With
+	End Sub
+	
+	Private Sub txtAdvancedEditing_Enter(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles txtAdvancedEditing.Enter
+		Dim Index As Short = txtAdvancedEditing.GetIndex(eventSender)
+		Call HiliteText(txtAdvancedEditing.Item(Index))
+	End Sub
+	
+	Private Sub txtDataFrame_TextChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles txtDataFrame.TextChanged
+		Dim Index As Short = txtDataFrame.GetIndex(eventSender)
+		If m_bDontSetValues Then Exit Sub
+
+		With txtDataFrame.Item(Index)
+			Select Case Index
+				Case 0
+					m_oDataFrame.RefreshRate = Val(.Text)
+				Case 1
+					' Kept as trimmed text rather than converted with Val, so the entry is stored
+					' as typed without surrounding spaces.
+					m_oDataFrame.DensificationDistanceInDegrees = Trim(.Text)
+				Case 2
+					m_oDataFrame.RotationAlpha = Val(.Text)
+			End Select
+		End With
+	End Sub
+	
+	Private Sub txtDataFrame_Enter(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles txtDataFrame.Enter
+		Dim Index As Short = txtDataFrame.GetIndex(eventSender)
+		Call HiliteText(txtDataFrame.Item(Index))
+	End Sub
+	
+	''' <summary>
+	''' Checks the typed value against a fixed range. Setting Cancel keeps focus in the box until
+	''' the value is in range.
+	''' </summary>
+	Private Sub txtDataFrame_Validating(ByVal eventSender As System.Object, ByVal eventArgs As System.ComponentModel.CancelEventArgs) Handles txtDataFrame.Validating
+		Dim Cancel As Boolean = eventArgs.Cancel
+		Dim Index As Short = txtDataFrame.GetIndex(eventSender)
+		' No checking while the boxes are being filled.
+		If m_bDontSetValues Then Exit Sub
+
+		Dim eMin As Object
+		Dim eMax As Object
+		Dim sName As String
+		Select Case Index
+			Case 0
+				' Refresh rate: 1 to 1000.
+				eMin = 1
+				eMax = 1000
+				sName = i18N.GetResString(2100)
+			Case 1
+				' Densification distance in degrees: 0.01 to 5.
+				eMin = 0.01
+				eMax = 5
+				sName = i18N.GetResString(2200)
+			Case 2
+				' Rotation alpha: 0 to 255.
+				eMin = 0
+				eMax = 255
+				sName = i18N.GetResString(2300)
+			Case Else
+				' Other boxes have no range and are never cancelled.
+				Exit Sub
+		End Select
+		' Fills the message with "#1" as the cleaned field name, "#2" as the minimum and "#3" as
+		' the maximum.
+		sName = i18N.ResolveResString(951, "#1", i18N.RemoveSpecialCharacters(sName, False, True), "#2", CStr(eMin), "#3", CStr(eMax))
+		Cancel = ValueOutOfRange(txtDataFrame.Item(Index).Text, eMin, eMax, sName)
+		eventArgs.Cancel = Cancel
+	End Sub
+	
+	Private Sub txtEditor_TextChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles txtEditor.TextChanged
+		Dim Index As Short = txtEditor.GetIndex(eventSender)
+		If m_bDontSetValues Then Exit Sub
+		With txtEditor.Item(Index)
+			Select Case Index
+				Case 7
+					' Each Editor value goes through Val, so non-numeric text is stored as 0.
+					m_oEditor.MaxLocksPerFile = Val(.Text)
+				Case 6
+					m_oEditor.ZControlWidth = Val(.Text)
+				Case 5
+					m_oEditor.VertexSearchFactor = Val(.Text)
+			End Select
+		End With
+	End Sub
+	
+	Private Sub txtEditor_Enter(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles txtEditor.Enter
+		Dim Index As Short = txtEditor.GetIndex(eventSender)
+		Call HiliteText(txtEditor.Item(Index))
+	End Sub
+	
+	Private Sub txtLinearReferencing_TextChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles txtLinearReferencing.TextChanged
+		Dim Index As Short = txtLinearReferencing.GetIndex(eventSender)
+		If m_bDontSetValues Then Exit Sub
+		With txtLinearReferencing.Item(Index)
+			Select Case Index
+				Case 0
+					' Field names are stored exactly as typed, with no trimming or checks.
+					m_oLinearReferencing.RouteField = .Text
+				Case 1
+					m_oLinearReferencing.FromField = .Text
+				Case 2
+					m_oLinearReferencing.ToField = .Text
+				Case 3
+					m_oLinearReferencing.MField = .Text
+				Case 4
+					m_oLinearReferencing.OffsetField = .Text
+				Case 5
+					m_oLinearReferencing.XField = .Text
+				Case 6
+					m_oLinearReferencing.YField = .Text
+			End Select
+		End With
+	End Sub
+	
+	Private Sub txtLinearReferencing_Enter(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles txtLinearReferencing.Enter
+		Dim Index As Short = txtLinearReferencing.GetIndex(eventSender)
+		Call HiliteText(txtLinearReferencing.Item(Index))
+	End Sub
+	
+	Private Sub txtMiscellaneous_TextChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles txtMiscellaneous.TextChanged
+		Dim Index As Short = txtMiscellaneous.GetIndex(eventSender)
+		If m_bDontSetValues Then Exit Sub
+		With txtMiscellaneous.Item(Index)
+			Select Case Index
+				Case 0
+					' Monitor sizes and scroll delay go through Val, so empty text is stored as 0.
+					m_oMiscellaneous.MonitorHeight = Val(.Text)
+				Case 1
+					m_oMiscellaneous.MonitorWidth = Val(.Text)
+				Case 6
+					m_oMiscellaneous.ScrollDelay = Val(.Text)
+			End Select
+		End With
+	End Sub
+	
+	Private Sub txtMiscellaneous_Enter(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles txtMiscellaneous.Enter
+		Dim Index As Short = txtMiscellaneous.GetIndex(eventSender)
+		Call HiliteText(txtMiscellaneous.Item(Index))
+	End Sub
+End Class

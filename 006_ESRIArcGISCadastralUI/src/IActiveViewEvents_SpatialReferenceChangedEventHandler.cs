@@ -1,0 +1,10 @@
+namespace ESRI.ArcGIS.CadastralUI
+{
+    using System.Runtime.InteropServices;
+
+    /// <summary>
+    /// Parameterless delegate excluded from the COM type library.
+    /// </summary>
+    [ComVisible(false)]
+    public delegate void IActiveViewEvents_SpatialReferenceChangedEventHandler();
+}

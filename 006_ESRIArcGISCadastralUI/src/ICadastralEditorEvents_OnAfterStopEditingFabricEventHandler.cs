@@ -1,0 +1,10 @@
+namespace ESRI.ArcGIS.CadastralUI
+{
+    using System.Runtime.InteropServices;
+
+    /// <summary>
+    /// Managed delegate for the after-stop event, hidden from COM.
+    /// </summary>
+    [ComVisible(false)]
+    public delegate void ICadastralEditorEvents_OnAfterStopEditingFabricEventHandler();
+}

@@ -1,0 +1,389 @@
+using System;
+using System.Collections;
+using System.Reflection;
+using System.Runtime.InteropServices.ComTypes;
+using System.Runtime.InteropServices;
+
+namespace ESRI.ArcGIS.CadastralUI
+{
+	internal sealed partial class IDocumentEvents_EventProvider : IDocumentEvents_Event, System.IDisposable
+	{
+		/// <summary>
+		/// Held weakly so this provider does not keep the host's connection point container alive;
+		/// Init expects it to still be reachable when the first handler is added.
+		/// </summary>
+		private WeakReference m_wkConnectionPointContainer;
+		/// <summary>
+		/// One sink helper per added handler, each with its own advise cookie; null whenever no
+		/// handler is attached.
+		/// </summary>
+		private ArrayList m_aEventSinkHelpers;
+
+		/// <summary>
+		/// Null until the first add and again after the last remove, so the next add looks up the
+		/// connection point afresh.
+		/// </summary>
+		IConnectionPoint m_ConnectionPoint;
+
+		private void Init()
+		{
+			IConnectionPoint pConnectionPoint = null;
+			// Must match the outgoing interface the container exposes, or FindConnectionPoint
+			// yields no connection point to advise on.
+			Guid IID_IDocumentEvents_Event = new Guid("{6DB7C4BD-0A7C-11D1-86AA-0000F8751720}");
+			((IConnectionPointContainer)m_wkConnectionPointContainer.Target).FindConnectionPoint(ref IID_IDocumentEvents_Event, out pConnectionPoint);
+			m_ConnectionPoint = (IConnectionPoint)pConnectionPoint;
+
+			// A fresh list is paired with every new connection point, so cookies from a released
+			// connection point are never unadvised on a new one.
+			m_aEventSinkHelpers = new ArrayList();
+		}
+
+
+
+		/// <summary>
+		/// Each add advises a separate sink, so adding one delegate twice makes two subscriptions
+		/// and needs two removes.
+		/// </summary>
+		public void add_ActiveViewChanged(IDocumentEvents_ActiveViewChangedEventHandler A_1)
+		{
+			lock (this)
+			{
+				// Lazy set-up: nothing is looked up on the host until someone subscribes.
+				if (m_ConnectionPoint == null)
+					Init();
+
+				IDocumentEvents_SinkHelper sinkHelper = new IDocumentEvents_SinkHelper();
+
+				int cookie = 0;
+				// Advise runs before anything is recorded, so if it throws, the list is left as it
+				// was.
+				m_ConnectionPoint.Advise((object)sinkHelper, out cookie);
+				sinkHelper.m_dwCookie = cookie;
+				sinkHelper.m_ActiveViewChangedDelegate = A_1;
+				m_aEventSinkHelpers.Add((object)sinkHelper);
+			}
+		}
+		/// <summary>
+		/// Removing a handler that was never added, or removing after all were released, does
+		/// nothing.
+		/// </summary>
+		public void remove_ActiveViewChanged(IDocumentEvents_ActiveViewChangedEventHandler A_1)
+		{
+			lock (this)
+			{
+				if (m_aEventSinkHelpers != null)
+				{
+					// Taken before RemoveAt; a value of 1 means the list has just become empty.
+					int cnt = m_aEventSinkHelpers.Count;
+
+					for (int i = 0; i < cnt; i++)
+					{
+						IDocumentEvents_SinkHelper sinkHelper = (IDocumentEvents_SinkHelper)m_aEventSinkHelpers[i];
+						// Delegate equality compares target and method, so an equal but separately
+						// created delegate also matches; only the first match is removed.
+						if (sinkHelper.m_ActiveViewChangedDelegate != null && sinkHelper.m_ActiveViewChangedDelegate.Equals(A_1))
+						{
+							m_aEventSinkHelpers.RemoveAt(i);
+							m_ConnectionPoint.Unadvise(sinkHelper.m_dwCookie);
+							// Last sink gone, so the connection point is released and the state
+							// reset for a later add to start over.
+							if (cnt == 1)
+							{
+								Marshal.ReleaseComObject(m_ConnectionPoint);
+								m_ConnectionPoint = null;
+								m_aEventSinkHelpers = null;
+							}
+							// The list has shrunk and cnt is stale, so the loop must not continue.
+							break;
+						}
+					}
+				}
+			}
+		}
+		/// <summary>
+		/// Same add pattern as ActiveViewChanged; only the delegate slot differs.
+		/// </summary>
+		public void add_MapsChanged(IDocumentEvents_MapsChangedEventHandler A_1)
+		{
+			lock (this)
+			{
+				if (m_ConnectionPoint == null)
+					Init();
+
+				IDocumentEvents_SinkHelper sinkHelper = new IDocumentEvents_SinkHelper();
+
+				int cookie = 0;
+				m_ConnectionPoint.Advise((object)sinkHelper, out cookie);
+				sinkHelper.m_dwCookie = cookie;
+				sinkHelper.m_MapsChangedDelegate = A_1;
+				m_aEventSinkHelpers.Add((object)sinkHelper);
+			}
+		}
+		/// <summary>
+		/// Same remove pattern as ActiveViewChanged, matching on the MapsChanged slot only.
+		/// </summary>
+		public void remove_MapsChanged(IDocumentEvents_MapsChangedEventHandler A_1)
+		{
+			lock (this)
+			{
+				if (m_aEventSinkHelpers != null)
+				{
+					int cnt = m_aEventSinkHelpers.Count;
+
+					for (int i = 0; i < cnt; i++)
+					{
+						IDocumentEvents_SinkHelper sinkHelper = (IDocumentEvents_SinkHelper)m_aEventSinkHelpers[i];
+						if (sinkHelper.m_MapsChangedDelegate != null && sinkHelper.m_MapsChangedDelegate.Equals(A_1))
+						{
+							m_aEventSinkHelpers.RemoveAt(i);
+							m_ConnectionPoint.Unadvise(sinkHelper.m_dwCookie);
+							if (cnt == 1)
+							{
+								Marshal.ReleaseComObject(m_ConnectionPoint);
+								m_ConnectionPoint = null;
+								m_aEventSinkHelpers = null;
+							}
+							break;
+						}
+					}
+				}
+			}
+		}
+		public void add_OnContextMenu(IDocumentEvents_OnContextMenuEventHandler A_1)
+		{
+			lock (this)
+			{
+				if (m_ConnectionPoint == null)
+					Init();
+
+				IDocumentEvents_SinkHelper sinkHelper = new IDocumentEvents_SinkHelper();
+
+				int cookie = 0;
+				m_ConnectionPoint.Advise((object)sinkHelper, out cookie);
+				sinkHelper.m_dwCookie = cookie;
+				sinkHelper.m_OnContextMenuDelegate = A_1;
+				m_aEventSinkHelpers.Add((object)sinkHelper);
+			}
+		}
+		public void remove_OnContextMenu(IDocumentEvents_OnContextMenuEventHandler A_1)
+		{
+			lock (this)
+			{
+				if (m_aEventSinkHelpers != null)
+				{
+					int cnt = m_aEventSinkHelpers.Count;
+
+					for (int i = 0; i < cnt; i++)
+					{
+						IDocumentEvents_SinkHelper sinkHelper = (IDocumentEvents_SinkHelper)m_aEventSinkHelpers[i];
+						if (sinkHelper.m_OnContextMenuDelegate != null && sinkHelper.m_OnContextMenuDelegate.Equals(A_1))
+						{
+							m_aEventSinkHelpers.RemoveAt(i);
+							m_ConnectionPoint.Unadvise(sinkHelper.m_dwCookie);
+							if (cnt == 1)
+							{
+								Marshal.ReleaseComObject(m_ConnectionPoint);
+								m_ConnectionPoint = null;
+								m_aEventSinkHelpers = null;
+							}
+							break;
+						}
+					}
+				}
+			}
+		}
+		public void add_NewDocument(IDocumentEvents_NewDocumentEventHandler A_1)
+		{
+			lock (this)
+			{
+				if (m_ConnectionPoint == null)
+					Init();
+
+				IDocumentEvents_SinkHelper sinkHelper = new IDocumentEvents_SinkHelper();
+
+				int cookie = 0;
+				m_ConnectionPoint.Advise((object)sinkHelper, out cookie);
+				sinkHelper.m_dwCookie = cookie;
+				sinkHelper.m_NewDocumentDelegate = A_1;
+				m_aEventSinkHelpers.Add((object)sinkHelper);
+			}
+		}
+		public void remove_NewDocument(IDocumentEvents_NewDocumentEventHandler A_1)
+		{
+			lock (this)
+			{
+				if (m_aEventSinkHelpers != null)
+				{
+					int cnt = m_aEventSinkHelpers.Count;
+
+					for (int i = 0; i < cnt; i++)
+					{
+						IDocumentEvents_SinkHelper sinkHelper = (IDocumentEvents_SinkHelper)m_aEventSinkHelpers[i];
+						if (sinkHelper.m_NewDocumentDelegate != null && sinkHelper.m_NewDocumentDelegate.Equals(A_1))
+						{
+							m_aEventSinkHelpers.RemoveAt(i);
+							m_ConnectionPoint.Unadvise(sinkHelper.m_dwCookie);
+							if (cnt == 1)
+							{
+								Marshal.ReleaseComObject(m_ConnectionPoint);
+								m_ConnectionPoint = null;
+								m_aEventSinkHelpers = null;
+							}
+							break;
+						}
+					}
+				}
+			}
+		}
+		public void add_OpenDocument(IDocumentEvents_OpenDocumentEventHandler A_1)
+		{
+			lock (this)
+			{
+				if (m_ConnectionPoint == null)
+					Init();
+
+				IDocumentEvents_SinkHelper sinkHelper = new IDocumentEvents_SinkHelper();
+
+				int cookie = 0;
+				m_ConnectionPoint.Advise((object)sinkHelper, out cookie);
+				sinkHelper.m_dwCookie = cookie;
+				sinkHelper.m_OpenDocumentDelegate = A_1;
+				m_aEventSinkHelpers.Add((object)sinkHelper);
+			}
+		}
+		public void remove_OpenDocument(IDocumentEvents_OpenDocumentEventHandler A_1)
+		{
+			lock (this)
+			{
+				if (m_aEventSinkHelpers != null)
+				{
+					int cnt = m_aEventSinkHelpers.Count;
+
+					for (int i = 0; i < cnt; i++)
+					{
+						IDocumentEvents_SinkHelper sinkHelper = (IDocumentEvents_SinkHelper)m_aEventSinkHelpers[i];
+						if (sinkHelper.m_OpenDocumentDelegate != null && sinkHelper.m_OpenDocumentDelegate.Equals(A_1))
+						{
+							m_aEventSinkHelpers.RemoveAt(i);
+							m_ConnectionPoint.Unadvise(sinkHelper.m_dwCookie);
+							if (cnt == 1)
+							{
+								Marshal.ReleaseComObject(m_ConnectionPoint);
+								m_ConnectionPoint = null;
+								m_aEventSinkHelpers = null;
+							}
+							break;
+						}
+					}
+				}
+			}
+		}
+		public void add_BeforeCloseDocument(IDocumentEvents_BeforeCloseDocumentEventHandler A_1)
+		{
+			lock (this)
+			{
+				if (m_ConnectionPoint == null)
+					Init();
+
+				IDocumentEvents_SinkHelper sinkHelper = new IDocumentEvents_SinkHelper();
+
+				int cookie = 0;
+				m_ConnectionPoint.Advise((object)sinkHelper, out cookie);
+				sinkHelper.m_dwCookie = cookie;
+				sinkHelper.m_BeforeCloseDocumentDelegate = A_1;
+				m_aEventSinkHelpers.Add((object)sinkHelper);
+			}
+		}
+		public void remove_BeforeCloseDocument(IDocumentEvents_BeforeCloseDocumentEventHandler A_1)
+		{
+			lock (this)
+			{
+				if (m_aEventSinkHelpers != null)
+				{
+					int cnt = m_aEventSinkHelpers.Count;
+
+					for (int i = 0; i < cnt; i++)
+					{
+						IDocumentEvents_SinkHelper sinkHelper = (IDocumentEvents_SinkHelper)m_aEventSinkHelpers[i];
+						if (sinkHelper.m_BeforeCloseDocumentDelegate != null && sinkHelper.m_BeforeCloseDocumentDelegate.Equals(A_1))
+						{
+							m_aEventSinkHelpers.RemoveAt(i);
+							m_ConnectionPoint.Unadvise(sinkHelper.m_dwCookie);
+							if (cnt == 1)
+							{
+								Marshal.ReleaseComObject(m_ConnectionPoint);
+								m_ConnectionPoint = null;
+								m_aEventSinkHelpers = null;
+							}
+							break;
+						}
+					}
+				}
+			}
+		}
+		public void add_CloseDocument(IDocumentEvents_CloseDocumentEventHandler A_1)
+		{
+			lock (this)
+			{
+				if (m_ConnectionPoint == null)
+					Init();
+
+				IDocumentEvents_SinkHelper sinkHelper = new IDocumentEvents_SinkHelper();
+
+				int cookie = 0;
+				m_ConnectionPoint.Advise((object)sinkHelper, out cookie);
+				sinkHelper.m_dwCookie = cookie;
+				sinkHelper.m_CloseDocumentDelegate = A_1;
+				m_aEventSinkHelpers.Add((object)sinkHelper);
+			}
+		}
+		public void remove_CloseDocument(IDocumentEvents_CloseDocumentEventHandler A_1)
+		{
+			lock (this)
+			{
+				if (m_aEventSinkHelpers != null)
+				{
+					int cnt = m_aEventSinkHelpers.Count;
+
+					for (int i = 0; i < cnt; i++)
+					{
+						IDocumentEvents_SinkHelper sinkHelper = (IDocumentEvents_SinkHelper)m_aEventSinkHelpers[i];
+						if (sinkHelper.m_CloseDocumentDelegate != null && sinkHelper.m_CloseDocumentDelegate.Equals(A_1))
+						{
+							m_aEventSinkHelpers.RemoveAt(i);
+							m_ConnectionPoint.Unadvise(sinkHelper.m_dwCookie);
+							if (cnt == 1)
+							{
+								Marshal.ReleaseComObject(m_ConnectionPoint);
+								m_ConnectionPoint = null;
+								m_aEventSinkHelpers = null;
+							}
+							break;
+						}
+					}
+				}
+			}
+		}
+		/// <summary>
+		/// Throws InvalidCastException unless pUnkCP implements IConnectionPointContainer; nothing
+		/// is advised until a handler is added.
+		/// </summary>
+		public IDocumentEvents_EventProvider(object pUnkCP)
+		{
+			m_wkConnectionPointContainer = new WeakReference((IConnectionPointContainer)pUnkCP, false);
+		}
+
+		#region IDisposable Members
+
+		public void Dispose()
+		{
+			typeof(object).GetMethod("Finalize", BindingFlags.NonPublic | BindingFlags.Instance).Invoke(this, null);
+			// The finalizer was already run through the call above, so it is kept from running a
+			// second time.
+			GC.SuppressFinalize(this);
+		}
+
+		#endregion
+	}
+}

@@ -1,0 +1,45 @@
+namespace ESRI.ArcGIS.CadastralUI
+{
+using System.Runtime.InteropServices;
+
+/// <summary>
+/// Sink for map events; a call with no handler attached is ignored.
+/// </summary>
+[TypeLibType(TypeLibTypeFlags.FHidden)]
+[ClassInterface(ClassInterfaceType.None)]
+public sealed class IMapEvents_SinkHelper : ESRI.ArcGIS.Carto.IMapEvents
+{
+  public IMapEvents_VersionChangedEventHandler m_VersionChangedDelegate;
+  public IMapEvents_FeatureClassChangedEventHandler m_FeatureClassChangedDelegate;
+  /// <summary>
+  /// Connection cookie; zero means no connection has been recorded yet.
+  /// </summary>
+  public int m_dwCookie;
+
+  public void VersionChanged(ESRI.ArcGIS.Geodatabase.IVersion A_1, ESRI.ArcGIS.Geodatabase.IVersion A_2)
+  {
+    if ((m_VersionChangedDelegate != null))
+    {
+      // Both arguments go to the handler unchanged, with no null check on them.
+      m_VersionChangedDelegate(A_1, A_2);
+      return;
+    }
+  }
+
+  public void FeatureClassChanged(ESRI.ArcGIS.Geodatabase.IFeatureClass A_1, ESRI.ArcGIS.Geodatabase.IFeatureClass A_2)
+  {
+    if ((m_FeatureClassChangedDelegate != null))
+    {
+      m_FeatureClassChangedDelegate(A_1, A_2);
+      return;
+    }
+  }
+
+  internal IMapEvents_SinkHelper()
+  {
+    m_dwCookie = 0;
+    m_VersionChangedDelegate = null;
+    m_FeatureClassChangedDelegate = null;
+  }
+}
+}

@@ -1,0 +1,33 @@
+namespace ESRI.ArcGIS.LocationUI
+{
+    using ESRI.ArcGIS.SystemUI;
+    using System;
+    using System.Runtime.CompilerServices;
+    using System.Runtime.InteropServices;
+
+    /// <summary>
+    /// COM class wrapper for a menu command; the GUID must match the registered coclass. Members
+    /// map to ICommand slots, so their marshaling attributes must not change.
+    /// </summary>
+    [ComImport, Guid("FF409B94-69C2-47DB-B336-43BBE5486B79"), TypeLibType(TypeLibTypeFlags.FCanCreate), ClassInterface(ClassInterfaceType.None)]
+    public class NewCompositeAddressLocatorMenuItemClass : NewCompositeAddressLocatorMenuItem, ICommand
+    {
+        public virtual extern bool Enabled { [MethodImpl(MethodImplOptions.InternalCall)] get; }
+        [MethodImpl(MethodImplOptions.InternalCall)]
+        public virtual extern void OnCreate([In, MarshalAs(UnmanagedType.IDispatch)] object Hook);
+        public virtual extern string HelpFile { [MethodImpl(MethodImplOptions.InternalCall)] [return: MarshalAs(UnmanagedType.BStr)] get; }
+        public virtual extern bool Checked { [MethodImpl(MethodImplOptions.InternalCall)] get; }
+        public virtual extern string Message { [MethodImpl(MethodImplOptions.InternalCall)] [return: MarshalAs(UnmanagedType.BStr)] get; }
+        [MethodImpl(MethodImplOptions.InternalCall)]
+        public virtual extern void OnClick();
+        public virtual extern string Tooltip { [MethodImpl(MethodImplOptions.InternalCall)] [return: MarshalAs(UnmanagedType.BStr)] get; }
+        public virtual extern string Caption { [MethodImpl(MethodImplOptions.InternalCall)] [return: MarshalAs(UnmanagedType.BStr)] get; }
+        /// <summary>
+        /// Returns a native bitmap handle as an int, and ownership stays with the COM object.
+        /// </summary>
+        public virtual extern int Bitmap { [MethodImpl(MethodImplOptions.InternalCall)] [return: ComAliasName("esriSystem.OLE_HANDLE")] get; }
+        public virtual extern string Category { [MethodImpl(MethodImplOptions.InternalCall)] [return: MarshalAs(UnmanagedType.BStr)] get; }
+        public virtual extern string Name { [MethodImpl(MethodImplOptions.InternalCall)] [return: MarshalAs(UnmanagedType.BStr)] get; }
+        public virtual extern int HelpContextID { [MethodImpl(MethodImplOptions.InternalCall)] get; }
+    }
+}

@@ -1,0 +1,10 @@
+namespace ESRI.ArcGIS.GpMetadataFunctions.MDPublisher
+{
+    public class MetadataDatasetFactory : IMetadataDatasetFactory 
+    {
+        public IMetadataDataset CreateMetadataDataset()
+        {
+            return new MetadataDataset();
+        }
+    } 
+}

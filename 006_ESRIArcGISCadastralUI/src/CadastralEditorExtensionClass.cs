@@ -24,6 +24,7 @@ namespace ESRI.ArcGIS.CadastralUI
 		[MethodImpl(MethodImplOptions.InternalCall)]
 		[return: MarshalAs(UnmanagedType.BStr)]
 		public extern virtual string get_Name();
+		extern string ESRI.ArcGIS.esriSystem.IExtension.Name { [MethodImpl(MethodImplOptions.InternalCall)] [return: MarshalAs(UnmanagedType.BStr)] get; }
 		// The initialization data travels as a VARIANT and is passed by reference, so the native
 		// side may replace the value the caller holds.
 		[MethodImpl(MethodImplOptions.InternalCall)]
@@ -227,6 +228,41 @@ namespace ESRI.ArcGIS.CadastralUI
 		// Default templates are stored for each pair of dialog and renderer type.
 		[MethodImpl(MethodImplOptions.InternalCall)]
 		public extern virtual void SetDefaultTemplate([In] esriCadastralTemplateDialog dialogTemplate, [In] ESRI.ArcGIS.Carto.esriCadastralFabricRenderer type, [In, MarshalAs(UnmanagedType.Interface)] ESRI.ArcGIS.Carto.IEditTemplate pTemplate);
+		#endregion
+
+		#region Source interface events
+		public virtual extern event ICadastralPacketEvents_PacketOpenedEventHandler PacketOpened;
+		public virtual extern event ICadastralPacketEvents_BeforePacketCloseEventHandler BeforePacketClose;
+		public virtual extern event ICadastralPacketEvents_AfterPacketCloseEventHandler AfterPacketClose;
+		public virtual extern event ICadastralPacketEvents_ParcelSelectionChangedEventHandler ParcelSelectionChanged;
+		public virtual extern event ICadastralPacketEvents_PlanSelectionChangedEventHandler PlanSelectionChanged;
+		public virtual extern event IBuildEvents_OnCurrentMethodChangedEventHandler OnCurrentMethodChanged;
+		public virtual extern event IDocumentEvents_ActiveViewChangedEventHandler ActiveViewChanged;
+		public virtual extern event IDocumentEvents_MapsChangedEventHandler MapsChanged;
+		public virtual extern event IDocumentEvents_OnContextMenuEventHandler OnContextMenu;
+		public virtual extern event IDocumentEvents_NewDocumentEventHandler NewDocument;
+		public virtual extern event IDocumentEvents_OpenDocumentEventHandler OpenDocument;
+		public virtual extern event IDocumentEvents_BeforeCloseDocumentEventHandler BeforeCloseDocument;
+		public virtual extern event IDocumentEvents_CloseDocumentEventHandler CloseDocument;
+		public virtual extern event IActiveViewEvents_AfterDrawEventHandler AfterDraw;
+		public virtual extern event IActiveViewEvents_ContentsChangedEventHandler ContentsChanged;
+		public virtual extern event IActiveViewEvents_ContentsClearedEventHandler ContentsCleared;
+		public virtual extern event IActiveViewEvents_FocusMapChangedEventHandler FocusMapChanged;
+		public virtual extern event IActiveViewEvents_SelectionChangedEventHandler SelectionChanged;
+		public virtual extern event IActiveViewEvents_SpatialReferenceChangedEventHandler SpatialReferenceChanged;
+		public virtual extern event IMapEvents_FeatureClassChangedEventHandler FeatureClassChanged;
+		public virtual extern event IMapEvents_VersionChangedEventHandler VersionChanged;
+		public virtual extern event IParcelEditEvents_OnStartParcelEditingEventHandler OnStartParcelEditing;
+		public virtual extern event IParcelEditEvents_OnBeforeStopParcelEditingEventHandler OnBeforeStopParcelEditing;
+		public virtual extern event IParcelEditEvents_OnAfterStopParcelEditingEventHandler OnAfterStopParcelEditing;
+		public virtual extern event IParcelEditEvents_OnBeforeSwitchParcelEditModeEventHandler OnBeforeSwitchParcelEditMode;
+		public virtual extern event IParcelEditEvents_OnAfterSwitchParcelEditModeEventHandler OnAfterSwitchParcelEditMode;
+		public virtual extern event IParcelEditEvents_OnGridCellEditEventHandler OnGridCellEdit;
+		public virtual extern event ICadastralEditorEvents_OnFabricLayerChangedEventHandler OnFabricLayerChanged;
+		public virtual extern event ICadastralEditorEvents_OnJobChangedEventHandler OnJobChanged;
+		public virtual extern event ICadastralEditorEvents_OnStartEditingFabricEventHandler OnStartEditingFabric;
+		public virtual extern event ICadastralEditorEvents_OnBeforeStopEditingFabricEventHandler OnBeforeStopEditingFabric;
+		public virtual extern event ICadastralEditorEvents_OnAfterStopEditingFabricEventHandler OnAfterStopEditingFabric;
 		#endregion
 	}
 }

@@ -47,6 +47,10 @@ namespace ESRI.ArcGIS.CadastralUI
 
 		#endregion
 
+		#region IControlPointEvents_Event Members
+		public virtual extern event IControlPointEvents_OnControlPointMatchedEventHandler OnControlPointMatched;
+		#endregion
+
 		#region IControlPointsManager2 Members
 		[System.Runtime.CompilerServices.MethodImpl(System.Runtime.CompilerServices.MethodImplOptions.InternalCall)]
 		public virtual extern void AddControlPoint([In]int ptID, [In]double X, [In]double Y, [In]double Z, [In]bool vbActive, [In][MarshalAs(UnmanagedType.BStr)]string Name);

@@ -279,7 +279,7 @@ namespace ESRI.ArcGIS.CadastralUI
 		/// </summary>
 		public void Dispose()
 		  {
-			Finalize();
+			typeof(object).GetMethod("Finalize", System.Reflection.BindingFlags.NonPublic | System.Reflection.BindingFlags.Instance).Invoke(this, null);
 			GC.SuppressFinalize(this);
 		  }
 	}
@@ -486,7 +486,7 @@ namespace ESRI.ArcGIS.CadastralUI
 
 		public void Dispose()
 		  {
-			Finalize();
+			typeof(object).GetMethod("Finalize", System.Reflection.BindingFlags.NonPublic | System.Reflection.BindingFlags.Instance).Invoke(this, null);
 			GC.SuppressFinalize(this);
 		  }
 	}

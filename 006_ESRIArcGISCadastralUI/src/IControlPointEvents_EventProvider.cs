@@ -132,7 +132,7 @@ namespace ESRI.ArcGIS.CadastralUI {
         /// Releases the connection point when the ESRI.ArcGIS.CadastralUI.IControlPointEvents_EventProvider object is destroyed.
         /// </summary>
         public void Dispose() {
-            this.Finalize();
+            typeof(object).GetMethod("Finalize", System.Reflection.BindingFlags.NonPublic | System.Reflection.BindingFlags.Instance).Invoke(this, null);
             System.GC.SuppressFinalize(this);
         }
     }

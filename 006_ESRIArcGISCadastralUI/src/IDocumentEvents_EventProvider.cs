@@ -45,7 +45,9 @@ namespace ESRI.ArcGIS.CadastralUI
 		/// Each add advises a separate sink, so adding one delegate twice makes two subscriptions
 		/// and needs two removes.
 		/// </summary>
-		public void add_ActiveViewChanged(IDocumentEvents_ActiveViewChangedEventHandler A_1)
+		public event IDocumentEvents_ActiveViewChangedEventHandler ActiveViewChanged
+		{
+		add
 		{
 			lock (this)
 			{
@@ -60,7 +62,7 @@ namespace ESRI.ArcGIS.CadastralUI
 				// was.
 				m_ConnectionPoint.Advise((object)sinkHelper, out cookie);
 				sinkHelper.m_dwCookie = cookie;
-				sinkHelper.m_ActiveViewChangedDelegate = A_1;
+				sinkHelper.m_ActiveViewChangedDelegate = value;
 				m_aEventSinkHelpers.Add((object)sinkHelper);
 			}
 		}
@@ -68,7 +70,7 @@ namespace ESRI.ArcGIS.CadastralUI
 		/// Removing a handler that was never added, or removing after all were released, does
 		/// nothing.
 		/// </summary>
-		public void remove_ActiveViewChanged(IDocumentEvents_ActiveViewChangedEventHandler A_1)
+		remove
 		{
 			lock (this)
 			{
@@ -82,7 +84,7 @@ namespace ESRI.ArcGIS.CadastralUI
 						IDocumentEvents_SinkHelper sinkHelper = (IDocumentEvents_SinkHelper)m_aEventSinkHelpers[i];
 						// Delegate equality compares target and method, so an equal but separately
 						// created delegate also matches; only the first match is removed.
-						if (sinkHelper.m_ActiveViewChangedDelegate != null && sinkHelper.m_ActiveViewChangedDelegate.Equals(A_1))
+						if (sinkHelper.m_ActiveViewChangedDelegate != null && sinkHelper.m_ActiveViewChangedDelegate.Equals(value))
 						{
 							m_aEventSinkHelpers.RemoveAt(i);
 							m_ConnectionPoint.Unadvise(sinkHelper.m_dwCookie);
@@ -101,10 +103,13 @@ namespace ESRI.ArcGIS.CadastralUI
 				}
 			}
 		}
+		}
 		/// <summary>
 		/// Same add pattern as ActiveViewChanged; only the delegate slot differs.
 		/// </summary>
-		public void add_MapsChanged(IDocumentEvents_MapsChangedEventHandler A_1)
+		public event IDocumentEvents_MapsChangedEventHandler MapsChanged
+		{
+		add
 		{
 			lock (this)
 			{
@@ -116,14 +121,14 @@ namespace ESRI.ArcGIS.CadastralUI
 				int cookie = 0;
 				m_ConnectionPoint.Advise((object)sinkHelper, out cookie);
 				sinkHelper.m_dwCookie = cookie;
-				sinkHelper.m_MapsChangedDelegate = A_1;
+				sinkHelper.m_MapsChangedDelegate = value;
 				m_aEventSinkHelpers.Add((object)sinkHelper);
 			}
 		}
 		/// <summary>
 		/// Same remove pattern as ActiveViewChanged, matching on the MapsChanged slot only.
 		/// </summary>
-		public void remove_MapsChanged(IDocumentEvents_MapsChangedEventHandler A_1)
+		remove
 		{
 			lock (this)
 			{
@@ -134,7 +139,7 @@ namespace ESRI.ArcGIS.CadastralUI
 					for (int i = 0; i < cnt; i++)
 					{
 						IDocumentEvents_SinkHelper sinkHelper = (IDocumentEvents_SinkHelper)m_aEventSinkHelpers[i];
-						if (sinkHelper.m_MapsChangedDelegate != null && sinkHelper.m_MapsChangedDelegate.Equals(A_1))
+						if (sinkHelper.m_MapsChangedDelegate != null && sinkHelper.m_MapsChangedDelegate.Equals(value))
 						{
 							m_aEventSinkHelpers.RemoveAt(i);
 							m_ConnectionPoint.Unadvise(sinkHelper.m_dwCookie);
@@ -150,7 +155,10 @@ namespace ESRI.ArcGIS.CadastralUI
 				}
 			}
 		}
-		public void add_OnContextMenu(IDocumentEvents_OnContextMenuEventHandler A_1)
+		}
+		public event IDocumentEvents_OnContextMenuEventHandler OnContextMenu
+		{
+		add
 		{
 			lock (this)
 			{
@@ -162,11 +170,11 @@ namespace ESRI.ArcGIS.CadastralUI
 				int cookie = 0;
 				m_ConnectionPoint.Advise((object)sinkHelper, out cookie);
 				sinkHelper.m_dwCookie = cookie;
-				sinkHelper.m_OnContextMenuDelegate = A_1;
+				sinkHelper.m_OnContextMenuDelegate = value;
 				m_aEventSinkHelpers.Add((object)sinkHelper);
 			}
 		}
-		public void remove_OnContextMenu(IDocumentEvents_OnContextMenuEventHandler A_1)
+		remove
 		{
 			lock (this)
 			{
@@ -177,7 +185,7 @@ namespace ESRI.ArcGIS.CadastralUI
 					for (int i = 0; i < cnt; i++)
 					{
 						IDocumentEvents_SinkHelper sinkHelper = (IDocumentEvents_SinkHelper)m_aEventSinkHelpers[i];
-						if (sinkHelper.m_OnContextMenuDelegate != null && sinkHelper.m_OnContextMenuDelegate.Equals(A_1))
+						if (sinkHelper.m_OnContextMenuDelegate != null && sinkHelper.m_OnContextMenuDelegate.Equals(value))
 						{
 							m_aEventSinkHelpers.RemoveAt(i);
 							m_ConnectionPoint.Unadvise(sinkHelper.m_dwCookie);
@@ -193,7 +201,10 @@ namespace ESRI.ArcGIS.CadastralUI
 				}
 			}
 		}
-		public void add_NewDocument(IDocumentEvents_NewDocumentEventHandler A_1)
+		}
+		public event IDocumentEvents_NewDocumentEventHandler NewDocument
+		{
+		add
 		{
 			lock (this)
 			{
@@ -205,11 +216,11 @@ namespace ESRI.ArcGIS.CadastralUI
 				int cookie = 0;
 				m_ConnectionPoint.Advise((object)sinkHelper, out cookie);
 				sinkHelper.m_dwCookie = cookie;
-				sinkHelper.m_NewDocumentDelegate = A_1;
+				sinkHelper.m_NewDocumentDelegate = value;
 				m_aEventSinkHelpers.Add((object)sinkHelper);
 			}
 		}
-		public void remove_NewDocument(IDocumentEvents_NewDocumentEventHandler A_1)
+		remove
 		{
 			lock (this)
 			{
@@ -220,7 +231,7 @@ namespace ESRI.ArcGIS.CadastralUI
 					for (int i = 0; i < cnt; i++)
 					{
 						IDocumentEvents_SinkHelper sinkHelper = (IDocumentEvents_SinkHelper)m_aEventSinkHelpers[i];
-						if (sinkHelper.m_NewDocumentDelegate != null && sinkHelper.m_NewDocumentDelegate.Equals(A_1))
+						if (sinkHelper.m_NewDocumentDelegate != null && sinkHelper.m_NewDocumentDelegate.Equals(value))
 						{
 							m_aEventSinkHelpers.RemoveAt(i);
 							m_ConnectionPoint.Unadvise(sinkHelper.m_dwCookie);
@@ -236,7 +247,10 @@ namespace ESRI.ArcGIS.CadastralUI
 				}
 			}
 		}
-		public void add_OpenDocument(IDocumentEvents_OpenDocumentEventHandler A_1)
+		}
+		public event IDocumentEvents_OpenDocumentEventHandler OpenDocument
+		{
+		add
 		{
 			lock (this)
 			{
@@ -248,11 +262,11 @@ namespace ESRI.ArcGIS.CadastralUI
 				int cookie = 0;
 				m_ConnectionPoint.Advise((object)sinkHelper, out cookie);
 				sinkHelper.m_dwCookie = cookie;
-				sinkHelper.m_OpenDocumentDelegate = A_1;
+				sinkHelper.m_OpenDocumentDelegate = value;
 				m_aEventSinkHelpers.Add((object)sinkHelper);
 			}
 		}
-		public void remove_OpenDocument(IDocumentEvents_OpenDocumentEventHandler A_1)
+		remove
 		{
 			lock (this)
 			{
@@ -263,7 +277,7 @@ namespace ESRI.ArcGIS.CadastralUI
 					for (int i = 0; i < cnt; i++)
 					{
 						IDocumentEvents_SinkHelper sinkHelper = (IDocumentEvents_SinkHelper)m_aEventSinkHelpers[i];
-						if (sinkHelper.m_OpenDocumentDelegate != null && sinkHelper.m_OpenDocumentDelegate.Equals(A_1))
+						if (sinkHelper.m_OpenDocumentDelegate != null && sinkHelper.m_OpenDocumentDelegate.Equals(value))
 						{
 							m_aEventSinkHelpers.RemoveAt(i);
 							m_ConnectionPoint.Unadvise(sinkHelper.m_dwCookie);
@@ -279,7 +293,10 @@ namespace ESRI.ArcGIS.CadastralUI
 				}
 			}
 		}
-		public void add_BeforeCloseDocument(IDocumentEvents_BeforeCloseDocumentEventHandler A_1)
+		}
+		public event IDocumentEvents_BeforeCloseDocumentEventHandler BeforeCloseDocument
+		{
+		add
 		{
 			lock (this)
 			{
@@ -291,11 +308,11 @@ namespace ESRI.ArcGIS.CadastralUI
 				int cookie = 0;
 				m_ConnectionPoint.Advise((object)sinkHelper, out cookie);
 				sinkHelper.m_dwCookie = cookie;
-				sinkHelper.m_BeforeCloseDocumentDelegate = A_1;
+				sinkHelper.m_BeforeCloseDocumentDelegate = value;
 				m_aEventSinkHelpers.Add((object)sinkHelper);
 			}
 		}
-		public void remove_BeforeCloseDocument(IDocumentEvents_BeforeCloseDocumentEventHandler A_1)
+		remove
 		{
 			lock (this)
 			{
@@ -306,7 +323,7 @@ namespace ESRI.ArcGIS.CadastralUI
 					for (int i = 0; i < cnt; i++)
 					{
 						IDocumentEvents_SinkHelper sinkHelper = (IDocumentEvents_SinkHelper)m_aEventSinkHelpers[i];
-						if (sinkHelper.m_BeforeCloseDocumentDelegate != null && sinkHelper.m_BeforeCloseDocumentDelegate.Equals(A_1))
+						if (sinkHelper.m_BeforeCloseDocumentDelegate != null && sinkHelper.m_BeforeCloseDocumentDelegate.Equals(value))
 						{
 							m_aEventSinkHelpers.RemoveAt(i);
 							m_ConnectionPoint.Unadvise(sinkHelper.m_dwCookie);
@@ -322,7 +339,10 @@ namespace ESRI.ArcGIS.CadastralUI
 				}
 			}
 		}
-		public void add_CloseDocument(IDocumentEvents_CloseDocumentEventHandler A_1)
+		}
+		public event IDocumentEvents_CloseDocumentEventHandler CloseDocument
+		{
+		add
 		{
 			lock (this)
 			{
@@ -334,11 +354,11 @@ namespace ESRI.ArcGIS.CadastralUI
 				int cookie = 0;
 				m_ConnectionPoint.Advise((object)sinkHelper, out cookie);
 				sinkHelper.m_dwCookie = cookie;
-				sinkHelper.m_CloseDocumentDelegate = A_1;
+				sinkHelper.m_CloseDocumentDelegate = value;
 				m_aEventSinkHelpers.Add((object)sinkHelper);
 			}
 		}
-		public void remove_CloseDocument(IDocumentEvents_CloseDocumentEventHandler A_1)
+		remove
 		{
 			lock (this)
 			{
@@ -349,7 +369,7 @@ namespace ESRI.ArcGIS.CadastralUI
 					for (int i = 0; i < cnt; i++)
 					{
 						IDocumentEvents_SinkHelper sinkHelper = (IDocumentEvents_SinkHelper)m_aEventSinkHelpers[i];
-						if (sinkHelper.m_CloseDocumentDelegate != null && sinkHelper.m_CloseDocumentDelegate.Equals(A_1))
+						if (sinkHelper.m_CloseDocumentDelegate != null && sinkHelper.m_CloseDocumentDelegate.Equals(value))
 						{
 							m_aEventSinkHelpers.RemoveAt(i);
 							m_ConnectionPoint.Unadvise(sinkHelper.m_dwCookie);
@@ -364,6 +384,7 @@ namespace ESRI.ArcGIS.CadastralUI
 					}
 				}
 			}
+		}
 		}
 		/// <summary>
 		/// Throws InvalidCastException unless pUnkCP implements IConnectionPointContainer; nothing

@@ -75,4 +75,11 @@ public class JoinParcelManagerClass : JoinParcelManager, IJoinParcelManager, IPa
     /// </summary>
     [MethodImpl(MethodImplOptions.InternalCall)]
     public extern virtual void SetStartPointCoords([In] double X, [In] double Y);
+
+    public virtual extern event IParcelJoinEvents_OnJoinLinkRemovedEventHandler OnJoinLinkRemoved;
+    public virtual extern event IParcelJoinEvents_OnAutoJoinEventHandler OnAutoJoin;
+    public virtual extern event IParcelJoinEvents2_OnJoinLinkAddedEventHandler OnJoinLinkAdded;
+    public virtual extern event IParcelJoinEvents2_OnJoinEventHandler OnJoin;
+    public virtual extern event IParcelJoinEvents2_OnStartJoiningEventHandler OnStartJoining;
+    public virtual extern event IParcelJoinEvents2_OnEndJoiningEventHandler OnEndJoining;
 }

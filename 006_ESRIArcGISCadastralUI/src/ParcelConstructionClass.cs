@@ -7,7 +7,7 @@ using ESRI.ArcGIS.GeoSurvey;
 using ESRI.ArcGIS.Geometry;
 using ESRI.ArcGIS.Display;
 using ESRI.ArcGIS.Carto;
-using ESRI.ArcGIS.GeoDatabase;
+using ESRI.ArcGIS.Geodatabase;
 using ESRI.ArcGIS.Cadastral;
 using System.Runtime.InteropServices.ComTypes;
 

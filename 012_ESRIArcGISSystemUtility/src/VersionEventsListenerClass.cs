@@ -36,5 +36,8 @@ namespace ESRI.ArcGIS.SystemUtility
 		[MethodImpl(MethodImplOptions.InternalCall)]
 		public extern virtual void UnadviseEvents();
 		#endregion
+
+		public virtual extern event IVersionEvents_OnRefreshVersionEventHandler OnRefreshVersion;
+		public virtual extern event IVersionEvents_OnConflictsDetectedEventHandler OnConflictsDetected;
 	}
 }

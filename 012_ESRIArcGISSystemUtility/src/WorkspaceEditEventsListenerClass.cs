@@ -36,5 +36,13 @@ namespace ESRI.ArcGIS.SystemUtility
 		[MethodImpl(MethodImplOptions.InternalCall)]
 		public extern virtual void UnadviseEvents();
 		#endregion
+
+		public virtual extern event IWorkspaceEditEvents_OnStartEditingEventHandler OnStartEditing;
+		public virtual extern event IWorkspaceEditEvents_OnStopEditingEventHandler OnStopEditing;
+		public virtual extern event IWorkspaceEditEvents_OnStartEditOperationEventHandler OnStartEditOperation;
+		public virtual extern event IWorkspaceEditEvents_OnStopEditOperationEventHandler OnStopEditOperation;
+		public virtual extern event IWorkspaceEditEvents_OnAbortEditOperationEventHandler OnAbortEditOperation;
+		public virtual extern event IWorkspaceEditEvents_OnUndoEditOperationEventHandler OnUndoEditOperation;
+		public virtual extern event IWorkspaceEditEvents_OnRedoEditOperationEventHandler OnRedoEditOperation;
 	}
 }

@@ -35,5 +35,8 @@ namespace ESRI.ArcGIS.SystemUtility
 		[MethodImpl(MethodImplOptions.InternalCall)]
 		public extern virtual void UnadviseEvents();
 		#endregion
+
+		public virtual extern event IWorkspaceEvents_OnCreateDatasetEventHandler OnCreateDataset;
+		public virtual extern event IWorkspaceEvents_OnDeleteDatasetEventHandler OnDeleteDataset;
 	}
 }

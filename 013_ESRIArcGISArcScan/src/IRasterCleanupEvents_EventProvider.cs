@@ -3,6 +3,8 @@ using System.Collections;
 using System.Reflection;
 using System.Runtime.InteropServices;
 using System.Runtime.InteropServices.ComTypes;
+using IConnectionPoint = System.Runtime.InteropServices.ComTypes.IConnectionPoint;
+using IConnectionPointContainer = System.Runtime.InteropServices.ComTypes.IConnectionPointContainer;
 using stdole;
 using ESRI.ArcGIS;
 using ESRI.ArcGIS.esriSystem;
@@ -35,7 +37,9 @@ namespace ESRI.ArcGIS.ArcScan
 			m_aEventSinkHelpers = new ArrayList();
 		}
 		// Add the given delegate to the delegate list for the OnStartRasterCleanup event
-		public void add_OnStartRasterCleanup(IRasterCleanupEvents_OnStartRasterCleanupEventHandler A_1)
+		public event IRasterCleanupEvents_OnStartRasterCleanupEventHandler OnStartRasterCleanup
+		{
+		add
 		{
 			// Every event of this provider shares one connection point and one helper list, so all
 			// adds and removes lock the same object.
@@ -52,12 +56,12 @@ namespace ESRI.ArcGIS.ArcScan
 				// unchanged. The cookie it returns is the only thing Unadvise accepts later.
 				m_ConnectionPoint.Advise(eventSinkHelper, out cookie);
 				eventSinkHelper.m_dwCookie = cookie;
-				eventSinkHelper.m_OnStartRasterCleanupDelegate = A_1;
+				eventSinkHelper.m_OnStartRasterCleanupDelegate = value;
 				m_aEventSinkHelpers.Add(eventSinkHelper);
 			}
 		}
 		// Remove the given delegate from the delegate list for the OnStartRasterCleanup event
-		public void remove_OnStartRasterCleanup(IRasterCleanupEvents_OnStartRasterCleanupEventHandler A_1)
+		remove
 		{
 			lock(this)
 			{
@@ -74,7 +78,7 @@ namespace ESRI.ArcGIS.ArcScan
 					// Helpers made for the other events leave this field null. Only the first
 					// match is removed, so a delegate added twice needs two removes.
 					if (eventSinkHelper.m_OnStartRasterCleanupDelegate != null &&
-						eventSinkHelper.m_OnStartRasterCleanupDelegate.Equals(A_1))
+						eventSinkHelper.m_OnStartRasterCleanupDelegate.Equals(value))
 					{
 						m_aEventSinkHelpers.RemoveAt(pos);
 						m_ConnectionPoint.Unadvise(eventSinkHelper.m_dwCookie);
@@ -91,8 +95,11 @@ namespace ESRI.ArcGIS.ArcScan
 					}
 				}
 			}
+		}
 		}// Add the given delegate to the delegate list for the OnStopRasterCleanup event
-		public void add_OnStopRasterCleanup(IRasterCleanupEvents_OnStopRasterCleanupEventHandler A_1)
+		public event IRasterCleanupEvents_OnStopRasterCleanupEventHandler OnStopRasterCleanup
+		{
+		add
 		{
 			lock(this)
 			{
@@ -105,12 +112,12 @@ namespace ESRI.ArcGIS.ArcScan
 				int cookie = 0;
 				m_ConnectionPoint.Advise(eventSinkHelper, out cookie);
 				eventSinkHelper.m_dwCookie = cookie;
-				eventSinkHelper.m_OnStopRasterCleanupDelegate = A_1;
+				eventSinkHelper.m_OnStopRasterCleanupDelegate = value;
 				m_aEventSinkHelpers.Add(eventSinkHelper);
 			}
 		}
 		// Remove the given delegate from the delegate list for the OnStopRasterCleanup event
-		public void remove_OnStopRasterCleanup(IRasterCleanupEvents_OnStopRasterCleanupEventHandler A_1)
+		remove
 		{
 			lock(this)
 			{
@@ -123,7 +130,7 @@ namespace ESRI.ArcGIS.ArcScan
 				{
 					IRasterCleanupEvents_SinkHelper eventSinkHelper = (IRasterCleanupEvents_SinkHelper)m_aEventSinkHelpers[pos];
 					if (eventSinkHelper.m_OnStopRasterCleanupDelegate != null &&
-						eventSinkHelper.m_OnStopRasterCleanupDelegate.Equals(A_1))
+						eventSinkHelper.m_OnStopRasterCleanupDelegate.Equals(value))
 					{
 						m_aEventSinkHelpers.RemoveAt(pos);
 						m_ConnectionPoint.Unadvise(eventSinkHelper.m_dwCookie);
@@ -137,8 +144,11 @@ namespace ESRI.ArcGIS.ArcScan
 					}
 				}
 			}
+		}
 		}// Add the given delegate to the delegate list for the OnRasterChanged event
-		public void add_OnRasterChanged(IRasterCleanupEvents_OnRasterChangedEventHandler A_1)
+		public event IRasterCleanupEvents_OnRasterChangedEventHandler OnRasterChanged
+		{
+		add
 		{
 			lock(this)
 			{
@@ -151,12 +161,12 @@ namespace ESRI.ArcGIS.ArcScan
 				int cookie = 0;
 				m_ConnectionPoint.Advise(eventSinkHelper, out cookie);
 				eventSinkHelper.m_dwCookie = cookie;
-				eventSinkHelper.m_OnRasterChangedDelegate = A_1;
+				eventSinkHelper.m_OnRasterChangedDelegate = value;
 				m_aEventSinkHelpers.Add(eventSinkHelper);
 			}
 		}
 		// Remove the given delegate from the delegate list for the OnRasterChanged event
-		public void remove_OnRasterChanged(IRasterCleanupEvents_OnRasterChangedEventHandler A_1)
+		remove
 		{
 			lock(this)
 			{
@@ -169,7 +179,7 @@ namespace ESRI.ArcGIS.ArcScan
 				{
 					IRasterCleanupEvents_SinkHelper eventSinkHelper = (IRasterCleanupEvents_SinkHelper)m_aEventSinkHelpers[pos];
 					if (eventSinkHelper.m_OnRasterChangedDelegate != null &&
-						eventSinkHelper.m_OnRasterChangedDelegate.Equals(A_1))
+						eventSinkHelper.m_OnRasterChangedDelegate.Equals(value))
 					{
 						m_aEventSinkHelpers.RemoveAt(pos);
 						m_ConnectionPoint.Unadvise(eventSinkHelper.m_dwCookie);
@@ -183,6 +193,7 @@ namespace ESRI.ArcGIS.ArcScan
 					}
 				}
 			}
+		}
 		}
 		public IRasterCleanupEvents_EventProvider(Object A_1)
 		{

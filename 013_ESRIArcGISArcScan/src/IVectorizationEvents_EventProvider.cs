@@ -3,6 +3,8 @@ using System.Collections;
 using System.Reflection;
 using System.Runtime.InteropServices;
 using System.Runtime.InteropServices.ComTypes;
+using IConnectionPoint = System.Runtime.InteropServices.ComTypes.IConnectionPoint;
+using IConnectionPointContainer = System.Runtime.InteropServices.ComTypes.IConnectionPointContainer;
 using stdole;
 using ESRI.ArcGIS;
 using ESRI.ArcGIS.esriSystem;
@@ -37,7 +39,9 @@ namespace ESRI.ArcGIS.ArcScan
 			m_aEventSinkHelpers = new ArrayList();
 		}
 		// Add the given delegate to the delegate list for the OnRasterTargetChanged event
-		public void add_OnRasterTargetChanged(IVectorizationEvents_OnRasterTargetChangedEventHandler A_1)
+		public event IVectorizationEvents_OnRasterTargetChangedEventHandler OnRasterTargetChanged
+		{
+		add
 		{
 			// Locking keeps Init, the connection point and the helper list consistent when
 			// handlers for different events are added or removed from several threads.
@@ -54,12 +58,12 @@ namespace ESRI.ArcGIS.ArcScan
 				int cookie = 0;
 				m_ConnectionPoint.Advise(eventSinkHelper, out cookie);
 				eventSinkHelper.m_dwCookie = cookie;
-				eventSinkHelper.m_OnRasterTargetChangedDelegate = A_1;
+				eventSinkHelper.m_OnRasterTargetChangedDelegate = value;
 				m_aEventSinkHelpers.Add(eventSinkHelper);
 			}
 		}
 		// Remove the given delegate from the delegate list for the OnRasterTargetChanged event
-		public void remove_OnRasterTargetChanged(IVectorizationEvents_OnRasterTargetChangedEventHandler A_1)
+		remove
 		{
 			lock(this)
 			{
@@ -74,7 +78,7 @@ namespace ESRI.ArcGIS.ArcScan
 				{
 					IVectorizationEvents_SinkHelper eventSinkHelper = (IVectorizationEvents_SinkHelper)m_aEventSinkHelpers[pos];
 					if (eventSinkHelper.m_OnRasterTargetChangedDelegate != null &&
-						eventSinkHelper.m_OnRasterTargetChangedDelegate.Equals(A_1))
+						eventSinkHelper.m_OnRasterTargetChangedDelegate.Equals(value))
 					{
 						m_aEventSinkHelpers.RemoveAt(pos);
 						m_ConnectionPoint.Unadvise(eventSinkHelper.m_dwCookie);
@@ -91,8 +95,11 @@ namespace ESRI.ArcGIS.ArcScan
 					}
 				}
 			}
+		}
 		}// Add the given delegate to the delegate list for the OnVectorizationBatchPropertiesChanged event
-		public void add_OnVectorizationBatchPropertiesChanged(IVectorizationEvents_OnVectorizationBatchPropertiesChangedEventHandler A_1)
+		public event IVectorizationEvents_OnVectorizationBatchPropertiesChangedEventHandler OnVectorizationBatchPropertiesChanged
+		{
+		add
 		{
 			lock(this)
 			{
@@ -105,12 +112,12 @@ namespace ESRI.ArcGIS.ArcScan
 				int cookie = 0;
 				m_ConnectionPoint.Advise(eventSinkHelper, out cookie);
 				eventSinkHelper.m_dwCookie = cookie;
-				eventSinkHelper.m_OnVectorizationBatchPropertiesChangedDelegate = A_1;
+				eventSinkHelper.m_OnVectorizationBatchPropertiesChangedDelegate = value;
 				m_aEventSinkHelpers.Add(eventSinkHelper);
 			}
 		}
 		// Remove the given delegate from the delegate list for the OnVectorizationBatchPropertiesChanged event
-		public void remove_OnVectorizationBatchPropertiesChanged(IVectorizationEvents_OnVectorizationBatchPropertiesChangedEventHandler A_1)
+		remove
 		{
 			lock(this)
 			{
@@ -123,7 +130,7 @@ namespace ESRI.ArcGIS.ArcScan
 				{
 					IVectorizationEvents_SinkHelper eventSinkHelper = (IVectorizationEvents_SinkHelper)m_aEventSinkHelpers[pos];
 					if (eventSinkHelper.m_OnVectorizationBatchPropertiesChangedDelegate != null &&
-						eventSinkHelper.m_OnVectorizationBatchPropertiesChangedDelegate.Equals(A_1))
+						eventSinkHelper.m_OnVectorizationBatchPropertiesChangedDelegate.Equals(value))
 					{
 						m_aEventSinkHelpers.RemoveAt(pos);
 						m_ConnectionPoint.Unadvise(eventSinkHelper.m_dwCookie);
@@ -137,8 +144,11 @@ namespace ESRI.ArcGIS.ArcScan
 					}
 				}
 			}
+		}
 		}// Add the given delegate to the delegate list for the OnForegroundClassIndexChanged event
-		public void add_OnForegroundClassIndexChanged(IVectorizationEvents_OnForegroundClassIndexChangedEventHandler A_1)
+		public event IVectorizationEvents_OnForegroundClassIndexChangedEventHandler OnForegroundClassIndexChanged
+		{
+		add
 		{
 			lock(this)
 			{
@@ -151,12 +161,12 @@ namespace ESRI.ArcGIS.ArcScan
 				int cookie = 0;
 				m_ConnectionPoint.Advise(eventSinkHelper, out cookie);
 				eventSinkHelper.m_dwCookie = cookie;
-				eventSinkHelper.m_OnForegroundClassIndexChangedDelegate = A_1;
+				eventSinkHelper.m_OnForegroundClassIndexChangedDelegate = value;
 				m_aEventSinkHelpers.Add(eventSinkHelper);
 			}
 		}
 		// Remove the given delegate from the delegate list for the OnForegroundClassIndexChanged event
-		public void remove_OnForegroundClassIndexChanged(IVectorizationEvents_OnForegroundClassIndexChangedEventHandler A_1)
+		remove
 		{
 			lock(this)
 			{
@@ -173,7 +183,7 @@ namespace ESRI.ArcGIS.ArcScan
 					// Matching uses delegate equality, so a separately built delegate with the
 					// same target and method removes the earlier subscription.
 					if (eventSinkHelper.m_OnForegroundClassIndexChangedDelegate != null &&
-						eventSinkHelper.m_OnForegroundClassIndexChangedDelegate.Equals(A_1))
+						eventSinkHelper.m_OnForegroundClassIndexChangedDelegate.Equals(value))
 					{
 						m_aEventSinkHelpers.RemoveAt(pos);
 						m_ConnectionPoint.Unadvise(eventSinkHelper.m_dwCookie);
@@ -187,8 +197,11 @@ namespace ESRI.ArcGIS.ArcScan
 					}
 				}
 			}
+		}
 		}// Add the given delegate to the delegate list for the OnBackgroundValueChanged event
-		public void add_OnBackgroundValueChanged(IVectorizationEvents_OnBackgroundValueChangedEventHandler A_1)
+		public event IVectorizationEvents_OnBackgroundValueChangedEventHandler OnBackgroundValueChanged
+		{
+		add
 		{
 			lock(this)
 			{
@@ -203,12 +216,12 @@ namespace ESRI.ArcGIS.ArcScan
 				// only by it.
 				m_ConnectionPoint.Advise(eventSinkHelper, out cookie);
 				eventSinkHelper.m_dwCookie = cookie;
-				eventSinkHelper.m_OnBackgroundValueChangedDelegate = A_1;
+				eventSinkHelper.m_OnBackgroundValueChangedDelegate = value;
 				m_aEventSinkHelpers.Add(eventSinkHelper);
 			}
 		}
 		// Remove the given delegate from the delegate list for the OnBackgroundValueChanged event
-		public void remove_OnBackgroundValueChanged(IVectorizationEvents_OnBackgroundValueChangedEventHandler A_1)
+		remove
 		{
 			lock(this)
 			{
@@ -221,7 +234,7 @@ namespace ESRI.ArcGIS.ArcScan
 				{
 					IVectorizationEvents_SinkHelper eventSinkHelper = (IVectorizationEvents_SinkHelper)m_aEventSinkHelpers[pos];
 					if (eventSinkHelper.m_OnBackgroundValueChangedDelegate != null &&
-						eventSinkHelper.m_OnBackgroundValueChangedDelegate.Equals(A_1))
+						eventSinkHelper.m_OnBackgroundValueChangedDelegate.Equals(value))
 					{
 						m_aEventSinkHelpers.RemoveAt(pos);
 						m_ConnectionPoint.Unadvise(eventSinkHelper.m_dwCookie);
@@ -235,8 +248,11 @@ namespace ESRI.ArcGIS.ArcScan
 					}
 				}
 			}
+		}
 		}// Add the given delegate to the delegate list for the OnForegroundValueChanged event
-		public void add_OnForegroundValueChanged(IVectorizationEvents_OnForegroundValueChangedEventHandler A_1)
+		public event IVectorizationEvents_OnForegroundValueChangedEventHandler OnForegroundValueChanged
+		{
+		add
 		{
 			lock(this)
 			{
@@ -249,12 +265,12 @@ namespace ESRI.ArcGIS.ArcScan
 				int cookie = 0;
 				m_ConnectionPoint.Advise(eventSinkHelper, out cookie);
 				eventSinkHelper.m_dwCookie = cookie;
-				eventSinkHelper.m_OnForegroundValueChangedDelegate = A_1;
+				eventSinkHelper.m_OnForegroundValueChangedDelegate = value;
 				m_aEventSinkHelpers.Add(eventSinkHelper);
 			}
 		}
 		// Remove the given delegate from the delegate list for the OnForegroundValueChanged event
-		public void remove_OnForegroundValueChanged(IVectorizationEvents_OnForegroundValueChangedEventHandler A_1)
+		remove
 		{
 			lock(this)
 			{
@@ -267,7 +283,7 @@ namespace ESRI.ArcGIS.ArcScan
 				{
 					IVectorizationEvents_SinkHelper eventSinkHelper = (IVectorizationEvents_SinkHelper)m_aEventSinkHelpers[pos];
 					if (eventSinkHelper.m_OnForegroundValueChangedDelegate != null &&
-						eventSinkHelper.m_OnForegroundValueChangedDelegate.Equals(A_1))
+						eventSinkHelper.m_OnForegroundValueChangedDelegate.Equals(value))
 					{
 						m_aEventSinkHelpers.RemoveAt(pos);
 						m_ConnectionPoint.Unadvise(eventSinkHelper.m_dwCookie);
@@ -281,6 +297,7 @@ namespace ESRI.ArcGIS.ArcScan
 					}
 				}
 			}
+		}
 		}
 		public IVectorizationEvents_EventProvider(Object A_1)
 		{

@@ -1,0 +1,55 @@
+// Stand-in for the host's ESRI.ArcGIS.ArcMapUI namespace.
+namespace ESRI.ArcGIS.ArcMapUI
+{
+	public interface IDataConnectionCallback
+	{
+	}
+	public interface IFeatureLayerSourcePageExtension
+	{
+	}
+}
+namespace ESRI.ArcGIS.ArcMapUI
+{
+	/// <summary>
+	/// Document event source; the IID is the one that CadastralUI's provider looks up.
+	/// </summary>
+	[System.Runtime.InteropServices.Guid("6DB7C4BD-0A7C-11D1-86AA-0000F8751720")]
+	public interface IDocumentEvents
+	{
+		void ActiveViewChanged();
+		void MapsChanged();
+		bool OnContextMenu(int x, int y);
+		void NewDocument();
+		void OpenDocument();
+		bool BeforeCloseDocument();
+		void CloseDocument();
+	}
+}
+namespace ESRI.ArcGIS.ArcMapUI
+{
+	public interface IContentsView2
+	{
+	}
+	public interface IMxDocument
+	{
+	}
+}
+namespace ESRI.ArcGIS.ArcMapUI
+{
+	public interface IBasicDocument2
+	{
+	}
+	public interface ITableProperties
+	{
+	}
+}
+namespace ESRI.ArcGIS.ArcMapUI
+{
+	public interface IMxApplication2
+	{
+		ESRI.ArcGIS.Output.IPrinter Printer { get; set; }
+		ESRI.ArcGIS.Output.IPaper Paper { get; }
+		ESRI.ArcGIS.Carto.ISelectionEnvironment SelectionEnvironment { get; }
+		void CopyToClipboard();
+	}
+}

@@ -1,0 +1,7 @@
+// Stand-in for the OLE automation type library (stdole).
+namespace stdole
+{
+	public interface IFontDisp
+	{
+	}
+}

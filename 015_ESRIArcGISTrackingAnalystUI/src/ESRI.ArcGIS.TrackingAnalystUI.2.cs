@@ -252,6 +252,10 @@ namespace ESRI.ArcGIS.TrackingAnalystUI
             [return: MarshalAs(UnmanagedType.BStr)]
             get;
         }
+
+        public virtual extern event _IPlugInEvents_OnDisconnectEventHandler OnDisconnect;
+
+        public virtual extern event _IPlugInEvents_OnMessageEventHandler OnMessage;
     }
 
     /// <summary>

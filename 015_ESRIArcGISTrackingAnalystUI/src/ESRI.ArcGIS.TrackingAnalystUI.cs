@@ -289,6 +289,7 @@ namespace ESRI.ArcGIS.TrackingAnalystUI
 		[MethodImpl(MethodImplOptions.InternalCall, MethodCodeType=MethodCodeType.Runtime)]
 		public virtual extern void Finish([In, MarshalAs(UnmanagedType.Error)] int nSuccessCode);
 		[MethodImpl(MethodImplOptions.InternalCall, MethodCodeType=MethodCodeType.Runtime)]
-		public virtual extern void ProcessFrame([In] int lFrame, [In, MarshalAs(UnmanagedType.Struct)] object varCurrentTime);
+		extern void IAnimationFrameProcessor.ProcessFrame([In] int lFrame, [In, MarshalAs(UnmanagedType.Struct)] object varCurrentTime);
+		public virtual extern event _IAnimationToolEvents_ProcessFrameEventHandler ProcessFrame;
 	}
 }

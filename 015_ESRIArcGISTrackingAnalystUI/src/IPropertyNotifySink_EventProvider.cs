@@ -39,7 +39,9 @@ namespace ESRI.ArcGIS.TrackingAnalystUI
 		//
 		// Implements methods that connect event sinks to the connection point.
 		//
-		public void add_OnChanged(IPropertyNotifySink_OnChangedEventHandler A_1)
+		public event IPropertyNotifySink_OnChangedEventHandler OnChanged
+		{
+		add
 		{
 			// Locking serializes adds and removes, so Init runs once and the list and the advised
 			// sinks stay in step.
@@ -53,14 +55,14 @@ namespace ESRI.ArcGIS.TrackingAnalystUI
 				// list.
 				m_ConnectionPoint.Advise(oSinkHelper, out cookie);
 				oSinkHelper.m_dwCookie = cookie;
-				oSinkHelper.m_OnChangedDelegate = A_1;
+				oSinkHelper.m_OnChangedDelegate = value;
 				m_aEventSinkHelpers.Add(oSinkHelper);
 			}
 		}
 		//
 		// Implements methods that disconnect event sinks from the connection point.
 		//
-		public void remove_OnChanged(IPropertyNotifySink_OnChangedEventHandler A_1)
+		remove
 		{
 			lock(this)
 			{
@@ -74,7 +76,7 @@ namespace ESRI.ArcGIS.TrackingAnalystUI
 						// The null check skips helpers added for OnRequestEdit, since their
 						// OnChanged delegate is unset. Delegate equality compares target and
 						// method, so an equal handler built elsewhere also matches.
-						if (oSinkHelper.m_OnChangedDelegate != null && oSinkHelper.m_OnChangedDelegate.Equals(A_1))
+						if (oSinkHelper.m_OnChangedDelegate != null && oSinkHelper.m_OnChangedDelegate.Equals(value))
 						{
 							m_aEventSinkHelpers.RemoveAt(i);
 							m_ConnectionPoint.Unadvise(oSinkHelper.m_dwCookie);
@@ -92,10 +94,13 @@ namespace ESRI.ArcGIS.TrackingAnalystUI
 				}
 			}
 		}
+		}
 		//
 		// Implements methods that connect event sinks to the connection point.
 		//
-		public void add_OnRequestEdit(IPropertyNotifySink_OnRequestEditEventHandler A_1)
+		public event IPropertyNotifySink_OnRequestEditEventHandler OnRequestEdit
+		{
+		add
 		{
 			lock(this)
 			{
@@ -105,14 +110,14 @@ namespace ESRI.ArcGIS.TrackingAnalystUI
 				int cookie = 0;
 				m_ConnectionPoint.Advise(oSinkHelper, out cookie);
 				oSinkHelper.m_dwCookie = cookie;
-				oSinkHelper.m_OnRequestEditDelegate = A_1;
+				oSinkHelper.m_OnRequestEditDelegate = value;
 				m_aEventSinkHelpers.Add(oSinkHelper);
 			}
 		}
 		//
 		// Implements methods that disconnect event sinks from the connection point.
 		//
-		public void remove_OnRequestEdit(IPropertyNotifySink_OnRequestEditEventHandler A_1)
+		remove
 		{
 			lock(this)
 			{
@@ -123,7 +128,7 @@ namespace ESRI.ArcGIS.TrackingAnalystUI
 					{
 						IPropertyNotifySink_SinkHelper oSinkHelper = (IPropertyNotifySink_SinkHelper) m_aEventSinkHelpers[i];
 						// Only helpers added through add_OnRequestEdit can match here.
-						if (oSinkHelper.m_OnRequestEditDelegate != null && oSinkHelper.m_OnRequestEditDelegate.Equals(A_1))
+						if (oSinkHelper.m_OnRequestEditDelegate != null && oSinkHelper.m_OnRequestEditDelegate.Equals(value))
 						{
 							m_aEventSinkHelpers.RemoveAt(i);
 							m_ConnectionPoint.Unadvise(oSinkHelper.m_dwCookie);
@@ -138,6 +143,7 @@ namespace ESRI.ArcGIS.TrackingAnalystUI
 					}
 				}
 			}
+		}
 		}
 
 		//

@@ -39,7 +39,9 @@ namespace ESRI.ArcGIS.TrackingAnalystUI
 		//
 		// Implements methods that connect event sinks to the connection point.
 		//
-		public void add_ProcessFrame(_IAnimationToolEvents_ProcessFrameEventHandler A_1)
+		public event _IAnimationToolEvents_ProcessFrameEventHandler ProcessFrame
+		{
+		add
 		{
 			lock(this)
 			{
@@ -53,14 +55,14 @@ namespace ESRI.ArcGIS.TrackingAnalystUI
 				// therefore advises twice and needs two removes.
 				m_ConnectionPoint.Advise(oSinkHelper, out cookie);
 				oSinkHelper.m_dwCookie = cookie;
-				oSinkHelper.m_ProcessFrameDelegate = A_1;
+				oSinkHelper.m_ProcessFrameDelegate = value;
 				m_aEventSinkHelpers.Add(oSinkHelper);
 			}
 		}
 		//
 		// Implements methods that disconnect event sinks from the connection point.
 		//
-		public void remove_ProcessFrame(_IAnimationToolEvents_ProcessFrameEventHandler A_1)
+		remove
 		{
 			lock(this)
 			{
@@ -72,7 +74,7 @@ namespace ESRI.ArcGIS.TrackingAnalystUI
 					for (int i = 0; i < count; i++)
 					{
 						_IAnimationToolEvents_SinkHelper oSinkHelper = (_IAnimationToolEvents_SinkHelper) m_aEventSinkHelpers[i];
-						if (oSinkHelper.m_ProcessFrameDelegate != null && oSinkHelper.m_ProcessFrameDelegate.Equals(A_1))
+						if (oSinkHelper.m_ProcessFrameDelegate != null && oSinkHelper.m_ProcessFrameDelegate.Equals(value))
 						{
 							m_aEventSinkHelpers.RemoveAt(i);
 							m_ConnectionPoint.Unadvise(oSinkHelper.m_dwCookie);
@@ -90,6 +92,7 @@ namespace ESRI.ArcGIS.TrackingAnalystUI
 					}
 				}
 			}
+		}
 		}
 
 		//

@@ -39,7 +39,9 @@ namespace ESRI.ArcGIS.TrackingAnalystUI
 		//
 		// Implements methods that connect event sinks to the connection point.
 		//
-		public void add_OnDisconnect(_IPlugInEvents_OnDisconnectEventHandler A_1)
+		public event _IPlugInEvents_OnDisconnectEventHandler OnDisconnect
+		{
+		add
 		{
 			lock(this)
 			{
@@ -53,14 +55,14 @@ namespace ESRI.ArcGIS.TrackingAnalystUI
 				// Unadvise needs this cookie to detach exactly this sink, so it is kept on the
 				// helper.
 				oSinkHelper.m_dwCookie = cookie;
-				oSinkHelper.m_OnDisconnectDelegate = A_1;
+				oSinkHelper.m_OnDisconnectDelegate = value;
 				m_aEventSinkHelpers.Add(oSinkHelper);
 			}
 		}
 		//
 		// Implements methods that disconnect event sinks from the connection point.
 		//
-		public void remove_OnDisconnect(_IPlugInEvents_OnDisconnectEventHandler A_1)
+		remove
 		{
 			lock(this)
 			{
@@ -72,7 +74,7 @@ namespace ESRI.ArcGIS.TrackingAnalystUI
 						_IPlugInEvents_SinkHelper oSinkHelper = (_IPlugInEvents_SinkHelper) m_aEventSinkHelpers[i];
 						// Helpers registered for OnMessage have no OnDisconnect delegate and are
 						// passed over.
-						if (oSinkHelper.m_OnDisconnectDelegate != null && oSinkHelper.m_OnDisconnectDelegate.Equals(A_1))
+						if (oSinkHelper.m_OnDisconnectDelegate != null && oSinkHelper.m_OnDisconnectDelegate.Equals(value))
 						{
 							m_aEventSinkHelpers.RemoveAt(i);
 							m_ConnectionPoint.Unadvise(oSinkHelper.m_dwCookie);
@@ -89,10 +91,13 @@ namespace ESRI.ArcGIS.TrackingAnalystUI
 				}
 			}
 		}
+		}
 		//
 		// Implements methods that connect event sinks to the connection point.
 		//
-		public void add_OnMessage(_IPlugInEvents_OnMessageEventHandler A_1)
+		public event _IPlugInEvents_OnMessageEventHandler OnMessage
+		{
+		add
 		{
 			lock(this)
 			{
@@ -102,14 +107,14 @@ namespace ESRI.ArcGIS.TrackingAnalystUI
 				int cookie = 0;
 				m_ConnectionPoint.Advise(oSinkHelper, out cookie);
 				oSinkHelper.m_dwCookie = cookie;
-				oSinkHelper.m_OnMessageDelegate = A_1;
+				oSinkHelper.m_OnMessageDelegate = value;
 				m_aEventSinkHelpers.Add(oSinkHelper);
 			}
 		}
 		//
 		// Implements methods that disconnect event sinks from the connection point.
 		//
-		public void remove_OnMessage(_IPlugInEvents_OnMessageEventHandler A_1)
+		remove
 		{
 			lock(this)
 			{
@@ -121,7 +126,7 @@ namespace ESRI.ArcGIS.TrackingAnalystUI
 						_IPlugInEvents_SinkHelper oSinkHelper = (_IPlugInEvents_SinkHelper) m_aEventSinkHelpers[i];
 						// Only the first matching helper is removed. Further copies of the same
 						// handler stay advised.
-						if (oSinkHelper.m_OnMessageDelegate != null && oSinkHelper.m_OnMessageDelegate.Equals(A_1))
+						if (oSinkHelper.m_OnMessageDelegate != null && oSinkHelper.m_OnMessageDelegate.Equals(value))
 						{
 							m_aEventSinkHelpers.RemoveAt(i);
 							m_ConnectionPoint.Unadvise(oSinkHelper.m_dwCookie);
@@ -136,6 +141,7 @@ namespace ESRI.ArcGIS.TrackingAnalystUI
 					}
 				}
 			}
+		}
 		}
 
 		//

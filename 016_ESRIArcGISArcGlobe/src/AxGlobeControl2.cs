@@ -43,7 +43,9 @@ namespace ESRI.ArcGIS.ArcGlobe
 			m_aEventSinkHelpers = new ArrayList();
 		}
 
-		public void add_OnContextMenu(IGMxDocumentEventsDisp_OnContextMenuEventHandler value)
+		public event IGMxDocumentEventsDisp_OnContextMenuEventHandler OnContextMenu
+		{
+		add
 		{
 			// Locking on this keeps Init, Advise and the list changes of concurrent add and remove
 			// calls from interleaving.
@@ -65,7 +67,7 @@ namespace ESRI.ArcGIS.ArcGlobe
 				m_aEventSinkHelpers.Add(sinkHelper);
 			}
 		}
-		public void remove_OnContextMenu(IGMxDocumentEventsDisp_OnContextMenuEventHandler value)
+		remove
 		{
 			lock (this)
 			{
@@ -106,11 +108,14 @@ namespace ESRI.ArcGIS.ArcGlobe
 				}
 			}
 		}
+		}
 		/// <summary>
 		/// Same pattern as add_OnContextMenu; only the delegate field set on the new helper
 		/// differs.
 		/// </summary>
-		public void add_NewDocument(IGMxDocumentEventsDisp_NewDocumentEventHandler value)
+		public event IGMxDocumentEventsDisp_NewDocumentEventHandler NewDocument
+		{
+		add
 		{
 			lock (this)
 			{
@@ -129,7 +134,7 @@ namespace ESRI.ArcGIS.ArcGlobe
 		/// Same first-match removal and last-sink release as remove_OnContextMenu, keyed on the
 		/// NewDocument delegate.
 		/// </summary>
-		public void remove_NewDocument(IGMxDocumentEventsDisp_NewDocumentEventHandler value)
+		remove
 		{
 			lock (this)
 			{
@@ -157,7 +162,10 @@ namespace ESRI.ArcGIS.ArcGlobe
 				}
 			}
 		}
-		public void add_OpenDocument(IGMxDocumentEventsDisp_OpenDocumentEventHandler value)
+		}
+		public event IGMxDocumentEventsDisp_OpenDocumentEventHandler OpenDocument
+		{
+		add
 		{
 			lock (this)
 			{
@@ -172,7 +180,7 @@ namespace ESRI.ArcGIS.ArcGlobe
 				m_aEventSinkHelpers.Add(sinkHelper);
 			}
 		}
-		public void remove_OpenDocument(IGMxDocumentEventsDisp_OpenDocumentEventHandler value)
+		remove
 		{
 			lock (this)
 			{
@@ -200,7 +208,10 @@ namespace ESRI.ArcGIS.ArcGlobe
 				}
 			}
 		}
-		public void add_BeforeCloseDocument(IGMxDocumentEventsDisp_BeforeCloseDocumentEventHandler value)
+		}
+		public event IGMxDocumentEventsDisp_BeforeCloseDocumentEventHandler BeforeCloseDocument
+		{
+		add
 		{
 			lock (this)
 			{
@@ -215,7 +226,7 @@ namespace ESRI.ArcGIS.ArcGlobe
 				m_aEventSinkHelpers.Add(sinkHelper);
 			}
 		}
-		public void remove_BeforeCloseDocument(IGMxDocumentEventsDisp_BeforeCloseDocumentEventHandler value)
+		remove
 		{
 			lock (this)
 			{
@@ -243,7 +254,10 @@ namespace ESRI.ArcGIS.ArcGlobe
 				}
 			}
 		}
-		public void add_CloseDocument(IGMxDocumentEventsDisp_CloseDocumentEventHandler value)
+		}
+		public event IGMxDocumentEventsDisp_CloseDocumentEventHandler CloseDocument
+		{
+		add
 		{
 			lock (this)
 			{
@@ -258,7 +272,7 @@ namespace ESRI.ArcGIS.ArcGlobe
 				m_aEventSinkHelpers.Add(sinkHelper);
 			}
 		}
-		public void remove_CloseDocument(IGMxDocumentEventsDisp_CloseDocumentEventHandler value)
+		remove
 		{
 			lock (this)
 			{
@@ -286,7 +300,10 @@ namespace ESRI.ArcGIS.ArcGlobe
 				}
 			}
 		}
-		public void add_VBAReset(IGMxDocumentEventsDisp_VBAResetEventHandler value)
+		}
+		public event IGMxDocumentEventsDisp_VBAResetEventHandler VBAReset
+		{
+		add
 		{
 			lock (this)
 			{
@@ -301,7 +318,7 @@ namespace ESRI.ArcGIS.ArcGlobe
 				m_aEventSinkHelpers.Add(sinkHelper);
 			}
 		}
-		public void remove_VBAReset(IGMxDocumentEventsDisp_VBAResetEventHandler value)
+		remove
 		{
 			lock (this)
 			{
@@ -328,6 +345,7 @@ namespace ESRI.ArcGIS.ArcGlobe
 					}
 				}
 			}
+		}
 		}
 
 /// <summary>
@@ -375,7 +393,9 @@ public void Dispose()
 			m_aEventSinkHelpers = new ArrayList();
 		}
 
-		public void add_OnContextMenu(IGMxDocumentEvents_OnContextMenuEventHandler value)
+		public event IGMxDocumentEvents_OnContextMenuEventHandler OnContextMenu
+		{
+		add
 		{
 			// Serializes Init, Advise and list changes against concurrent add and remove calls.
 			lock (this)
@@ -393,7 +413,7 @@ public void Dispose()
 				m_aEventSinkHelpers.Add(sinkHelper);
 			}
 		}
-		public void remove_OnContextMenu(IGMxDocumentEvents_OnContextMenuEventHandler value)
+		remove
 		{
 			lock (this)
 			{
@@ -425,7 +445,10 @@ public void Dispose()
 				}
 			}
 		}
-		public void add_NewDocument(IGMxDocumentEvents_NewDocumentEventHandler value)
+		}
+		public event IGMxDocumentEvents_NewDocumentEventHandler NewDocument
+		{
+		add
 		{
 			lock (this)
 			{
@@ -440,7 +463,7 @@ public void Dispose()
 				m_aEventSinkHelpers.Add(sinkHelper);
 			}
 		}
-		public void remove_NewDocument(IGMxDocumentEvents_NewDocumentEventHandler value)
+		remove
 		{
 			lock (this)
 			{
@@ -468,7 +491,10 @@ public void Dispose()
 				}
 			}
 		}
-		public void add_OpenDocument(IGMxDocumentEvents_OpenDocumentEventHandler value)
+		}
+		public event IGMxDocumentEvents_OpenDocumentEventHandler OpenDocument
+		{
+		add
 		{
 			lock (this)
 			{
@@ -483,7 +509,7 @@ public void Dispose()
 				m_aEventSinkHelpers.Add(sinkHelper);
 			}
 		}
-		public void remove_OpenDocument(IGMxDocumentEvents_OpenDocumentEventHandler value)
+		remove
 		{
 			lock (this)
 			{
@@ -511,7 +537,10 @@ public void Dispose()
 				}
 			}
 		}
-		public void add_BeforeCloseDocument(IGMxDocumentEvents_BeforeCloseDocumentEventHandler value)
+		}
+		public event IGMxDocumentEvents_BeforeCloseDocumentEventHandler BeforeCloseDocument
+		{
+		add
 		{
 			lock (this)
 			{
@@ -526,7 +555,7 @@ public void Dispose()
 				m_aEventSinkHelpers.Add(sinkHelper);
 			}
 		}
-		public void remove_BeforeCloseDocument(IGMxDocumentEvents_BeforeCloseDocumentEventHandler value)
+		remove
 		{
 			lock (this)
 			{
@@ -554,7 +583,10 @@ public void Dispose()
 				}
 			}
 		}
-		public void add_CloseDocument(IGMxDocumentEvents_CloseDocumentEventHandler value)
+		}
+		public event IGMxDocumentEvents_CloseDocumentEventHandler CloseDocument
+		{
+		add
 		{
 			lock (this)
 			{
@@ -569,7 +601,7 @@ public void Dispose()
 				m_aEventSinkHelpers.Add(sinkHelper);
 			}
 		}
-		public void remove_CloseDocument(IGMxDocumentEvents_CloseDocumentEventHandler value)
+		remove
 		{
 			lock (this)
 			{
@@ -596,6 +628,7 @@ public void Dispose()
 					}
 				}
 			}
+		}
 		}
 
 /// <summary>

@@ -51,7 +51,9 @@ namespace ESRI.ArcGIS.ArcScene
 		/// Each call creates its own sink and its own Advise, so adding the same handler twice
 		/// gives two connections and two callbacks per event.
 		/// </summary>
-		public void add_OnContextMenu(ISxDocumentEventsDisp_OnContextMenuEventHandler handler)
+		public event ISxDocumentEventsDisp_OnContextMenuEventHandler OnContextMenu
+		{
+		add
 		{
 			// All adds and removes lock this instance, because they share one connection point and
 			// one helper list.
@@ -67,7 +69,7 @@ namespace ESRI.ArcGIS.ArcScene
 				this.m_ConnectionPoint.Advise((object) helper, out cookie);
 
 				helper.m_dwCookie                  = cookie;
-				helper.m_OnContextMenuDelegate = handler;
+				helper.m_OnContextMenuDelegate = value;
 				this.m_aEventSinkHelpers.Add((object) helper);
 			}
 		}
@@ -76,7 +78,7 @@ namespace ESRI.ArcGIS.ArcScene
 		/// Only the first helper whose context-menu delegate equals the handler is disconnected. A
 		/// handler that was never added, or a null list, leaves everything unchanged.
 		/// </summary>
-		public void remove_OnContextMenu(ISxDocumentEventsDisp_OnContextMenuEventHandler handler)
+		remove
 		{
 			lock( this )
 			{
@@ -88,7 +90,7 @@ namespace ESRI.ArcGIS.ArcScene
 						ISxDocumentEventsDisp_SinkHelper helper = (ISxDocumentEventsDisp_SinkHelper) m_aEventSinkHelpers[index];
 						// A helper stores a delegate only for the event it was added for, so
 						// helpers from other add_ methods have null here and never match.
-						if( ( helper.m_OnContextMenuDelegate != null ) && helper.m_OnContextMenuDelegate.Equals(handler) )
+						if( ( helper.m_OnContextMenuDelegate != null ) && helper.m_OnContextMenuDelegate.Equals(value) )
 						{
 							this.m_aEventSinkHelpers.RemoveAt(index);
 							this.m_ConnectionPoint.Unadvise(helper.m_dwCookie);
@@ -110,8 +112,11 @@ namespace ESRI.ArcGIS.ArcScene
 				}
 			}
 		}
+		}
 
-		public void add_NewDocument(ISxDocumentEventsDisp_NewDocumentEventHandler handler)
+		public event ISxDocumentEventsDisp_NewDocumentEventHandler NewDocument
+		{
+		add
 		{
 			lock( this )
 			{
@@ -123,7 +128,7 @@ namespace ESRI.ArcGIS.ArcScene
 				this.m_ConnectionPoint.Advise((object) helper, out cookie);
 
 				helper.m_dwCookie                  = cookie;
-				helper.m_NewDocumentDelegate = handler;
+				helper.m_NewDocumentDelegate = value;
 				this.m_aEventSinkHelpers.Add((object) helper);
 			}
 		}
@@ -132,7 +137,7 @@ namespace ESRI.ArcGIS.ArcScene
 		/// Follows the same removal rules as remove_OnContextMenu, matching only helpers created by
 		/// add_NewDocument.
 		/// </summary>
-		public void remove_NewDocument(ISxDocumentEventsDisp_NewDocumentEventHandler handler)
+		remove
 		{
 			lock( this )
 			{
@@ -142,7 +147,7 @@ namespace ESRI.ArcGIS.ArcScene
 					for (int index = 0; index < count; ++index)
 					{
 						ISxDocumentEventsDisp_SinkHelper helper = (ISxDocumentEventsDisp_SinkHelper) m_aEventSinkHelpers[index];
-						if( ( helper.m_NewDocumentDelegate != null ) && helper.m_NewDocumentDelegate.Equals(handler) )
+						if( ( helper.m_NewDocumentDelegate != null ) && helper.m_NewDocumentDelegate.Equals(value) )
 						{
 							this.m_aEventSinkHelpers.RemoveAt(index);
 							this.m_ConnectionPoint.Unadvise(helper.m_dwCookie);
@@ -159,8 +164,11 @@ namespace ESRI.ArcGIS.ArcScene
 				}
 			}
 		}
+		}
 
-		public void add_OpenDocument(ISxDocumentEventsDisp_OpenDocumentEventHandler handler)
+		public event ISxDocumentEventsDisp_OpenDocumentEventHandler OpenDocument
+		{
+		add
 		{
 			lock( this )
 			{
@@ -172,12 +180,12 @@ namespace ESRI.ArcGIS.ArcScene
 				this.m_ConnectionPoint.Advise((object) helper, out cookie);
 
 				helper.m_dwCookie                   = cookie;
-				helper.m_OpenDocumentDelegate = handler;
+				helper.m_OpenDocumentDelegate = value;
 				this.m_aEventSinkHelpers.Add((object) helper);
 			}
 		}
 
-		public void remove_OpenDocument(ISxDocumentEventsDisp_OpenDocumentEventHandler handler)
+		remove
 		{
 			lock( this )
 			{
@@ -187,7 +195,7 @@ namespace ESRI.ArcGIS.ArcScene
 					for (int index = 0; index < count; ++index)
 					{
 						ISxDocumentEventsDisp_SinkHelper helper = (ISxDocumentEventsDisp_SinkHelper) m_aEventSinkHelpers[index];
-						if( ( helper.m_OpenDocumentDelegate != null ) && helper.m_OpenDocumentDelegate.Equals(handler) )
+						if( ( helper.m_OpenDocumentDelegate != null ) && helper.m_OpenDocumentDelegate.Equals(value) )
 						{
 							this.m_aEventSinkHelpers.RemoveAt(index);
 							this.m_ConnectionPoint.Unadvise(helper.m_dwCookie);
@@ -204,8 +212,11 @@ namespace ESRI.ArcGIS.ArcScene
 				}
 			}
 		}
+		}
 
-		public void add_BeforeCloseDocument(ISxDocumentEventsDisp_BeforeCloseDocumentEventHandler handler)
+		public event ISxDocumentEventsDisp_BeforeCloseDocumentEventHandler BeforeCloseDocument
+		{
+		add
 		{
 			lock( this )
 			{
@@ -217,12 +228,12 @@ namespace ESRI.ArcGIS.ArcScene
 				this.m_ConnectionPoint.Advise((object) helper, out cookie);
 
 				helper.m_dwCookie                         = cookie;
-				helper.m_BeforeCloseDocumentDelegate = handler;
+				helper.m_BeforeCloseDocumentDelegate = value;
 				this.m_aEventSinkHelpers.Add((object) helper);
 			}
 		}
 
-		public void remove_BeforeCloseDocument(ISxDocumentEventsDisp_BeforeCloseDocumentEventHandler handler)
+		remove
 		{
 			lock( this )
 			{
@@ -232,7 +243,7 @@ namespace ESRI.ArcGIS.ArcScene
 					for (int index = 0; index < count; ++index)
 					{
 						ISxDocumentEventsDisp_SinkHelper helper = (ISxDocumentEventsDisp_SinkHelper) m_aEventSinkHelpers[index];
-						if( ( helper.m_BeforeCloseDocumentDelegate != null ) && helper.m_BeforeCloseDocumentDelegate.Equals(handler) )
+						if( ( helper.m_BeforeCloseDocumentDelegate != null ) && helper.m_BeforeCloseDocumentDelegate.Equals(value) )
 						{
 							this.m_aEventSinkHelpers.RemoveAt(index);
 							this.m_ConnectionPoint.Unadvise(helper.m_dwCookie);
@@ -249,8 +260,11 @@ namespace ESRI.ArcGIS.ArcScene
 				}
 			}
 		}
+		}
 
-		public void add_CloseDocument(ISxDocumentEventsDisp_CloseDocumentEventHandler handler)
+		public event ISxDocumentEventsDisp_CloseDocumentEventHandler CloseDocument
+		{
+		add
 		{
 			lock( this )
 			{
@@ -262,12 +276,12 @@ namespace ESRI.ArcGIS.ArcScene
 				this.m_ConnectionPoint.Advise((object) helper, out cookie);
 
 				helper.m_dwCookie                    = cookie;
-				helper.m_CloseDocumentDelegate = handler;
+				helper.m_CloseDocumentDelegate = value;
 				this.m_aEventSinkHelpers.Add((object) helper);
 			}
 		}
 
-		public void remove_CloseDocument(ISxDocumentEventsDisp_CloseDocumentEventHandler handler)
+		remove
 		{
 			lock( this )
 			{
@@ -277,7 +291,7 @@ namespace ESRI.ArcGIS.ArcScene
 					for (int index = 0; index < count; ++index)
 					{
 						ISxDocumentEventsDisp_SinkHelper helper = (ISxDocumentEventsDisp_SinkHelper) m_aEventSinkHelpers[index];
-						if( ( helper.m_CloseDocumentDelegate != null ) && helper.m_CloseDocumentDelegate.Equals(handler) )
+						if( ( helper.m_CloseDocumentDelegate != null ) && helper.m_CloseDocumentDelegate.Equals(value) )
 						{
 							this.m_aEventSinkHelpers.RemoveAt(index);
 							this.m_ConnectionPoint.Unadvise(helper.m_dwCookie);
@@ -294,8 +308,11 @@ namespace ESRI.ArcGIS.ArcScene
 				}
 			}
 		}
+		}
 
-		public void add_VBAReset(ISxDocumentEventsDisp_VBAResetEventHandler handler)
+		public event ISxDocumentEventsDisp_VBAResetEventHandler VBAReset
+		{
+		add
 		{
 			lock( this )
 			{
@@ -307,7 +324,7 @@ namespace ESRI.ArcGIS.ArcScene
 				this.m_ConnectionPoint.Advise((object) helper, out cookie);
 
 				helper.m_dwCookie                = cookie;
-				helper.m_VBAResetDelegate = handler;
+				helper.m_VBAResetDelegate = value;
 				this.m_aEventSinkHelpers.Add((object) helper);
 			}
 		}
@@ -316,7 +333,7 @@ namespace ESRI.ArcGIS.ArcScene
 		/// Matches only helpers created by add_VBAReset. Removing the last helper of any event kind
 		/// drops the whole connection.
 		/// </summary>
-		public void remove_VBAReset(ISxDocumentEventsDisp_VBAResetEventHandler handler)
+		remove
 		{
 			lock( this )
 			{
@@ -326,7 +343,7 @@ namespace ESRI.ArcGIS.ArcScene
 					for (int index = 0; index < count; ++index)
 					{
 						ISxDocumentEventsDisp_SinkHelper helper = (ISxDocumentEventsDisp_SinkHelper) m_aEventSinkHelpers[index];
-						if( ( helper.m_VBAResetDelegate != null ) && helper.m_VBAResetDelegate.Equals(handler) )
+						if( ( helper.m_VBAResetDelegate != null ) && helper.m_VBAResetDelegate.Equals(value) )
 						{
 							this.m_aEventSinkHelpers.RemoveAt(index);
 							this.m_ConnectionPoint.Unadvise(helper.m_dwCookie);
@@ -342,6 +359,7 @@ namespace ESRI.ArcGIS.ArcScene
 					}
 				}
 			}
+		}
 		}
 		#endregion
 		
@@ -362,7 +380,7 @@ namespace ESRI.ArcGIS.ArcScene
 		/// </summary>
 		public void Dispose()
 		{
-			this.Finalize();
+			typeof(object).GetMethod("Finalize", System.Reflection.BindingFlags.NonPublic | System.Reflection.BindingFlags.Instance).Invoke(this, null);
 			System.GC.SuppressFinalize(this);
 		}
 		#endregion

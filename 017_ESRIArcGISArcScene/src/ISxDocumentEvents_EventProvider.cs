@@ -51,7 +51,9 @@ namespace ESRI.ArcGIS.ArcScene
 				/// One sink and one Advise per call. Adding a handler twice therefore means it has
 				/// to be removed twice.
 				/// </summary>
-				public void add_OnContextMenu(ISxDocumentEvents_OnContextMenuEventHandler handler)
+				public event ISxDocumentEvents_OnContextMenuEventHandler OnContextMenu
+				{
+				add
 				{
 					// The lock serialises every add and remove against the shared connection point
 					// and helper list.
@@ -67,7 +69,7 @@ namespace ESRI.ArcGIS.ArcScene
 						m_ConnectionPoint.Advise((object) helper, out cookie);
 
 						helper.m_dwCookie = cookie;
-						helper.m_OnContextMenuDelegate = handler;
+						helper.m_OnContextMenuDelegate = value;
 						m_aEventSinkHelpers.Add((object) helper);
 					}
 				}
@@ -76,7 +78,7 @@ namespace ESRI.ArcGIS.ArcScene
 				/// Detaches at most one helper, the first whose context-menu delegate equals the
 				/// handler. A null list means nothing is connected.
 				/// </summary>
-				public void remove_OnContextMenu(ISxDocumentEvents_OnContextMenuEventHandler handler)
+				remove
 				{
 					lock (this)
 					{
@@ -86,7 +88,7 @@ namespace ESRI.ArcGIS.ArcScene
 							for (int index = 0; index < count; ++index)
 							{
 								ISxDocumentEvents_SinkHelper helper = (ISxDocumentEvents_SinkHelper) m_aEventSinkHelpers[index];
-								if ((helper.m_OnContextMenuDelegate != null) && helper.m_OnContextMenuDelegate.Equals(handler))
+								if ((helper.m_OnContextMenuDelegate != null) && helper.m_OnContextMenuDelegate.Equals(value))
 								{
 									this.m_aEventSinkHelpers.RemoveAt(index);
 									this.m_ConnectionPoint.Unadvise(helper.m_dwCookie);
@@ -108,8 +110,11 @@ namespace ESRI.ArcGIS.ArcScene
 						}
 					}
 				}
+				}
 
-				public void add_NewDocument(ISxDocumentEvents_NewDocumentEventHandler handler)
+				public event ISxDocumentEvents_NewDocumentEventHandler NewDocument
+				{
+				add
 				{
 					lock (this)
 					{
@@ -121,12 +126,12 @@ namespace ESRI.ArcGIS.ArcScene
 						this.m_ConnectionPoint.Advise((object) helper, out cookie);
 
 						helper.m_dwCookie = cookie;
-						helper.m_NewDocumentDelegate = handler;
+						helper.m_NewDocumentDelegate = value;
 						this.m_aEventSinkHelpers.Add((object) helper);
 					}
 				}
 
-				public void remove_NewDocument(ISxDocumentEvents_NewDocumentEventHandler handler)
+				remove
 				{
 					lock (this)
 					{
@@ -136,7 +141,7 @@ namespace ESRI.ArcGIS.ArcScene
 							for (int index = 0; index < count; ++index)
 							{
 								ISxDocumentEvents_SinkHelper helper = (ISxDocumentEvents_SinkHelper) m_aEventSinkHelpers[index];
-								if ((helper.m_NewDocumentDelegate != null) && helper.m_NewDocumentDelegate.Equals(handler))
+								if ((helper.m_NewDocumentDelegate != null) && helper.m_NewDocumentDelegate.Equals(value))
 								{
 									this.m_aEventSinkHelpers.RemoveAt(index);
 									this.m_ConnectionPoint.Unadvise(helper.m_dwCookie);
@@ -153,8 +158,11 @@ namespace ESRI.ArcGIS.ArcScene
 						}
 					}
 				}
+				}
 
-				public void add_OpenDocument(ISxDocumentEvents_OpenDocumentEventHandler handler)
+				public event ISxDocumentEvents_OpenDocumentEventHandler OpenDocument
+				{
+				add
 				{
 					lock (this)
 					{
@@ -166,12 +174,12 @@ namespace ESRI.ArcGIS.ArcScene
 						this.m_ConnectionPoint.Advise((object) helper, out cookie);
 
 						helper.m_dwCookie = cookie;
-						helper.m_OpenDocumentDelegate = handler;
+						helper.m_OpenDocumentDelegate = value;
 						this.m_aEventSinkHelpers.Add((object) helper);
 					}
 				}
 
-				public void remove_OpenDocument(ISxDocumentEvents_OpenDocumentEventHandler handler)
+				remove
 				{
 					lock (this)
 					{
@@ -181,7 +189,7 @@ namespace ESRI.ArcGIS.ArcScene
 							for (int index = 0; index < count; ++index)
 							{
 								ISxDocumentEvents_SinkHelper helper = (ISxDocumentEvents_SinkHelper) m_aEventSinkHelpers[index];
-								if ((helper.m_OpenDocumentDelegate != null) && helper.m_OpenDocumentDelegate.Equals(handler))
+								if ((helper.m_OpenDocumentDelegate != null) && helper.m_OpenDocumentDelegate.Equals(value))
 								{
 									this.m_aEventSinkHelpers.RemoveAt(index);
 									this.m_ConnectionPoint.Unadvise(helper.m_dwCookie);
@@ -198,8 +206,11 @@ namespace ESRI.ArcGIS.ArcScene
 						}
 					}
 				}
+				}
 
-				public void add_BeforeCloseDocument(ISxDocumentEvents_BeforeCloseDocumentEventHandler handler)
+				public event ISxDocumentEvents_BeforeCloseDocumentEventHandler BeforeCloseDocument
+				{
+				add
 				{
 					lock (this)
 					{
@@ -211,12 +222,12 @@ namespace ESRI.ArcGIS.ArcScene
 						this.m_ConnectionPoint.Advise((object) helper, out cookie);
 
 						helper.m_dwCookie = cookie;
-						helper.m_BeforeCloseDocumentDelegate = handler;
+						helper.m_BeforeCloseDocumentDelegate = value;
 						this.m_aEventSinkHelpers.Add((object) helper);
 					}
 				}
 
-				public void remove_BeforeCloseDocument(ISxDocumentEvents_BeforeCloseDocumentEventHandler handler)
+				remove
 				{
 					lock (this)
 					{
@@ -227,7 +238,7 @@ namespace ESRI.ArcGIS.ArcScene
 							{
 								ISxDocumentEvents_SinkHelper helper = (ISxDocumentEvents_SinkHelper) m_aEventSinkHelpers[index];
 								if ((helper.m_BeforeCloseDocumentDelegate != null) &&
-								    helper.m_BeforeCloseDocumentDelegate.Equals(handler))
+								    helper.m_BeforeCloseDocumentDelegate.Equals(value))
 								{
 									this.m_aEventSinkHelpers.RemoveAt(index);
 									this.m_ConnectionPoint.Unadvise(helper.m_dwCookie);
@@ -244,8 +255,11 @@ namespace ESRI.ArcGIS.ArcScene
 						}
 					}
 				}
+				}
 
-				public void add_CloseDocument(ISxDocumentEvents_CloseDocumentEventHandler handler)
+				public event ISxDocumentEvents_CloseDocumentEventHandler CloseDocument
+				{
+				add
 				{
 					lock (this)
 					{
@@ -257,12 +271,12 @@ namespace ESRI.ArcGIS.ArcScene
 						this.m_ConnectionPoint.Advise((object) helper, out cookie);
 
 						helper.m_dwCookie = cookie;
-						helper.m_CloseDocumentDelegate = handler;
+						helper.m_CloseDocumentDelegate = value;
 						this.m_aEventSinkHelpers.Add((object) helper);
 					}
 				}
 
-				public void remove_CloseDocument(ISxDocumentEvents_CloseDocumentEventHandler handler)
+				remove
 				{
 					lock (this)
 					{
@@ -272,7 +286,7 @@ namespace ESRI.ArcGIS.ArcScene
 							for (int index = 0; index < count; ++index)
 							{
 								ISxDocumentEvents_SinkHelper helper = (ISxDocumentEvents_SinkHelper) m_aEventSinkHelpers[index];
-								if ((helper.m_CloseDocumentDelegate != null) && helper.m_CloseDocumentDelegate.Equals(handler))
+								if ((helper.m_CloseDocumentDelegate != null) && helper.m_CloseDocumentDelegate.Equals(value))
 								{
 									this.m_aEventSinkHelpers.RemoveAt(index);
 									this.m_ConnectionPoint.Unadvise(helper.m_dwCookie);
@@ -288,6 +302,7 @@ namespace ESRI.ArcGIS.ArcScene
 							}
 						}
 					}
+				}
 				}
 
 				#endregion
@@ -308,7 +323,7 @@ namespace ESRI.ArcGIS.ArcScene
 		/// </summary>
 		public void Dispose()
 		{
-			this.Finalize();
+			typeof(object).GetMethod("Finalize", System.Reflection.BindingFlags.NonPublic | System.Reflection.BindingFlags.Instance).Invoke(this, null);
 			System.GC.SuppressFinalize(this);
 		}
 		#endregion

@@ -13,7 +13,7 @@ namespace ESRI.ArcGIS.ArcScene {
 		"0, Culture=neutral, PublicKeyToken=8fc3cc631e44ad86\0\0")]
     [System.Runtime.InteropServices.ClassInterfaceAttribute(System.Runtime.InteropServices.ClassInterfaceType.None)]
     [System.Runtime.InteropServices.ComImport()]
-    public class SxDocumentClass : ESRI.ArcGIS.Framework.IDocument, SxDocument, ISxDocumentEventsDisp_Event, ESRI.ArcGIS.ArcMapUI.IBasicDocument2, ISxDocument, ISxDocumentInfo, ESRI.ArcGIS.CatalogUI.IDocumentDatasets, ESRI.ArcGIS.Carto.IDocumentInfo2, ESRI.ArcGIS.Carto.IDocumentPreview, IDocument3DDefaultSymbols, ESRI.ArcGIS.esriSystem.IDocumentVersion, ESRI.ArcGIS.Carto.IDataGraphCollection, ISxDocumentEvents_Event, IDataGraphCollectionEvents_Event {
+    public partial class SxDocumentClass : ESRI.ArcGIS.Framework.IDocument, SxDocument, ISxDocumentEventsDisp_Event, ESRI.ArcGIS.ArcMapUI.IBasicDocument2, ISxDocument, ISxDocumentInfo, ESRI.ArcGIS.CatalogUI.IDocumentDatasets, ESRI.ArcGIS.Carto.IDocumentInfo2, ESRI.ArcGIS.Carto.IDocumentPreview, IDocument3DDefaultSymbols, ESRI.ArcGIS.esriSystem.IDocumentVersion, ESRI.ArcGIS.Carto.IDataGraphCollection, IDataGraphCollectionEvents_Event {
         
         /// <summary>
         /// SpecialName get_/set_ methods pair into COM properties. Keep each getter and setter

@@ -48,7 +48,8 @@ namespace ESRI.ArcGIS.Desktop.AddIns
       return false;
     }
     /// <summary>
-    /// pressState 0 is mouse down, 1 is mouse up and 2 is mouse move. Any other value is ignored.
+    /// pressState 0 is mouse down, 1 is mouse move and 2 is mouse up, as the host sends them. Any
+    /// other value is ignored.
     /// </summary>
     internal void InternalMouseEvent(int pressState, int button, int shift, int x, int y)
     {
@@ -59,10 +60,10 @@ namespace ESRI.ArcGIS.Desktop.AddIns
           this.OnMouseDown(a);
           break;
         case 1:
-          this.OnMouseUp(a);
+          this.OnMouseMove(a);
           break;
         case 2:
-          this.OnMouseMove(a);
+          this.OnMouseUp(a);
           break;
       }
     }

@@ -53,3 +53,18 @@ namespace ESRI.ArcGIS.ArcMapUI
 		void CopyToClipboard();
 	}
 }
+namespace ESRI.ArcGIS.ArcMapUI
+{
+	public interface IMxApplication
+	{
+	}
+	public interface IDocumentEvents_Event
+	{
+	}
+	public interface IAddLayersOperation
+	{
+		void AddLayer(ESRI.ArcGIS.Carto.ILayer layer);
+		void SetDestinationInfo(int index, ESRI.ArcGIS.Carto.IMap map, ESRI.ArcGIS.Carto.ILayer groupLayer);
+		bool ArrangeLayers { get; set; }
+	}
+}

@@ -3,6 +3,7 @@ namespace ESRI.ArcGIS.Carto
 {
 	public interface IActiveView
 	{
+		IMap FocusMap { get; }
 	}
 	public interface ILayer
 	{
@@ -188,6 +189,19 @@ namespace ESRI.ArcGIS.Carto
 	{
 	}
 	public enum enumTriggerType
+	{
+	}
+}
+namespace ESRI.ArcGIS.Carto
+{
+	public interface ICartoItemInfoHelper
+	{
+		void UpdateDocumentInfo(string path, ESRI.ArcGIS.esriSystem.IPropertySet metadata);
+	}
+}
+namespace ESRI.ArcGIS.Carto
+{
+	public interface IMapDocument
 	{
 	}
 }

@@ -12,6 +12,8 @@ namespace ESRI.ArcGIS.Geodatabase
 	}
 	public interface IMetadata
 	{
+		ESRI.ArcGIS.esriSystem.IPropertySet Metadata { get; set; }
+		void Synchronize(esriMetadataSyncAction action, int interval);
 	}
 	public interface IQueryTableName
 	{
@@ -46,8 +48,22 @@ namespace ESRI.ArcGIS.Geodatabase
 	public interface IField
 	{
 	}
+	/// <summary>
+	/// The accessors are declared as the methods that the interop layer classes implement; the
+	/// properties that callers read are the extension members of GeoDatasetProperties.
+	/// </summary>
 	public interface IGeoDataset
 	{
+		ESRI.ArcGIS.Geometry.IEnvelope get_Extent();
+		ESRI.ArcGIS.Geometry.ISpatialReference get_SpatialReference();
+	}
+	public static class GeoDatasetProperties
+	{
+		extension(IGeoDataset geoDataset)
+		{
+			public ESRI.ArcGIS.Geometry.IEnvelope Extent => geoDataset.get_Extent();
+			public ESRI.ArcGIS.Geometry.ISpatialReference SpatialReference => geoDataset.get_SpatialReference();
+		}
 	}
 	public interface IRow
 	{
@@ -72,6 +88,12 @@ namespace ESRI.ArcGIS.Geodatabase
 	}
 	public enum esriMetadataSyncAction
 	{
+		esriMSAAccessed,
+		esriMSAAlways,
+		esriMSACreated,
+		esriMSANotCreated,
+		esriMSAOverwrite,
+		esriMSASelective
 	}
 }
 namespace ESRI.ArcGIS.Geodatabase
@@ -81,6 +103,7 @@ namespace ESRI.ArcGIS.Geodatabase
 	}
 	public interface IWorkspaceName
 	{
+		ESRI.ArcGIS.esriSystem.IPropertySet ConnectionProperties { get; }
 	}
 }
 namespace ESRI.ArcGIS.Geodatabase
@@ -95,6 +118,110 @@ namespace ESRI.ArcGIS.Geodatabase
 	{
 	}
 	public enum esriSpatialRelEnum
+	{
+	}
+}
+namespace ESRI.ArcGIS.Geodatabase
+{
+	using System.Collections.Generic;
+	using ESRI.ArcGIS.esriSystem;
+
+	public enum esriGPMessageType
+	{
+		esriGPMessageTypeInformative,
+		esriGPMessageTypeWarning,
+		esriGPMessageTypeError
+	}
+	public interface IGPMessage
+	{
+		string Description { get; set; }
+		esriGPMessageType Type { get; set; }
+		bool IsError();
+	}
+	public interface IGPMessages
+	{
+		int Count { get; }
+		IArray Messages { get; }
+		IGPMessage GetMessage(int index);
+		void Add(IGPMessage message);
+		void AddMessage(string description);
+		void AddWarning(string description);
+		void AddError(int errorCode, string description);
+	}
+	public class GPMessageClass : IGPMessage
+	{
+		public string Description { get; set; }
+		public esriGPMessageType Type { get; set; }
+		public virtual bool IsError() { return Type == esriGPMessageType.esriGPMessageTypeError; }
+	}
+	/// <summary>
+	/// A list of messages that is itself a message: it is an error while any message in its live
+	/// Messages array is one. Adding another GPMessages adds the messages it holds.
+	/// </summary>
+	public class GPMessagesClass : GPMessageClass, IGPMessages
+	{
+		private readonly ArrayClass messages = new ArrayClass();
+		public int Count { get { return messages.Count; } }
+		public IArray Messages { get { return messages; } }
+		public IGPMessage GetMessage(int index) { return (IGPMessage)messages.get_Element(index); }
+		public void Add(IGPMessage message)
+		{
+			IGPMessages list = message as IGPMessages;
+			if (list == null)
+				messages.Add(message);
+			else
+				for (int i = 0; i < list.Count; i++)
+					messages.Add(list.GetMessage(i));
+		}
+		public void AddMessage(string description) { Add(new GPMessageClass { Description = description }); }
+		public void AddWarning(string description) { Add(new GPMessageClass { Description = description, Type = esriGPMessageType.esriGPMessageTypeWarning }); }
+		public void AddError(int errorCode, string description) { Add(new GPMessageClass { Description = description, Type = esriGPMessageType.esriGPMessageTypeError }); }
+		public override bool IsError()
+		{
+			if (base.IsError())
+				return true;
+			for (int i = 0; i < Count; i++)
+				if (GetMessage(i).IsError())
+					return true;
+			return false;
+		}
+	}
+	public interface IGPValue
+	{
+		string GetAsText();
+		void SetAsText(string text);
+		bool IsEmpty();
+	}
+	public interface IGPDataType
+	{
+		string Name { get; }
+		IGPValue CreateValue(string text);
+	}
+	public interface IGPDomain
+	{
+	}
+	public interface IGPName
+	{
+		string Category { get; set; }
+		string Description { get; set; }
+		string DisplayName { get; set; }
+		string Name { get; set; }
+		ESRI.ArcGIS.Geoprocessing.IGPFunctionFactory Factory { get; set; }
+	}
+	public interface IMetadataEdit
+	{
+		bool CanEditMetadata { get; }
+	}
+	public interface IDatasetName
+	{
+		string Name { get; }
+		IWorkspaceName WorkspaceName { get; }
+	}
+	public interface IFeatureClassName
+	{
+		ESRI.ArcGIS.Geometry.esriGeometryType ShapeType { get; }
+	}
+	public interface IShortcutName
 	{
 	}
 }

@@ -24,5 +24,13 @@ namespace ESRI.ArcGIS.SystemUI
 {
 	public interface IOperationStack
 	{
+		void Do(IOperation operation);
+	}
+}
+namespace ESRI.ArcGIS.SystemUI
+{
+	public interface IOperation
+	{
+		void Do();
 	}
 }

@@ -29,7 +29,7 @@ namespace ESRI.Globalization
         {
             if (!s_initialized)
             {
-                if (Module1.dwc())
+                if (System.Globalization.CultureInfo.InstalledUICulture.TextInfo.IsRightToLeft)
                 {
                     s_isRightToLeft = true;
                 }

@@ -10,7 +10,6 @@ using ESRI.ArcGIS.Geoprocessing;
 using ESRI.ArcGIS.DataSourcesFile;
 using ESRI.ArcGIS.Geometry;
 
-using MetadataTranslator;
 
 using ESRI.ArcGIS.GpMetadataFunctions.MDPublisher;
 

@@ -10,7 +10,6 @@ using ESRI.ArcGIS.Geometry;
 using ESRI.ArcGIS.GISClient;
 using ESRI.ArcGIS.Carto;
 
-using MetadataTranslator;
 
 namespace ESRI.ArcGIS.GpMetadataFunctions
 {

@@ -227,6 +227,7 @@ namespace ESRI.ArcGIS.GpMetadataFunctions
         try
         {
           settings.ValidationType = System.Xml.ValidationType.DTD;
+          settings.XmlResolver = new System.Xml.XmlUrlResolver();
           // DTDs must be allowed in this branch, because the reader has to load the DOCTYPE added
           // below.
           settings.ProhibitDtd = false;

@@ -305,7 +305,7 @@ namespace ESRI.ArcGIS.GpMetadataFunctions
 			if (uri.IsAbsoluteUri)
 				return uri.AbsoluteUri;
 
-			uri = new Uri ("file:///" + workingFolder + "\\" + filename, UriKind.Absolute);
+			uri = new Uri (Path.Combine (workingFolder, filename), UriKind.Absolute);
 			return uri.AbsoluteUri;
 		}
 

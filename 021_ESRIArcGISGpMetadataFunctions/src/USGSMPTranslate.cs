@@ -5,6 +5,7 @@ namespace ESRI.ArcGIS.GpMetadataFunctions {
 	using ESRI.ArcGIS.Geoprocessing;
 	using ESRI.ArcGIS.Geodatabase;
 	using ESRI.ArcGIS.esriSystem;
+	using ESRI.ArcGIS.DataSourcesFile;
 	using Microsoft.Win32;
 
 	/// <summary>

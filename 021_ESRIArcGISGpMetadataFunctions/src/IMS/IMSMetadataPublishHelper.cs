@@ -81,6 +81,7 @@ namespace ESRI.ArcGIS.GpMetadataFunctions.IMS
             str = str.Replace("&", "&amp;");
             str = str.Replace(">", "&gt;");
             str = str.Replace("<", "&lt;");
+            str = str.Replace("\"", "&quot;");
 
             return str;
         }
@@ -117,13 +118,13 @@ namespace ESRI.ArcGIS.GpMetadataFunctions.IMS
             if (mdDataset.IsService) 
             {
                 sb.Append("servicetype=\"").Append(mdDataset.ServiceType).Append(END_ATT);
-                sb.Append("server=\"").Append(mdDataset.ServiceURL).Append(END_ATT);
-                sb.Append("service=\"").Append(mdDataset.ServiceName).Append(END_ATT);
+                sb.Append("server=\"").Append(this.xmlEsc(mdDataset.ServiceURL)).Append(END_ATT);
+                sb.Append("service=\"").Append(this.xmlEsc(mdDataset.ServiceName)).Append(END_ATT);
             }
 
             if (null != mdDataset.OnlineLink && 0 < mdDataset.OnlineLink.Length) 
             {
-                sb.Append("onlink=\"").Append(mdDataset.OnlineLink).Append(END_ATT);
+                sb.Append("onlink=\"").Append(this.xmlEsc(mdDataset.OnlineLink)).Append(END_ATT);
             }
 
             sb.Append("folder=\"").Append(mdDataset.IsFolder ? TRUE : FALSE).Append(END_ATT);

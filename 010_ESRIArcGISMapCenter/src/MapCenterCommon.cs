@@ -38,12 +38,12 @@ namespace ESRI.ArcGIS.MapCenter
     };
 
     /// <summary>
-    /// None is member 0, so it is the value of a field never assigned; reordering members changes
+    /// BuiltIn is member 0, so it is the value of a field never assigned; reordering members changes
     /// any stored numbers.
     /// </summary>
     public enum PortalAuthenticationScheme
     {
-        None,
+        BuiltIn,
         PKI,
         IWA
     };

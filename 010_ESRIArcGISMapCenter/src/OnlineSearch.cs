@@ -371,7 +371,7 @@ namespace ESRI.ArcGIS.MapCenter
     public WebClient GetWebClient(System.Security.Cryptography.X509Certificates.X509Certificate cerificate, ICredentials credentials)
     {
       // NOTE: using compression in WebClient to improve download time. 
-      WebClient webclient = new Utilities.CompressResponseWebClient();
+      Utilities.CompressResponseWebClient webclient = new Utilities.CompressResponseWebClient();
       webclient.Encoding = Encoding.UTF8;
       webclient.ClientCertificate = cerificate;
       webclient.Credentials = credentials;

@@ -1,0 +1,65 @@
+using System;
+using System.Collections.Generic;
+using System.Net;
+using System.Net.Sockets;
+using System.Text;
+using System.Threading;
+
+namespace ESRI.ArcGIS.MapCenter.Tests
+{
+    /// <summary>
+    /// A portal on loopback: answers each path with the JSON set for it, and keeps the requests.
+    /// </summary>
+    internal sealed class TestPortal : IDisposable
+    {
+        private readonly HttpListener _listener = new HttpListener();
+        private readonly Dictionary<string, string> _answers = new Dictionary<string, string>();
+
+        public readonly List<string> Requests = new List<string>();
+        public readonly string Url;
+
+        public TestPortal()
+        {
+            var probe = new TcpListener(IPAddress.Loopback, 0);
+            probe.Start();
+            int port = ((IPEndPoint)probe.LocalEndpoint).Port;
+            probe.Stop();
+            Url = "http://127.0.0.1:" + port + "/";
+            _listener.Prefixes.Add(Url);
+            _listener.Start();
+            new Thread(Serve) { IsBackground = true }.Start();
+        }
+
+        public void Answer(string path, string json)
+        {
+            lock (_answers)
+                _answers[path] = json;
+        }
+
+        private void Serve()
+        {
+            while (_listener.IsListening)
+            {
+                HttpListenerContext context;
+                try { context = _listener.GetContext(); }
+                catch (Exception) { return; }
+                string json;
+                lock (_answers)
+                {
+                    Requests.Add(context.Request.Url.PathAndQuery);
+                    if (!_answers.TryGetValue(context.Request.Url.AbsolutePath, out json))
+                        json = "{\"error\":{\"code\":400,\"message\":\"Invalid URL\"}}";
+                }
+                byte[] body = Encoding.UTF8.GetBytes(json);
+                context.Response.ContentType = "application/json";
+                context.Response.OutputStream.Write(body, 0, body.Length);
+                context.Response.Close();
+            }
+        }
+
+        public void Dispose()
+        {
+            _listener.Close();
+        }
+    }
+}

@@ -268,6 +268,16 @@ Partial Class DataGraphColorPalette
   Private Sub DebugShowCurrentProperties(sCaller As String)
   End Sub
 
+  Private Sub DataGraphColorPalette_Resize(ByVal sender As Object, ByVal e As EventArgs)
+    ' The frame fills the control. The combo box and the list take the width left of the up and
+    ' down buttons, and the list the height below the combo box.
+    frameBorder.SetBounds(0, 0, Width, Height)
+    cboColorPalette.Width = Math.Max(0, Width - 74)
+    lvwColorList.SetBounds(16, 56, Math.Max(0, Width - 74), Math.Max(0, Height - 72))
+    btnUp.Left = Width - 51
+    btnDown.Left = Width - 51
+  End Sub
+
   Private Sub btnDown_Click(ByVal eventSender As Object, ByVal eventArgs As EventArgs) Handles btnDown.Click
     Call ShiftColor(ShiftColorEnum.Down)
     ' When the item reaches the end of the list, the clicked button becomes disabled, so focus
@@ -311,7 +321,8 @@ Partial Class DataGraphColorPalette
     End If
   End Sub
   Private m_bItemClickFired As Boolean
-  Private Sub lvwColorList_ItemClick(Item As ListViewItem)
+  Private Sub lvwColorList_ItemClick(sender As Object, e As MouseEventArgs) Handles lvwColorList.MouseClick
+    Dim Item As ListViewItem = lvwColorList.FocusedItem
     Call UpdateDefaultColorTableProperty()
     Call EnableDirectionButtons(Item)
     m_bItemClickFired = True

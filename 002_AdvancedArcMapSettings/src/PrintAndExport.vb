@@ -57,7 +57,10 @@ Partial Friend Class PrintAndExport
             End If
         End Set
     End Property
-    Public WriteOnly Property OutputSizeLimitMB() As Single
+    Public Property OutputSizeLimitMB() As Single
+        Get
+            OutputSizeLimitMB = m_lOutputSizeLimitBytes / ONE_MEGABYTE
+        End Get
         Set(ByVal lOutputSizeLimitMB As Single)
             If OutputSizeLimitMB <> lOutputSizeLimitMB Then
                 m_lOutputSizeLimitBytes = CalcOutputSizeLimitBytes(lOutputSizeLimitMB)

@@ -607,8 +607,8 @@ Friend Class SymbolsAndGraphics
       DefaultRamps = m_colDefaultRamps
       ' Releases the gallery and the enumerator COM objects right away instead of leaving them to
       ' garbage collection.
-      System.Runtime.InteropServices.Marshal.ReleaseComObject(pStyleGallery)
-      System.Runtime.InteropServices.Marshal.ReleaseComObject(pEnumStyleGalleryItem)
+      If System.Runtime.InteropServices.Marshal.IsComObject(pStyleGallery) Then System.Runtime.InteropServices.Marshal.ReleaseComObject(pStyleGallery)
+      If System.Runtime.InteropServices.Marshal.IsComObject(pEnumStyleGalleryItem) Then System.Runtime.InteropServices.Marshal.ReleaseComObject(pEnumStyleGalleryItem)
       pEnumStyleGalleryItem = Nothing
     Else
       DefaultRamps = m_colDefaultRamps
@@ -646,8 +646,8 @@ eh:
         End If
       End While
       DefaultSchemes = m_colDefaultSchemes
-      System.Runtime.InteropServices.Marshal.ReleaseComObject(pStyleGallery)
-      System.Runtime.InteropServices.Marshal.ReleaseComObject(pEnumStyleGalleryItem)
+      If System.Runtime.InteropServices.Marshal.IsComObject(pStyleGallery) Then System.Runtime.InteropServices.Marshal.ReleaseComObject(pStyleGallery)
+      If System.Runtime.InteropServices.Marshal.IsComObject(pEnumStyleGalleryItem) Then System.Runtime.InteropServices.Marshal.ReleaseComObject(pEnumStyleGalleryItem)
       pEnumStyleGalleryItem = Nothing
     Else
       DefaultSchemes = m_colDefaultSchemes

@@ -317,7 +317,7 @@ Friend Class SystemPaths
           'process TempPrintOutputDir
           rk = Registry.CurrentUser
           If InstallVersionNumber <= 8.3 Then
-            sSubKey = "Software\ESRI\Desktop" & LicenseInitializer.PRODUCT_VERSION & "\ArcMap\Settings"
+            sSubKey = "Software\ESRI\ArcMap\Settings"
             sName = "PrintTmpDir"
           Else
             sSubKey = "Software\ESRI\Output"

@@ -30,6 +30,7 @@ Partial Friend Class frmSettings
             m_oDataFrame.RegWriteAll()
             m_oLinearReferencing.RegWriteAll()
             m_oEditor.RegWriteAll()
+            m_oGraphs.RegWriteAll()
             m_oMiscellaneous.RegWriteAll()
             m_oPrintAndExport.RegWriteAll()
             m_oRaster.RegWriteAll()

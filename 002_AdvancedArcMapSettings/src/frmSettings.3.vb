@@ -148,6 +148,7 @@ Partial Friend Class frmSettings
 		m_oLinearReferencing = New LinearReferencing
 		'UPGRADE_NOTE: Object m_oEditor may not be destroyed until it is garbage collected. Click for more: 'ms-help://MS.VSCC.v90/dv_commoner/local/redirect.htm?keyword="6E35BFF6-CD74-4B09-9689-3E1A43DF8969"'
 		m_oEditor = New Editor
+		m_oGraphs = New Graphs
 		'UPGRADE_NOTE: Object m_oMiscellaneous may not be destroyed until it is garbage collected. Click for more: 'ms-help://MS.VSCC.v90/dv_commoner/local/redirect.htm?keyword="6E35BFF6-CD74-4B09-9689-3E1A43DF8969"'
 		m_oMiscellaneous = New Miscellaneous
 		'UPGRADE_NOTE: Object m_oPrintAndExport may not be destroyed until it is garbage collected. Click for more: 'ms-help://MS.VSCC.v90/dv_commoner/local/redirect.htm?keyword="6E35BFF6-CD74-4B09-9689-3E1A43DF8969"'

@@ -181,6 +181,24 @@ Partial Friend Class frmSettings
 			btnMiscellanous.Item(2).Enabled = .MonitorSettingsExist()
 		End With
 		
+		'Graphs
+		With m_oGraphs
+			If CallMethod = PopulateTabsMethod.RegReadAll Then
+				Call .RegReadAll()
+			Else
+				Call .SetDefaults()
+			End If
+			txtGraphs.Item(0).Text = .BarColumnPieMaxDataPoints
+			txtGraphs.Item(1).Text = .MaxDataPoints
+			' The palette control fills its lists when a palette is chosen in its combo box, so the
+			' first call chooses the palette there. Its change events do not reach m_oGraphs here.
+			m_bDontUpdateGraphsColorTableProperty = True
+			If bTabsPopulated = False Then DataGraphColorPalette1.cboColorPalette.SelectedIndex = .DefaultPaletteIndex
+			DataGraphColorPalette1.DefaultPaletteIndex = .DefaultPaletteIndex
+			DataGraphColorPalette1.DefaultColorTable = .DefaultColorTable
+			m_bDontUpdateGraphsColorTableProperty = False
+		End With
+		
 		'Print and Export
 		With m_oPrintAndExport
 			If CallMethod = PopulateTabsMethod.RegReadAll Then
@@ -197,7 +215,7 @@ Partial Friend Class frmSettings
 			' Each type's text box index is the enum value plus 2, so type 3 fills box 5. Boxes 0
 			' and 1 keep the size limits.
 			For eMaxVerticesType = PrintAndExport.MaxVerticesTypes.AI To 3
-				txtPrintAndExport.Item(eMaxVerticesType + 2).Text = .Item(eMaxVerticesType)
+				txtPrintAndExport.Item(eMaxVerticesType + 2).Text = .MaxVertices(eMaxVerticesType)
 			Next eMaxVerticesType
 		End With
 		
@@ -308,7 +326,7 @@ Partial Friend Class frmSettings
 			End If
 			' The text box index equals the path type value, up to 4.
 			For eTOCPath = SystemPaths.SystemPathTypes.StyleDir To 4
-				txtSystemPaths.Item(eTOCPath).Text = .Item(eTOCPath)
+				txtSystemPaths.Item(eTOCPath).Text = .Path(eTOCPath)
 			Next eTOCPath
 		End With
 		

@@ -315,7 +315,7 @@ Partial Friend Class frmSettings
 
         ' The control index is used directly as the item index of m_oSystemPaths, so both must
         ' stay in the same order.
-        m_oSystemPaths.Item(Index) = txtSystemPaths.Item(Index).Text
+        m_oSystemPaths.Path(Index) = txtSystemPaths.Item(Index).Text
 
     End Sub
 

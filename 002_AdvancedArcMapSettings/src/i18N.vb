@@ -84,8 +84,8 @@ Private Structure CHARSETINFO
     End Sub
 End Structure
 Private Structure FONTSIGNATURE
-    <VBFixedArray(4)> Dim fsUsb() As Integer
-    <VBFixedArray(2)> Dim fsCsb() As Integer
+    <VBFixedArray(4), System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.ByValArray, SizeConst:=4)> Dim fsUsb() As Integer
+    <VBFixedArray(2), System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.ByValArray, SizeConst:=2)> Dim fsCsb() As Integer
     Public Sub Initialize()
         ReDim fsUsb(4)
         ReDim fsCsb(2)
@@ -124,5 +124,72 @@ Private Function ChsFromLocale(ByVal LocaleID As Integer) As CHARSETINFO
     ChsFromLocale = TextInfo
 
 End Function
+
+'Ids of the string table entries that the code names
+Public Enum StrRes
+    ColorRamps = 7300
+End Enum
+
+'Gets a string from the program's string table; a "|" in it becomes a line break
+
+Public Function GetResString(ByVal ID As Integer) As String
+    Dim s As String = My.Resources.ResourceManager.GetString(CStr(ID))
+    ' An id missing from the table gives an empty string.
+    If s Is Nothing Then Return ""
+    Return Replace(s, rrsNewLine, vbCrLf)
+End Function
+
+''' <summary>
+''' Gets string ID and replaces each macro with the value that follows it, for example
+''' ResolveResString(951, "#1", "Refresh rate", "#2", "1", "#3", "1000").
+''' </summary>
+Public Function ResolveResString(ByVal ID As Integer, ByVal ParamArray varReplacements() As String) As String
+    Dim s As String = GetResString(ID)
+    Dim i As Integer
+    For i = 0 To UBound(varReplacements) - 1 Step 2
+        s = Replace(s, varReplacements(i), varReplacements(i + 1))
+    Next i
+    Return s
+End Function
+
+''' <summary>
+''' Makes a caption fit to be quoted in a message: removes the access key markers (unless
+''' KeepAmpersands), turns line breaks into spaces and, with RemoveColons, drops the colons.
+''' For example "&amp;Refresh rate:" gives "Refresh rate".
+''' </summary>
+Public Function RemoveSpecialCharacters(ByVal Text As String, ByVal KeepAmpersands As Boolean, ByVal RemoveColons As Boolean) As String
+    If Not KeepAmpersands Then Text = Replace(Replace(Replace(Text, "&&", ChrW(1)), "&", ""), ChrW(1), "&")
+    Text = Replace(Replace(Text, vbCrLf, " "), rrsNewLine, " ")
+    If RemoveColons Then Text = Replace(Text, ":", "")
+    Return Trim(Text)
+End Function
+
+''' <summary>
+''' Gives Ctl and its child controls fonts of character set CharSet; 0 takes the character set of
+''' the thread's locale (GetThreadLocale, GetLocaleInfo and TranslateCharsetInfo).
+''' </summary>
+Public Sub SetProperFonts(ByVal Ctl As Control, ByVal CharSet As Integer)
+    If CharSet = 0 Then CharSet = ChsFromLocale(GetThreadLocale()).ciCharset
+    If Ctl.Font.GdiCharSet <> CharSet Then
+        Ctl.Font = New Font(Ctl.Font.FontFamily, Ctl.Font.Size, Ctl.Font.Style, Ctl.Font.Unit, CByte(CharSet))
+    End If
+    Dim c As Control
+    For Each c In Ctl.Controls
+        SetProperFonts(c, CharSet)
+    Next c
+End Sub
+
+''' <summary>
+''' Replaces the text of each control whose Tag holds a string id with that string, and each
+''' tooltip that holds an id with its string. Recurse also does the controls inside containers.
+''' </summary>
+Public Sub LoadResStrings(ByVal Ctl As Control, ByVal ToolTip As ToolTip, ByVal Recurse As Boolean)
+    Dim c As Control
+    For Each c In Ctl.Controls
+        If TypeOf c.Tag Is String AndAlso IsNumeric(c.Tag) Then c.Text = GetResString(CInt(c.Tag))
+        If ToolTip IsNot Nothing AndAlso IsNumeric(ToolTip.GetToolTip(c)) Then ToolTip.SetToolTip(c, GetResString(CInt(ToolTip.GetToolTip(c))))
+        If Recurse Then LoadResStrings(c, ToolTip, True)
+    Next c
+End Sub
 
 End Module

@@ -7,7 +7,7 @@ Module modIsUserAnAdmin
 
     'Declare the function types from the API
     Private Structure [SID_IDENTIFIER_AUTHORITY]
-        <VBFixedArray(6)> Dim Value() As Byte
+        <VBFixedArray(6), System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.ByValArray, SizeConst:=6)> Dim Value() As Byte
 
         Public Sub Initialize()
             ReDim Value(6)
@@ -54,6 +54,27 @@ Module modIsUserAnAdmin
 
         ' A zero address means the function is not available.
         IsFunctionAvailable = (address <> 0)
+
+    End Function
+
+    ''' <summary>
+    ''' True when the user's token is a member of the built-in Administrators group. Where the
+    ''' system has no CheckTokenMembership, the user counts as no administrator.
+    ''' </summary>
+    Public Function IsUserAnAdmin() As Boolean
+        Dim NtAuthority As SID_IDENTIFIER_AUTHORITY
+        Dim AdministratorsGroup As Integer
+        Dim bIsMember As Boolean
+
+        If Not IsFunctionAvailable("CheckTokenMembership", "advapi32.dll") Then Return False
+
+        NtAuthority.Initialize()
+        NtAuthority.Value(5) = SECURITY_NT_AUTHORITY
+        If AllocateAndInitializeSid(NtAuthority, 2, SECURITY_BUILTIN_DOMAIN_RID, DOMAIN_ALIAS_RID_ADMINS, 0, 0, 0, 0, 0, 0, AdministratorsGroup) <> 0 Then
+            If CheckTokenMembership(0, AdministratorsGroup, bIsMember) = 0 Then bIsMember = False
+            FreeSid(AdministratorsGroup)
+        End If
+        IsUserAnAdmin = bIsMember
 
     End Function
 

@@ -36,8 +36,14 @@ namespace ESRI.ArcGIS.ArcMapUI
 }
 namespace ESRI.ArcGIS.ArcMapUI
 {
+	/// <summary>
+	/// The accessors are declared as the methods that the interop layer classes implement; the
+	/// properties that callers read are the extension members of BasicDocument2Properties.
+	/// </summary>
 	public interface IBasicDocument2
 	{
+		ESRI.ArcGIS.Carto.IActiveView get_ActiveView();
+		ESRI.ArcGIS.SystemUI.IOperationStack get_OperationStack();
 	}
 	public interface ITableProperties
 	{
@@ -66,5 +72,20 @@ namespace ESRI.ArcGIS.ArcMapUI
 		void AddLayer(ESRI.ArcGIS.Carto.ILayer layer);
 		void SetDestinationInfo(int index, ESRI.ArcGIS.Carto.IMap map, ESRI.ArcGIS.Carto.ILayer groupLayer);
 		bool ArrangeLayers { get; set; }
+	}
+}
+namespace ESRI.ArcGIS
+{
+	/// <summary>
+	/// In the parts' enclosing namespace, so that callers that name IBasicDocument2 in full read
+	/// its properties without an import.
+	/// </summary>
+	public static class BasicDocument2Properties
+	{
+		extension(ESRI.ArcGIS.ArcMapUI.IBasicDocument2 document)
+		{
+			public ESRI.ArcGIS.Carto.IActiveView ActiveView => document.get_ActiveView();
+			public ESRI.ArcGIS.SystemUI.IOperationStack OperationStack => document.get_OperationStack();
+		}
 	}
 }

@@ -1,21 +1,10 @@
-// Stand-in for the host's add-layers operation (ESRI.ArcGIS.ArcMapUI), and the two members of its
-// IBasicDocument2 that the add-in reads. The host's own map isn't rebuilt: the operation keeps the
-// layers and where they go.
+// Stand-in for the host's add-layers operation (ESRI.ArcGIS.ArcMapUI). The host's own map isn't
+// rebuilt: the operation keeps the layers and where they go.
 using System.Collections.Generic;
 using ESRI.ArcGIS.Carto;
 
 namespace ESRI.ArcGIS.ArcMapUI
 {
-    /// <summary>
-    /// Declared here rather than in the Host stand-in, whose IBasicDocument2 another part implements
-    /// without these members.
-    /// </summary>
-    internal interface IBasicDocument2
-    {
-        IActiveView ActiveView { get; }
-        ESRI.ArcGIS.SystemUI.IOperationStack OperationStack { get; }
-    }
-
     internal class AddLayersOperationClass : IAddLayersOperation, ESRI.ArcGIS.SystemUI.IOperation
     {
         private readonly List<ILayer> _layers = new List<ILayer>();

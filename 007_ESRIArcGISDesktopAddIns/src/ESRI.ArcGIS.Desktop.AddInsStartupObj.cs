@@ -125,6 +125,17 @@ namespace ESRI.ArcGIS.Desktop.AddIns
       }
 
       /// <summary>
+      /// The file paths of the add-in assemblies loaded since the last Cleanup.
+      /// </summary>
+      public static IEnumerable<String> VisitedAssemblies
+      {
+         get
+         {
+            return _sVisitedAssembly != null ? _sVisitedAssembly.Keys : (IEnumerable<String>)new String[0];
+         }
+      }
+
+      /// <summary>
       /// Created lazily; after Cleanup, the next access returns a new empty stack.
       /// </summary>
       public static Stack AddInHookStack 

@@ -1,4 +1,5 @@
 using System;
+using System.CodeDom.Compiler;
 using System.IO;
 using System.IO.Compression;
 using System.Reflection;
@@ -6,6 +7,7 @@ using System.Reflection.Emit;
 using System.Windows.Forms;
 using ESRI.ArcGIS.Desktop.AddIns;
 using ESRI.ArcGIS.Framework;
+using Microsoft.CSharp;
 using TestAddIn;
 using Xunit;
 
@@ -203,17 +205,30 @@ public class AddInFrameworkTests : IDisposable
 		Assert.Null(AddIn.FromID<TheExtension>("Test_Extension"));
 	}
 
+	// Compiles an empty library to a file without loading it.
+	static string SaveAssembly(string folder, string name)
+	{
+		string path = Path.Combine(folder, name + ".dll");
+		new CSharpCodeProvider().CompileAssemblyFromSource(new CompilerParameters { OutputAssembly = path }, "class C { }");
+		return path;
+	}
+
 	[Fact]
-	public void LoadedAddInAssemblyResolvesByName()
+	public void LoadedAddInAssemblyAndAFileBesideALoadedAddInResolveByName()
 	{
 		AssemblyName name = new AssemblyName("AddInOnlyLoadedHere");
 		AppDomain.CurrentDomain.DefineDynamicAssembly(name, AssemblyBuilderAccess.Run);
 		Assert.Throws<FileNotFoundException>(() => Assembly.Load(name.FullName));
+		string folder = Directory.CreateDirectory(Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString())).FullName;
+		string beside = SaveAssembly(folder, "OnlyBesideTheAddIn");
+		AddInEntryPointManager.LoadEntryPoint(Assembly.LoadFrom(SaveAssembly(folder, "AddInInItsFolder")), _app);
+		Assert.Throws<FileNotFoundException>(() => Assembly.Load("OnlyBesideTheAddIn"));
 
 		ResolveAssemblyHelper.WireAssemblyResolve(true);
 		try
 		{
 			Assert.Equal("AddInOnlyLoadedHere", Assembly.Load(name.FullName).GetName().Name);
+			Assert.Equal(beside, Assembly.Load("OnlyBesideTheAddIn").Location);
 		}
 		finally
 		{

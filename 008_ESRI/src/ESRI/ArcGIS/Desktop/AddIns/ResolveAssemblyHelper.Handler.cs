@@ -1,4 +1,5 @@
 using System;
+using System.IO;
 using System.Reflection;
 
 namespace ESRI.ArcGIS.Desktop.AddIns
@@ -7,7 +8,9 @@ namespace ESRI.ArcGIS.Desktop.AddIns
     {
         /// <summary>
         /// Add-in assemblies are loaded from their own folders, so a request by name does not find
-        /// them; an assembly already loaded with the same simple name answers it.
+        /// them or the assemblies beside them. An assembly already loaded with the same simple name
+        /// answers it; otherwise a file of that name in the folder of an add-in assembly loaded so
+        /// far.
         /// </summary>
         private static Assembly ResolveAssemblyHandler(object sender, ResolveEventArgs args)
         {
@@ -16,6 +19,12 @@ namespace ESRI.ArcGIS.Desktop.AddIns
             {
                 if (string.Equals(assembly.GetName().Name, name, StringComparison.OrdinalIgnoreCase))
                     return assembly;
+            }
+            foreach (string addIn in AddInEntryPointManager.VisitedAssemblies)
+            {
+                string file = Path.Combine(Path.GetDirectoryName(addIn), name + ".dll");
+                if (File.Exists(file))
+                    return Assembly.LoadFrom(file);
             }
             return null;
         }

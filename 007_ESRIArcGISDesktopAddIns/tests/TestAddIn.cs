@@ -75,6 +75,16 @@ namespace TestAddIn
 		protected internal override void OnShutdown() { Stopped = true; }
 	}
 
+	// Finds the add-in's extension through its id, as the example host registers it.
+	public class FindExtensionButton : ESRI.ArcGIS.Desktop.AddIns.Button
+	{
+		protected internal override void OnClick()
+		{
+			TheExtension ext = AddIn.FromID<TheExtension>(typeof(TheExtension).FullName);
+			Console.WriteLine("{0}: FromID found {1}", GetType().FullName, ext == null ? "nothing" : ext + ", started " + ext.Started);
+		}
+	}
+
 	public class TheWindow : DockableWindow
 	{
 		protected override IntPtr OnCreateChild() => new IntPtr(0x1234);

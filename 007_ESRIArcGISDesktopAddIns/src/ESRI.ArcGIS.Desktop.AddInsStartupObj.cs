@@ -127,7 +127,7 @@ namespace ESRI.ArcGIS.Desktop.AddIns
       /// <summary>
       /// The file paths of the add-in assemblies loaded since the last Cleanup.
       /// </summary>
-      public static IEnumerable<String> VisitedAssemblies
+      internal static IEnumerable<String> VisitedAssemblies
       {
          get
          {

@@ -396,9 +396,37 @@ namespace ESRI.ArcGIS.CadastralUI
 			m_wkConnectionPointContainer = new System.WeakReference((System.Runtime.InteropServices.ComTypes.IConnectionPointContainer)pointContainer, false);
 		}
 
+		/// <summary>
+		/// Unadvises every sink still held and drops it with the connection point; Dispose runs
+		/// this. What the source does not accept is dropped, as disposal must not throw.
+		/// </summary>
+		~ICadastralPacketEvents_EventProvider()
+		{
+			lock (this)
+			{
+				try
+				{
+					if (m_ConnectionPoint != null)
+					{
+						foreach (ICadastralPacketEvents_SinkHelper sinkHelper in m_aEventSinkHelpers)
+						{
+							m_ConnectionPoint.Unadvise(sinkHelper.m_dwCookie);
+						}
+						object connectionPoint = m_ConnectionPoint;
+						m_ConnectionPoint = null;
+						m_aEventSinkHelpers = null;
+						Marshal.ReleaseComObject(connectionPoint);
+					}
+				}
+				catch (Exception)
+				{
+				}
+			}
+		}
+
 		public void Dispose()
 		{
-			typeof(object).GetMethod("Finalize", System.Reflection.BindingFlags.NonPublic | System.Reflection.BindingFlags.Instance).Invoke(this, null);
+			typeof(ICadastralPacketEvents_EventProvider).GetMethod("Finalize", System.Reflection.BindingFlags.NonPublic | System.Reflection.BindingFlags.Instance).Invoke(this, null);
 			System.GC.SuppressFinalize(this);
 		}
 	}
@@ -520,9 +548,37 @@ namespace ESRI.ArcGIS.CadastralUI
 			m_wkConnectionPointContainer = new System.WeakReference((System.Runtime.InteropServices.ComTypes.IConnectionPointContainer)pointContainer, false);
 		}
 
+		/// <summary>
+		/// Unadvises every sink still held and drops it with the connection point; Dispose runs
+		/// this. What the source does not accept is dropped, as disposal must not throw.
+		/// </summary>
+		~IBuildEvents_EventProvider()
+		{
+			lock (this)
+			{
+				try
+				{
+					if (m_ConnectionPoint != null)
+					{
+						foreach (IBuildEvents_SinkHelper sinkHelper in m_aEventSinkHelpers)
+						{
+							m_ConnectionPoint.Unadvise(sinkHelper.m_dwCookie);
+						}
+						object connectionPoint = m_ConnectionPoint;
+						m_ConnectionPoint = null;
+						m_aEventSinkHelpers = null;
+						Marshal.ReleaseComObject(connectionPoint);
+					}
+				}
+				catch (Exception)
+				{
+				}
+			}
+		}
+
 		public void Dispose()
 		{
-			typeof(object).GetMethod("Finalize", System.Reflection.BindingFlags.NonPublic | System.Reflection.BindingFlags.Instance).Invoke(this, null);
+			typeof(IBuildEvents_EventProvider).GetMethod("Finalize", System.Reflection.BindingFlags.NonPublic | System.Reflection.BindingFlags.Instance).Invoke(this, null);
 			System.GC.SuppressFinalize(this);
 		}
 	}

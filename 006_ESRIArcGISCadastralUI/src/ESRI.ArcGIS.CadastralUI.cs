@@ -274,12 +274,33 @@ namespace ESRI.ArcGIS.CadastralUI
 
 
 		/// <summary>
+		/// Unadvises every sink still held and drops it with the connection point; Dispose runs
+		/// this. What the source does not accept is dropped, as disposal must not throw.
+		/// </summary>
+		~IParcelEditEvents_EventProvider ()
+		{
+			lock (this) {
+				try {
+					if (m_ConnectionPoint != null) {
+						foreach (IParcelEditEvents_SinkHelper sinkHelper in m_aEventSinkHelpers)
+							m_ConnectionPoint.Unadvise (sinkHelper.m_dwCookie);
+						object connectionPoint = m_ConnectionPoint;
+						m_ConnectionPoint = null;
+						m_aEventSinkHelpers = null;
+						Marshal.ReleaseComObject (connectionPoint);
+					}
+				} catch (Exception) {
+				}
+			}
+		}
+
+		/// <summary>
 		/// Runs the cleanup that Finalize performs, then suppresses finalization so that cleanup is
 		/// not repeated on the finalizer thread.
 		/// </summary>
 		public void Dispose()
 		  {
-			typeof(object).GetMethod("Finalize", System.Reflection.BindingFlags.NonPublic | System.Reflection.BindingFlags.Instance).Invoke(this, null);
+			typeof(IParcelEditEvents_EventProvider).GetMethod("Finalize", System.Reflection.BindingFlags.NonPublic | System.Reflection.BindingFlags.Instance).Invoke(this, null);
 			GC.SuppressFinalize(this);
 		  }
 	}
@@ -484,9 +505,30 @@ namespace ESRI.ArcGIS.CadastralUI
 			}
 		}
 
+		/// <summary>
+		/// Unadvises every sink still held and drops it with the connection point; Dispose runs
+		/// this. What the source does not accept is dropped, as disposal must not throw.
+		/// </summary>
+		~ICadastralEditorEvents_EventProvider ()
+		{
+			lock (this) {
+				try {
+					if (m_ConnectionPoint != null) {
+						foreach (ICadastralEditorEvents_SinkHelper sinkHelper in m_aEventSinkHelpers)
+							m_ConnectionPoint.Unadvise (sinkHelper.m_dwCookie);
+						object connectionPoint = m_ConnectionPoint;
+						m_ConnectionPoint = null;
+						m_aEventSinkHelpers = null;
+						Marshal.ReleaseComObject (connectionPoint);
+					}
+				} catch (Exception) {
+				}
+			}
+		}
+
 		public void Dispose()
 		  {
-			typeof(object).GetMethod("Finalize", System.Reflection.BindingFlags.NonPublic | System.Reflection.BindingFlags.Instance).Invoke(this, null);
+			typeof(ICadastralEditorEvents_EventProvider).GetMethod("Finalize", System.Reflection.BindingFlags.NonPublic | System.Reflection.BindingFlags.Instance).Invoke(this, null);
 			GC.SuppressFinalize(this);
 		  }
 	}

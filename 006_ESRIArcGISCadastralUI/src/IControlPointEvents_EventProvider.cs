@@ -129,10 +129,37 @@ namespace ESRI.ArcGIS.CadastralUI {
         }
         
         /// <summary>
+        /// Unadvises every sink still held and drops it with the connection point; Dispose runs
+        /// this. What the source does not accept is dropped, as disposal must not throw.
+        /// </summary>
+        ~IControlPointEvents_EventProvider() {
+            bool lockTaken = false;
+            try {
+                System.Threading.Monitor.Enter(this, ref lockTaken);
+                if ((this.m_ConnectionPoint != null)) {
+                    foreach (ESRI.ArcGIS.CadastralUI.IControlPointEvents_SinkHelper sinkHelper in this.m_aEventSinkHelpers) {
+                        this.m_ConnectionPoint.Unadvise(sinkHelper.m_dwCookie);
+                    }
+                    object connectionPoint = this.m_ConnectionPoint;
+                    this.m_ConnectionPoint = null;
+                    this.m_aEventSinkHelpers = null;
+                    System.Runtime.InteropServices.Marshal.ReleaseComObject(connectionPoint);
+                }
+            }
+            catch (System.Exception) {
+            }
+            finally {
+                if (lockTaken) {
+                    System.Threading.Monitor.Exit(this);
+                }
+            }
+        }
+        
+        /// <summary>
         /// Releases the connection point when the ESRI.ArcGIS.CadastralUI.IControlPointEvents_EventProvider object is destroyed.
         /// </summary>
         public void Dispose() {
-            typeof(object).GetMethod("Finalize", System.Reflection.BindingFlags.NonPublic | System.Reflection.BindingFlags.Instance).Invoke(this, null);
+            typeof(IControlPointEvents_EventProvider).GetMethod("Finalize", System.Reflection.BindingFlags.NonPublic | System.Reflection.BindingFlags.Instance).Invoke(this, null);
             System.GC.SuppressFinalize(this);
         }
     }

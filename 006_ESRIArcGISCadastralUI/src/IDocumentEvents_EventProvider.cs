@@ -395,6 +395,34 @@ namespace ESRI.ArcGIS.CadastralUI
 			m_wkConnectionPointContainer = new WeakReference((IConnectionPointContainer)pUnkCP, false);
 		}
 
+		/// <summary>
+		/// Unadvises every sink still held and drops it with the connection point; Dispose runs
+		/// this. What the source does not accept is dropped, as disposal must not throw.
+		/// </summary>
+		~IDocumentEvents_EventProvider()
+		{
+			lock (this)
+			{
+				try
+				{
+					if (m_ConnectionPoint != null)
+					{
+						foreach (IDocumentEvents_SinkHelper sinkHelper in m_aEventSinkHelpers)
+						{
+							m_ConnectionPoint.Unadvise(sinkHelper.m_dwCookie);
+						}
+						object connectionPoint = m_ConnectionPoint;
+						m_ConnectionPoint = null;
+						m_aEventSinkHelpers = null;
+						Marshal.ReleaseComObject(connectionPoint);
+					}
+				}
+				catch (Exception)
+				{
+				}
+			}
+		}
+
 		#region IDisposable Members
 
 		public void Dispose()

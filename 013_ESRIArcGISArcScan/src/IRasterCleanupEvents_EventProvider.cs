@@ -199,6 +199,31 @@ namespace ESRI.ArcGIS.ArcScan
 		{
 			m_wkConnectionPointContainer = new System.WeakReference((IConnectionPointContainer)A_1, false);
 		}
+		// Unadvises every sink still held and drops it with the connection point; Dispose runs this
+		// through reflection. What the source does not accept is dropped, as disposal must not throw.
+		~IRasterCleanupEvents_EventProvider()
+		{
+			lock(this)
+			{
+				try
+				{
+					if (m_ConnectionPoint != null)
+					{
+						foreach (IRasterCleanupEvents_SinkHelper eventSinkHelper in m_aEventSinkHelpers)
+						{
+							m_ConnectionPoint.Unadvise(eventSinkHelper.m_dwCookie);
+						}
+						object connectionPoint = m_ConnectionPoint;
+						m_ConnectionPoint = null;
+						m_aEventSinkHelpers = null;
+						Marshal.ReleaseComObject(connectionPoint);
+					}
+				}
+				catch (Exception)
+				{
+				}
+			}
+		}
 		//implement IDisposable::Dispose() to enable IDispose support from late bound clients
 		public void Dispose()
 		{

@@ -154,6 +154,34 @@ namespace ESRI.ArcGIS.TrackingAnalystUI
 			m_wkConnectionPointContainer = new System.WeakReference((System.Runtime.InteropServices.ComTypes.IConnectionPointContainer) A_1, false);
 		}
 
+		//
+		// Unadvises every sink still held and drops it with the connection point; Dispose runs
+		// this. What the source does not accept is dropped, as disposal must not throw.
+		//
+		~IPropertyNotifySink_EventProvider()
+		{
+			lock(this)
+			{
+				try
+				{
+					if (m_ConnectionPoint != null)
+					{
+						foreach (IPropertyNotifySink_SinkHelper oSinkHelper in m_aEventSinkHelpers)
+						{
+							m_ConnectionPoint.Unadvise(oSinkHelper.m_dwCookie);
+						}
+						object connectionPoint = m_ConnectionPoint;
+						m_ConnectionPoint = null;
+						m_aEventSinkHelpers = null;
+						Marshal.ReleaseComObject(connectionPoint);
+					}
+				}
+				catch (Exception)
+				{
+				}
+			}
+		}
+
 		public void Dispose()
 		{
 			typeof(object).GetMethod("Finalize", BindingFlags.Instance | BindingFlags.NonPublic).Invoke(this, null);

@@ -375,12 +375,40 @@ namespace ESRI.ArcGIS.ArcScene
 		}
 		
 		/// <summary>
+		/// Unadvises every sink still held and drops it with the connection point; Dispose runs
+		/// this. What the document does not accept is dropped, as disposal must not throw.
+		/// </summary>
+		~ISxDocumentEventsDisp_EventProvider()
+		{
+			lock (this)
+			{
+				try
+				{
+					if (this.m_ConnectionPoint != null)
+					{
+						foreach (ISxDocumentEventsDisp_SinkHelper helper in this.m_aEventSinkHelpers)
+						{
+							this.m_ConnectionPoint.Unadvise(helper.m_dwCookie);
+						}
+						object connectionPoint = this.m_ConnectionPoint;
+						this.m_ConnectionPoint = null;
+						this.m_aEventSinkHelpers = null;
+						Marshal.ReleaseComObject(connectionPoint);
+					}
+				}
+				catch (Exception)
+				{
+				}
+			}
+		}
+		
+		/// <summary>
 		/// Runs the finalization cleanup now, then suppresses the finalizer so that cleanup does
 		/// not run a second time.
 		/// </summary>
 		public void Dispose()
 		{
-			typeof(object).GetMethod("Finalize", System.Reflection.BindingFlags.NonPublic | System.Reflection.BindingFlags.Instance).Invoke(this, null);
+			typeof(ISxDocumentEventsDisp_EventProvider).GetMethod("Finalize", System.Reflection.BindingFlags.NonPublic | System.Reflection.BindingFlags.Instance).Invoke(this, null);
 			System.GC.SuppressFinalize(this);
 		}
 		#endregion

@@ -70,10 +70,8 @@ namespace ESRI.ArcGIS.CadastralUI
 		event IDocumentEvents_CloseDocumentEventHandler CloseDocument;
 	}
 
-	// The active view and map sources have no provider in this part; CadastralEditorExtensionClass
-	// lists their _Event interfaces.
-
 	[ComVisible(false)]
+	[ComEventInterface(typeof(ESRI.ArcGIS.Carto.IActiveViewEvents), typeof(IActiveViewEvents_EventProvider))]
 	public interface IActiveViewEvents_Event
 	{
 		event IActiveViewEvents_AfterDrawEventHandler AfterDraw;
@@ -85,6 +83,7 @@ namespace ESRI.ArcGIS.CadastralUI
 	}
 
 	[ComVisible(false)]
+	[ComEventInterface(typeof(ESRI.ArcGIS.Carto.IMapEvents), typeof(IMapEvents_EventProvider))]
 	public interface IMapEvents_Event
 	{
 		event IMapEvents_FeatureClassChangedEventHandler FeatureClassChanged;

@@ -78,6 +78,10 @@ namespace ESRI.ArcGIS.Carto
 }
 namespace ESRI.ArcGIS.Carto
 {
+	/// <summary>
+	/// Map event source; 006's provider finds its connection point by this IID, the stand-in's own.
+	/// </summary>
+	[System.Runtime.InteropServices.Guid("3A6DE5E9-2A1C-4697-9B37-71699C87F0EB")]
 	public interface IMapEvents
 	{
 		void VersionChanged(ESRI.ArcGIS.Geodatabase.IVersion oldVersion, ESRI.ArcGIS.Geodatabase.IVersion newVersion);
@@ -101,8 +105,19 @@ namespace ESRI.ArcGIS.Carto
 	public interface ISelectionEnvironment
 	{
 	}
+	/// <summary>
+	/// Active view event source; 006's provider finds its connection point by this IID, the
+	/// stand-in's own.
+	/// </summary>
+	[System.Runtime.InteropServices.Guid("CE080460-BDEE-4609-BD1B-AD338477441B")]
 	public interface IActiveViewEvents
 	{
+		void AfterDraw(ESRI.ArcGIS.Display.IDisplay Display, esriViewDrawPhase phase);
+		void ContentsChanged();
+		void ContentsCleared();
+		void FocusMapChanged();
+		void SelectionChanged();
+		void SpatialReferenceChanged();
 	}
 	public interface IDataGraphCollectionEvents
 	{

@@ -6,18 +6,21 @@ public class EventSourcesTests
 	/// <summary>
 	/// Each event source of the cadastral editor, reached through its _Event interface: the
 	/// provider named by ComEventInterface advises a sink per handler on the source's connection
-	/// point, the sink runs the handler when the source fires, and a remove ends one subscription.
+	/// point, the sink runs the handler with the source's arguments and hands its answer back, a
+	/// remove ends one subscription, and Dispose unadvises the rest.
 	/// </summary>
 	[Fact]
 	public void CallersSubscribeThroughEveryEventInterface()
 	{
-		ConnectionPointDouble.CheckEvents<ICadastralPacketEvents_Event>(new ConnectionPointDouble());
-		ConnectionPointDouble.CheckEvents<IBuildEvents_Event>(new ConnectionPointDouble());
-		ConnectionPointDouble.CheckEvents<IParcelEditEvents_Event>(new ConnectionPointDouble());
-		ConnectionPointDouble.CheckEvents<ICadastralEditorEvents_Event>(new ConnectionPointDouble());
-		ConnectionPointDouble.CheckEvents<IControlPointEvents_Event>(new ConnectionPointDouble());
-		ConnectionPointDouble.CheckEvents<IParcelJoinEvents_Event>(new ConnectionPointDouble());
-		ConnectionPointDouble.CheckEvents<IParcelJoinEvents2_Event>(new ConnectionPointDouble());
-		ConnectionPointDouble.CheckEvents<IDocumentEvents_Event>(new ConnectionPointDouble());
+		ConnectionPointDouble.CheckEventsAndDisposal<ICadastralPacketEvents_Event>();
+		ConnectionPointDouble.CheckEventsAndDisposal<IBuildEvents_Event>();
+		ConnectionPointDouble.CheckEventsAndDisposal<IParcelEditEvents_Event>();
+		ConnectionPointDouble.CheckEventsAndDisposal<ICadastralEditorEvents_Event>();
+		ConnectionPointDouble.CheckEventsAndDisposal<IControlPointEvents_Event>();
+		ConnectionPointDouble.CheckEventsAndDisposal<IParcelJoinEvents_Event>();
+		ConnectionPointDouble.CheckEventsAndDisposal<IParcelJoinEvents2_Event>();
+		ConnectionPointDouble.CheckEventsAndDisposal<IDocumentEvents_Event>();
+		ConnectionPointDouble.CheckEventsAndDisposal<IActiveViewEvents_Event>();
+		ConnectionPointDouble.CheckEventsAndDisposal<IMapEvents_Event>();
 	}
 }

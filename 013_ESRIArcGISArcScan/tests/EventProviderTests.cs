@@ -4,14 +4,9 @@ using Xunit;
 public class EventProviderTests
 {
 	[Fact]
-	public void RasterCleanupAndVectorizationEventsReachTheirSubscribers()
+	public void RasterCleanupAndVectorizationEventsReachTheirSubscribersUntilDisposal()
 	{
-		var cleanup = new ConnectionPointDouble();
-		ConnectionPointDouble.CheckEvents<IRasterCleanupEvents_Event>(cleanup);
-		Assert.Equal(3, cleanup.Sinks.Count);
-
-		var vectorization = new ConnectionPointDouble();
-		ConnectionPointDouble.CheckEvents<IVectorizationEvents_Event>(vectorization);
-		Assert.Equal(5, vectorization.Sinks.Count);
+		ConnectionPointDouble.CheckEventsAndDisposal<IRasterCleanupEvents_Event>();
+		ConnectionPointDouble.CheckEventsAndDisposal<IVectorizationEvents_Event>();
 	}
 }

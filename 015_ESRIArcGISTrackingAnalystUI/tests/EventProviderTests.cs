@@ -4,10 +4,10 @@ using Xunit;
 public class EventProviderTests
 {
 	[Fact]
-	public void FramePropertyAndPlugInEventsReachSubscribers()
+	public void FramePropertyAndPlugInEventsReachSubscribersUntilDisposal()
 	{
-		ConnectionPointDouble.CheckEvents<_IAnimationToolEvents_Event>(new ConnectionPointDouble());
-		ConnectionPointDouble.CheckEvents<IPropertyNotifySink_Event>(new ConnectionPointDouble());
-		ConnectionPointDouble.CheckEvents<_IPlugInEvents_Event>(new ConnectionPointDouble());
+		ConnectionPointDouble.CheckEventsAndDisposal<_IAnimationToolEvents_Event>();
+		ConnectionPointDouble.CheckEventsAndDisposal<IPropertyNotifySink_Event>();
+		ConnectionPointDouble.CheckEventsAndDisposal<_IPlugInEvents_Event>();
 	}
 }

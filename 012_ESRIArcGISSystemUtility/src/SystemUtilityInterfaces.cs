@@ -98,12 +98,14 @@ namespace ESRI.ArcGIS.SystemUtility
     public interface RegistryHelper : IRegistryHelper { }
 
     // Events that the host raises through a workspace's listeners, one per delegate of SystemUIEvents.cs.
+    [ComEventInterface(typeof(ESRI.ArcGIS.Geodatabase.IWorkspaceEvents), typeof(IWorkspaceEvents_EventProvider))]
     public interface IWorkspaceEvents_Event
     {
         event IWorkspaceEvents_OnCreateDatasetEventHandler OnCreateDataset;
         event IWorkspaceEvents_OnDeleteDatasetEventHandler OnDeleteDataset;
     }
 
+    [ComEventInterface(typeof(ESRI.ArcGIS.Geodatabase.IWorkspaceEditEvents), typeof(IWorkspaceEditEvents_EventProvider))]
     public interface IWorkspaceEditEvents_Event
     {
         event IWorkspaceEditEvents_OnStartEditingEventHandler OnStartEditing;
@@ -115,6 +117,7 @@ namespace ESRI.ArcGIS.SystemUtility
         event IWorkspaceEditEvents_OnRedoEditOperationEventHandler OnRedoEditOperation;
     }
 
+    [ComEventInterface(typeof(ESRI.ArcGIS.Geodatabase.IVersionEvents), typeof(IVersionEvents_EventProvider))]
     public interface IVersionEvents_Event
     {
         event IVersionEvents_OnRefreshVersionEventHandler OnRefreshVersion;

@@ -225,3 +225,31 @@ namespace ESRI.ArcGIS.Geodatabase
 	{
 	}
 }
+namespace ESRI.ArcGIS.Geodatabase
+{
+	// Workspace, edit and version event sources; 012's providers find their connection points by
+	// these IIDs, which are the stand-in's own.
+	[System.Runtime.InteropServices.Guid("6A405AE1-9FC2-4A22-8F93-B4B68FA613DE")]
+	public interface IWorkspaceEvents
+	{
+		void OnCreateDataset(IDataset Dataset);
+		void OnDeleteDataset(IDataset Dataset);
+	}
+	[System.Runtime.InteropServices.Guid("1AEEA012-9E37-4967-8646-AE1165B0EE15")]
+	public interface IWorkspaceEditEvents
+	{
+		void OnStartEditing(bool withUndoRedo);
+		void OnStopEditing(bool saveEdits);
+		void OnStartEditOperation();
+		void OnStopEditOperation();
+		void OnAbortEditOperation();
+		void OnUndoEditOperation();
+		void OnRedoEditOperation();
+	}
+	[System.Runtime.InteropServices.Guid("74B87C5B-44E9-45BA-A467-97D484CC075F")]
+	public interface IVersionEvents
+	{
+		void OnRefreshVersion();
+		void OnConflictsDetected(ref bool conflictsRemoved, ref bool errorOccurred, ref string errorString);
+	}
+}

@@ -84,6 +84,14 @@ namespace ESRI.ArcGIS.MapCenter
         public long Uploaded { get; set; }
         public double AvgRating { get; set; }
         public int NumViews { get; set; }
+
+        /// <summary>
+        /// The title, which views that bind a row to the item itself show.
+        /// </summary>
+        public override string ToString()
+        {
+            return Title;
+        }
     }
 
     /// <summary>

@@ -4,8 +4,10 @@ using System.Globalization;
 using System.IO;
 using System.Linq;
 using System.Net;
+using System.Threading;
 using System.Threading.Tasks;
 using System.Web.Script.Serialization;
+using System.Xml;
 using Xunit;
 
 namespace ESRI.ArcGIS.MapCenter.Tests
@@ -26,7 +28,7 @@ namespace ESRI.ArcGIS.MapCenter.Tests
         private static OnlineSearch Open(TestPortal portal, string user)
         {
             Properties.Settings.Default.PortalUrl = portal.Url;
-            ArcGISSingleSignon.SetToken(user == null ? "" : "tok", "", user);
+            ArcGISSingleSignon.SetToken(user == null ? "" : "tok", "http://localhost/", user);
             var search = new OnlineSearch(null, MapCenterSharedEnvironment.Instance.Certificate);
             MapCenterEnvironment.OnlineSearch = search;
             return search;
@@ -208,7 +210,6 @@ namespace ESRI.ArcGIS.MapCenter.Tests
 
                 Get(cb => search.FindItemDetails("i1", "f1", cb));
                 Get(cb => search.FindItemDetails("i1", null, cb));
-                Get(cb => search.GetRelatedItems("r1", "FeaturedItems2Item", "forward", cb));
                 var download = Call<System.ComponentModel.AsyncCompletedEventArgs>(cb => search.DownloadFile("/sharing/content/items/i1/item.pkinfo", file, (s, e) => cb(e)));
 
                 Assert.Equal(file, download.UserState);
@@ -218,9 +219,87 @@ namespace ESRI.ArcGIS.MapCenter.Tests
                 {
                     "/sharing/content/users/jdoe/f1/items/i1?f=json&token=tok",
                     "/sharing/content/users/jdoe/items/i1?f=json&token=tok",
-                    "/sharing/content/items/r1/relatedItems?relationshipType=FeaturedItems2Item&direction=forward&f=json&token=tok",
                     "/sharing/content/items/i1/item.pkinfo?token=tok",
                 }, portal.Requests);
+            }
+        }
+
+        [Fact]
+        public void FeaturedContentIsTheFeaturedGroupsRelatedItems()
+        {
+            using (var portal = new TestPortal())
+            {
+                portal.Answer("/sharing/content/items/f1/relatedItems", "{\"relatedItems\":[{\"id\":\"i1\",\"title\":\"Roads\",\"type\":\"Map Service\",\"numViews\":7}]}");
+                var search = Open(portal, "jdoe");
+
+                var featured = Parse<RelatedItemsResult>(Get(cb => search.GetRelatedItems("f1", "FeaturedItems2Item", "forward", cb)));
+
+                var item = featured.RelatedItems.Single();
+                Assert.Equal("Map Service", item.Type);
+                Assert.Equal(7, item.NumViews);
+                // The featured page's row button shows the item itself.
+                Assert.Equal("Roads", item.ToString());
+                Assert.Equal("/sharing/content/items/f1/relatedItems?relationshipType=FeaturedItems2Item&direction=forward&f=json&token=tok", portal.Requests.Single());
+            }
+        }
+
+        [Fact]
+        public void WriteCallsPostTheirFormWithTokenAndReferer()
+        {
+            using (var portal = new TestPortal())
+            {
+                var search = Open(portal, "jdoe");
+
+                // Only the request is checked: the portal fails every POST (see TestPortal).
+                search.InviteToGroup("g1", "ann,bob", null);
+
+                Assert.True(SpinWait.SpinUntil(() => portal.Requests.Count == 1, 10000), "no request");
+                Assert.Equal("/sharing/community/groups/g1/invite?f=json&token=tok", portal.Requests.Single());
+                Assert.Equal("http://localhost/", portal.Referer);
+                Assert.Contains("name=\"users\"\r\n\r\nann,bob\r\n", portal.Form);
+                Assert.Contains("name=\"f\"\r\n\r\njson\r\n", portal.Form);
+            }
+        }
+
+        [Fact]
+        public void UpdateCheckReadsTheVersionFile()
+        {
+            using (var portal = new TestPortal())
+            {
+                portal.Answer("/arcgisdesktopagoaddinversion.xml", "<version number=\"1.4\"/>");
+                var search = Open(portal, "jdoe");
+                string url = "";
+                new ArcGISSingleSignon().GetURI(esriArcGISUri.esriArcGISUpdateServer, ref url);
+
+                var download = Call<System.ComponentModel.AsyncCompletedEventArgs>(cb => search.DownloadExternalFile(url + "arcgisdesktopagoaddinversion.xml", Path.GetTempFileName(), (s, e) => cb(e)));
+
+                var document = new XmlDocument();
+                document.Load((string)download.UserState);
+                File.Delete((string)download.UserState);
+                var version = document.SelectSingleNode("version");
+                Assert.Equal("1.4", version.GetAttributeValue("number"));
+                // No download attribute: the window stops there.
+                Assert.Equal("", version.GetAttributeValue("download"));
+                // An external file is asked for without the token.
+                Assert.Equal("/arcgisdesktopagoaddinversion.xml", portal.Requests.Single());
+            }
+        }
+
+        [Fact]
+        public void InviteDialogFindsUsers()
+        {
+            using (var portal = new TestPortal())
+            {
+                portal.Answer("/sharing/community/users", "{\"total\":101,\"start\":1,\"num\":100,\"results\":[{\"username\":\"ann\",\"fullName\":\"Ann Lee\"}]}");
+                var search = Open(portal, "jdoe");
+
+                var users = Parse<OnlineSearchUserResponse>(Get(cb => search.DoUserSearch("ann&num=100", cb)));
+
+                Assert.Equal("Ann Lee", users.Results.Single().FullName);
+                Assert.Equal("ann", users.Results.Single().Username);
+                // The dialog pages on these.
+                Assert.Equal(new[] { 101, 1, 100 }, new[] { users.Total, users.Start, users.Num });
+                Assert.Equal("/sharing/community/users?f=json&q=ann&num=100&token=tok", portal.Requests.Single());
             }
         }
 

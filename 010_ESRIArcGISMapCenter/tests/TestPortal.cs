@@ -1,5 +1,6 @@
 using System;
 using System.Collections.Generic;
+using System.IO;
 using System.Net;
 using System.Net.Sockets;
 using System.Text;
@@ -16,6 +17,10 @@ namespace ESRI.ArcGIS.MapCenter.Tests
         private readonly Dictionary<string, string> _answers = new Dictionary<string, string>();
 
         public readonly List<string> Requests = new List<string>();
+        /// <summary>
+        /// The referer and multipart body of the last POST.
+        /// </summary>
+        public string Referer, Form;
         public readonly string Url;
 
         public TestPortal()
@@ -46,6 +51,14 @@ namespace ESRI.ArcGIS.MapCenter.Tests
                 string json;
                 lock (_answers)
                 {
+                    if (context.Request.HttpMethod == "POST")
+                    {
+                        Referer = context.Request.Headers["Referer"];
+                        Form = new StreamReader(context.Request.InputStream).ReadToEnd();
+                        // The answer would go to the window's dispatcher, which Mono doesn't run: an
+                        // HTTP error ends the write call at its request.
+                        context.Response.StatusCode = 500;
+                    }
                     Requests.Add(context.Request.Url.PathAndQuery);
                     if (!_answers.TryGetValue(context.Request.Url.AbsolutePath, out json))
                         json = "{\"error\":{\"code\":400,\"message\":\"Invalid URL\"}}";

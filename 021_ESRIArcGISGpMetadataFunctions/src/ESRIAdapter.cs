@@ -673,7 +673,7 @@ namespace ESRI.ArcGIS.GpMetadataFunctions
         {
             get
             {
-                return Utils.GetResString("IDS_ESRITRANSLATE_DESC");
+                return Utils.GetResString("IDS_ESRITRANSLATE_DISP");
             }
         }
 

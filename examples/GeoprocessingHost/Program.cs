@@ -1,6 +1,6 @@
 // A minimal host of the metadata tools: it creates the tool factory, gets a tool by name, fills
 // the tool's parameters from name=value arguments, calls Validate and then Execute with GP
-// messages, and prints the messages.
+// messages, and prints the messages (an exception from Execute among them, as an error).
 // Usage: GeoprocessingHost <tool> [name=value ...]
 using System;
 using ESRI.ArcGIS.esriSystem;
@@ -54,7 +54,15 @@ static class Program
 		if (((IGPMessage)messages).IsError())
 			return 1;
 		messages = new GPMessagesClass();
-		tool.Execute(parameters, null, null, messages);
+		try
+		{
+			tool.Execute(parameters, null, null, messages);
+		}
+		catch (Exception e)
+		{
+			// The host reports a tool's exception as an error message of the run.
+			messages.AddError(0, e.Message);
+		}
 		Print(messages);
 		return ((IGPMessage)messages).IsError() ? 1 : 0;
 	}

@@ -6,6 +6,7 @@ using System.Reflection;
 using System.Runtime.InteropServices;
 using System.Security.Cryptography;
 using System.Text;
+using System.Xml;
 using ESRI.ArcGIS.esriSystem;
 using ESRI.ArcGIS.Geodatabase;
 using ESRI.ArcGIS.Geoprocessing;
@@ -184,15 +185,22 @@ public class ToolJobTests
 	[Fact]
 	public void MdPublisherPublishesToTheCatalogueServer()
 	{
-		string source = Gp.Write(dir, "roads.xml", Gp.Roads);
+		string source = Gp.Write(dir, "roads.xml", Gp.Roads.Replace("</idinfo>", "<spdom><bounding><westbc>-120.5</westbc><eastbc>-119</eastbc><northbc>35.25</northbc><southbc>34</southbc></bounding></spdom></idinfo>")
+			.Replace("</metadata>", "<distinfo><resdesc>downloadable data</resdesc></distinfo></metadata>"));
 		string publisher = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Publishers", "ArcXMLPublisher.xml");
 		using (CatalogueServer.Server server = new CatalogueServer.Server())
 		{
 			IGPMessages messages = Gp.Run("MDPublisher", "source=" + source, "publisher=" + publisher, "url=" + server.Url);
 
 			Assert.Equal("", Gp.Errors(messages) + Gp.Text(messages, esriGPMessageType.esriGPMessageTypeWarning));
-			KeyValuePair<string, string> stored = Assert.Single(server.Documents);
-			Assert.Contains("Roads &amp; Rails", stored.Value);
+			KeyValuePair<string, XmlElement> stored = Assert.Single(server.Documents);
+			Assert.Contains("Roads &amp; Rails", stored.Value.FirstChild.Value);
+			// The record's fields, read from the metadata.
+			Assert.Equal("Roads & Rails", stored.Value.GetAttribute("name"));
+			Assert.Equal("http://example.org/roads?a=1&b=2", stored.Value.GetAttribute("onlink"));
+			Assert.Equal("downloadableData", stored.Value.GetAttribute("content"));
+			XmlElement envelope = (XmlElement)stored.Value.SelectSingleNode("ENVELOPE");
+			Assert.Equal(new[] { "-120.5", "-119", "34", "35.25" }, new[] { "minx", "maxx", "miny", "maxy" }.Select(envelope.GetAttribute));
 			string published = File.ReadAllText(source);
 			Assert.Contains("<PublishedDocID>" + stored.Key + "</PublishedDocID>", published);
 			Assert.Contains("<PublishStatus>Published</PublishStatus>", published);

@@ -18,9 +18,9 @@ namespace CatalogueServer
 		private readonly HttpListener listener = new HttpListener();
 
 		/// <summary>
-		/// The stored documents (the text of each PUT_METADATA element) by docid.
+		/// The stored documents (each PUT_METADATA element, with its attributes) by docid.
 		/// </summary>
-		public Dictionary<string, string> Documents { get; } = new Dictionary<string, string>();
+		public Dictionary<string, XmlElement> Documents { get; } = new Dictionary<string, XmlElement>();
 
 		public string Url { get; private set; }
 
@@ -78,7 +78,7 @@ namespace CatalogueServer
 			lock (Documents)
 			{
 				bool replaced = Documents.ContainsKey(docid);
-				Documents[docid] = put.InnerXml;
+				Documents[docid] = put;
 				return "<METADATA_ACTION>" + (replaced ? "REPLACED" : "OK") + "</METADATA_ACTION>";
 			}
 		}

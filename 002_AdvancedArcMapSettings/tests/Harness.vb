@@ -30,6 +30,7 @@ Friend Module Harness
         If Not Environment.GetFolderPath(Environment.SpecialFolder.Personal).StartsWith(Path.GetTempPath()) Then Throw New InvalidOperationException("HOME is not the tests' own folder (see test.runsettings).")
         If Registry.CurrentUser.OpenSubKey("Software\ESRI") IsNot Nothing Then Registry.CurrentUser.DeleteSubKeyTree("Software\ESRI")
         If Registry.LocalMachine.OpenSubKey("Software\ESRI") IsNot Nothing Then Registry.LocalMachine.DeleteSubKeyTree("Software\ESRI")
+        If Registry.LocalMachine.OpenSubKey("Software\Microsoft\Jet") IsNot Nothing Then Registry.LocalMachine.DeleteSubKeyTree("Software\Microsoft\Jet")
         Registry.LocalMachine.CreateSubKey(DESKTOP).SetValue("InstallDir", InstallDir)
         Registry.LocalMachine.CreateSubKey(DESKTOP & "\CoreRuntime").SetValue("InstallVersion", "10.0")
     End Sub

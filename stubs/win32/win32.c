@@ -141,13 +141,5 @@ int TranslateCharsetInfo(int *src, int *cs, int flags)
 	return 0;
 }
 
-#define LOGPIXELSX 88
-#define LOGPIXELSY 90
-
-int GetDeviceCaps(int hdc, int index)
-{
-	return index == LOGPIXELSX || index == LOGPIXELSY ? 96 : 0;
-}
-
 /* ole32: there is no COM here, so no library is ever waiting to be unloaded. */
 int CoFreeUnusedLibraries(void) { return 0; }

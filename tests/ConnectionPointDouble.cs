@@ -27,16 +27,9 @@ public sealed class ConnectionPointDouble : IConnectionPointContainer, IConnecti
 	public void Unadvise(int dwCookie) { Sinks.Remove(dwCookie); }
 	public void EnumConnections(out IEnumConnections ppEnum) { throw new NotSupportedException(); }
 
-	/// <summary>Creates the provider as the runtime does, from the _Event interface's attribute.</summary>
-	public static TEvent CreateProvider<TEvent>(object container)
-	{
-		var attribute = typeof(TEvent).GetCustomAttribute<ComEventInterfaceAttribute>();
-		Assert.NotNull(attribute);
-		return (TEvent)Activator.CreateInstance(attribute.EventProvider, container);
-	}
-
 	/// <summary>
-	/// For every event of TEvent: subscribes two handlers, fires through the advised sinks of the
+	/// Creates the provider as the runtime does, from the _Event interface's attribute. Then, for
+	/// every event of TEvent: subscribes two handlers, fires through the advised sinks of the
 	/// source interface with distinct, non-default arguments, checks that both handlers got them and
 	/// that each handler's answer (return value and ref arguments) reached the source, then
 	/// unsubscribes one and checks that only the other runs.
@@ -45,7 +38,8 @@ public sealed class ConnectionPointDouble : IConnectionPointContainer, IConnecti
 	public static TEvent CheckEvents<TEvent>(ConnectionPointDouble source)
 	{
 		var attribute = typeof(TEvent).GetCustomAttribute<ComEventInterfaceAttribute>();
-		TEvent provider = CreateProvider<TEvent>(source);
+		Assert.NotNull(attribute);
+		TEvent provider = (TEvent)Activator.CreateInstance(attribute.EventProvider, source);
 		var events = typeof(TEvent).GetEvents();
 		Assert.NotEmpty(events);
 		foreach (EventInfo e in events)

@@ -74,7 +74,8 @@ namespace ESRI.SensorModel.CSM.View
             if (index < 0)
                 return;
 
-            (text.Parent as StackPanel).Visibility = Visibility.Visible;
+            if (text.Parent is StackPanel panel)
+                panel.Visibility = Visibility.Visible;
 
             var highlightBrush = (Brush)d.GetValue(HighlightColorProperty);
             var forecolorBrush = (Brush)d.GetValue(ForecolorProperty);

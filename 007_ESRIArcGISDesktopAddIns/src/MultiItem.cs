@@ -181,7 +181,7 @@ namespace ESRI.ArcGIS.Desktop.AddIns
       }
       protected virtual void Dispose(bool disposing)
       {
-        if (!disposing)
+        if (disposing)
         {
           ReleaseBitmap();
         }

@@ -80,7 +80,7 @@ partial class Utilities
                 System.Windows.Forms.Cursor cursor = new System.Windows.Forms.Cursor(managedStream);
                 if (null != cursor)
                 {
-                    hCursor = cursor.Handle;
+                    hCursor = cursor.CopyHandle();
                     return true;
                 }
             }

@@ -189,6 +189,8 @@ namespace ESRI.ArcGIS.MapCenter
         /// </summary>
         private static void DownloadFileCompleted(object sender, AsyncCompletedEventArgs e)
         {
+            if (e.Error != null)
+                return;
             Process.Start(e.UserState as string);
         }
 

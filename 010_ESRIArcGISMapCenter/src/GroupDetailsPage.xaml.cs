@@ -265,16 +265,19 @@ namespace ESRI.ArcGIS.MapCenter
     
     private void Join_Button_Click(object sender, System.Windows.RoutedEventArgs e)
     {
-      // If nobody is signed in, a sign-in is started and its callback only refreshes the sign-in
-      // controls; the join request is sent right away, not after sign-in finishes.
-      if (string.IsNullOrEmpty(MapCenterEnvironment.OnlineSearch.FullUserName))
+      // If nobody is signed in to a built-in portal, a sign-in is started and its callback
+      // refreshes the sign-in controls and then sends the join request, after sign-in finishes.
+      if (string.IsNullOrEmpty(MapCenterEnvironment.OnlineSearch.FullUserName)
+          && MapCenterEnvironment.OnlineSearch.AuthenticationScheme == PortalAuthenticationScheme.BuiltIn)
         MapCenterEnvironment.OnlineSearch.SignIn(
          (ex) =>
           {
             var p = Utilities.GetParentOfType<MapCenterWindow>(sender as DependencyObject);
             p.UpdateSignInControls();
+            MapCenterEnvironment.OnlineSearch.JoinGroup(_group.Id, new EventHandler<GroupOpEventArgs>(GroupDetailsPage_JoinGroupCompleted));
           });
-      MapCenterEnvironment.OnlineSearch.JoinGroup(_group.Id, new EventHandler<GroupOpEventArgs>(GroupDetailsPage_JoinGroupCompleted));
+      else
+        MapCenterEnvironment.OnlineSearch.JoinGroup(_group.Id, new EventHandler<GroupOpEventArgs>(GroupDetailsPage_JoinGroupCompleted));
     }
 
     private void GroupDetailsPage_JoinGroupCompleted(object sender, GroupOpEventArgs e)
@@ -299,7 +302,7 @@ namespace ESRI.ArcGIS.MapCenter
         sbb.AppendLine(e.Error.Message);
       }
       // Both the transport error and the service error are listed when present.
-      if (e.result.Error != null)
+      if (e.result != null && e.result.Error != null)
       {
         sbb.AppendLine();
         sbb.AppendLine(e.result.Error.Message);

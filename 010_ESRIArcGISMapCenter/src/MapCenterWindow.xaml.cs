@@ -160,7 +160,7 @@ namespace ESRI.ArcGIS.MapCenter
                     ShowFeaturedContent();
 
                     //Get organization logo                   
-                    if (string.Compare(MapCenterEnvironment.OnlineSearch.Organization.PortalName, "ArcGIS Online", true) == 0 && !string.IsNullOrEmpty(MapCenterEnvironment.OnlineSearch.Organization.Name))
+                    if (MapCenterEnvironment.OnlineSearch.Organization != null && string.Compare(MapCenterEnvironment.OnlineSearch.Organization.PortalName, "ArcGIS Online", true) == 0 && !string.IsNullOrEmpty(MapCenterEnvironment.OnlineSearch.Organization.Name))
                     {
                         var portal = new ArcGISSingleSignonClass() as IArcGISPortal;
                         string orgLogo = portal.BannerImageUrl;
@@ -794,12 +794,19 @@ namespace ESRI.ArcGIS.MapCenter
         /// <param name="e"></param>
         void MapCenter_DownloadGroupsCompleted(object sender, DownloadStringCompletedEventArgs2 e)
         {
-            // show the results
-            var jsonSerializer = new JavaScriptSerializer();
-            OnlineSearchGroupsResponse groups = jsonSerializer.Deserialize<OnlineSearchGroupsResponse>(e.Result);
+            try
+            {
+                // show the results
+                var jsonSerializer = new JavaScriptSerializer();
+                OnlineSearchGroupsResponse groups = jsonSerializer.Deserialize<OnlineSearchGroupsResponse>(e.Result);
 
-            GroupsPage page = new GroupsPage(searchBox.SearchString(), groups);
-            searchFrame.NavigationService.Navigate(page);
+                GroupsPage page = new GroupsPage(searchBox.SearchString(), groups);
+                searchFrame.NavigationService.Navigate(page);
+            }
+            catch (Exception ex)
+            {
+                System.Diagnostics.Trace.WriteLine(ex.Message);
+            }
         }
 
         #endregion

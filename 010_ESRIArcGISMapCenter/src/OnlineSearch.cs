@@ -142,6 +142,11 @@ namespace ESRI.ArcGIS.MapCenter
       catch (Exception)
       {
         //swallow exception and default to arcgis.com endpoint
+        if (m_baseUrl == null)
+          m_baseUrl = "http://www.arcgis.com";
+        aglUrl = m_baseUrl;
+        if (m_secureUrl == null)
+          m_secureUrl = "https://www.arcgisonline.com";
       }
       return aglUrl;
     }
@@ -555,7 +560,8 @@ namespace ESRI.ArcGIS.MapCenter
     {
       if (!IsSignedIn() && callback != null)
         callback.Invoke(this, new FindUserNameEventArgs());
-      FindUserName(m_user, callback, null);
+      else if (IsSignedIn())
+        FindUserName(m_user, callback, null);
     }
 
     /// <summary>
@@ -665,8 +671,20 @@ namespace ESRI.ArcGIS.MapCenter
             callback(e.Error);
           return;
         }
-        JavaScriptSerializer ser = new JavaScriptSerializer();
-        Organization org = ser.Deserialize<Organization>(e.Result);
+        Organization org = null;
+        try
+        {
+          JavaScriptSerializer ser = new JavaScriptSerializer();
+          org = ser.Deserialize<Organization>(e.Result);
+          if (org == null)
+            throw new FormatException();
+        }
+        catch (Exception ex)
+        {
+          if (callback != null)
+            callback(ex);
+          return;
+        }
 
         //NOTE: We can't test the token before the call, but the server will return Http.Unauthorized - so we can recall again using https.
         if (org.Error != null && org.Error.Code == 403 && !IsHttps)

@@ -307,9 +307,14 @@ namespace ESRI.ArcGIS.MapCenter.Tests
         public void ErrorsReachTheCallbacks()
         {
             var portal = new TestPortal();
+            // A page that is not JSON, such as a proxy's.
+            portal.Answer(Self, "<html>Proxy error</html>");
+            var search = Open(portal, null);
+            Assert.NotNull(Call<Exception>(cb => search.GetOrganization(cb)));
+            Assert.Null(search.Organization);
+
             // error.code 403: asked once more over https, which this portal doesn't speak.
             portal.Answer(Self, "{\"error\":{\"code\":403,\"message\":\"You do not have permissions to access this resource or perform this operation.\"}}");
-            var search = Open(portal, null);
             Assert.NotNull(Call<Exception>(cb => search.GetOrganization(cb)));
             Assert.True(search.IsHttps);
             Assert.StartsWith("https://127.0.0.1:", search.AGOLUrl);

@@ -198,7 +198,7 @@ namespace ESRI.ArcGIS.MapCenter
                         StringBuilder sb = new StringBuilder();
                         sb.AppendLine(ESRI.ArcGIS.MapCenter.Properties.Resources.ShareItemFailed);
                         sb.AppendLine();
-                        sb.AppendLine(args.Result.Error.Message);
+                        sb.AppendLine((args.Error != null) ? args.Error.Message : args.Result.Error.Message);
                         MessageBox.Show(sb.ToString(), ESRI.ArcGIS.MapCenter.Properties.Resources.ShareItem, MessageBoxButton.OK, MessageBoxImage.Hand);
                         return;
                     }
@@ -214,6 +214,9 @@ namespace ESRI.ArcGIS.MapCenter
         /// </summary>
         private bool ItemInGroupList(OnlineSearchGroupItem groupItem)
         {
+            if (_userItemResponse == null || _userItemResponse.Sharing == null || _userItemResponse.Sharing.groups == null)
+                return false;
+
             foreach (string group in _userItemResponse.Sharing.groups)
             {
                 if (groupItem.Id == group)

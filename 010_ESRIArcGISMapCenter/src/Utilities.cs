@@ -344,9 +344,8 @@ namespace ESRI.ArcGIS.MapCenter
                     Uri address = new Uri(response.Headers["Location"], UriKind.RelativeOrAbsolute);
                     if (!address.IsAbsoluteUri)
                     {
-                        // A relative Location is joined to the scheme, host and port of the
-                        // original request, which assumes the value starts with a slash.
-                        address = new Uri(request.RequestUri.GetLeftPart(UriPartial.Authority) + response.Headers["Location"], UriKind.Absolute);
+                        // A relative Location is resolved against the URI of the current hop.
+                        address = new Uri(response.ResponseUri, response.Headers["Location"]);
                     }
 
                     response.Close();
@@ -391,7 +390,7 @@ namespace ESRI.ArcGIS.MapCenter
                     Uri address = new Uri(response.Headers["Location"], UriKind.RelativeOrAbsolute);
                     if (!address.IsAbsoluteUri)
                     {
-                        address = new Uri(request.RequestUri.GetLeftPart(UriPartial.Authority) + response.Headers["Location"], UriKind.Absolute);
+                        address = new Uri(response.ResponseUri, response.Headers["Location"]);
                     }
 
                     response.Close();

@@ -225,6 +225,27 @@ namespace ESRI.ArcGIS.MapCenter.Tests
         }
 
         [Fact]
+        public void ARelativeRedirectGoesToTheHostThatGaveIt()
+        {
+            using (var first = new TestPortal())
+            using (var second = new TestPortal())
+            {
+                first.Answer("/item.pkinfo", "302 " + second.Url + "moved");
+                second.Answer("/moved", "302 sharing/item.pkinfo");
+                second.Answer("/sharing/item.pkinfo", "{}");
+                var search = Open(first, null);
+                string file = Path.GetTempFileName();
+
+                var download = Call<System.ComponentModel.AsyncCompletedEventArgs>(cb => search.DownloadExternalFile(first.Url + "item.pkinfo", file, (s, e) => cb(e)));
+
+                Assert.Null(download.Error);
+                Assert.Equal("{}", File.ReadAllText(file));
+                File.Delete(file);
+                Assert.Equal(new[] { "/moved", "/sharing/item.pkinfo" }, second.Requests);
+            }
+        }
+
+        [Fact]
         public void FeaturedContentIsTheFeaturedGroupsRelatedItems()
         {
             using (var portal = new TestPortal())

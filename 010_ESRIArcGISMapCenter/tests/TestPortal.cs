@@ -9,7 +9,8 @@ using System.Threading;
 namespace ESRI.ArcGIS.MapCenter.Tests
 {
     /// <summary>
-    /// A portal on loopback: answers each path with the JSON set for it, and keeps the requests.
+    /// A portal on loopback: answers each path with the JSON or redirect set for it, and keeps the
+    /// requests.
     /// </summary>
     internal sealed class TestPortal : IDisposable
     {
@@ -62,6 +63,13 @@ namespace ESRI.ArcGIS.MapCenter.Tests
                     Requests.Add(context.Request.Url.PathAndQuery);
                     if (!_answers.TryGetValue(context.Request.Url.AbsolutePath, out json))
                         json = "{\"error\":{\"code\":400,\"message\":\"Invalid URL\"}}";
+                }
+                // An answer "302 <location>" redirects there.
+                if (json.StartsWith("302 "))
+                {
+                    context.Response.StatusCode = 302;
+                    context.Response.RedirectLocation = json.Substring(4);
+                    json = "";
                 }
                 byte[] body = Encoding.UTF8.GetBytes(json);
                 context.Response.ContentType = "application/json";

@@ -26,6 +26,7 @@ namespace ESRI.ArcGIS.MapCenter
         /// </summary>
         private bool _clearUsers = true;
         private OnlineSearchGroupItem _group;
+        private string _query;
         private SortableObservableCollection<OnlineSearchUser> _users = new SortableObservableCollection<OnlineSearchUser>();
         private ObservableCollection<OnlineSearchUser> _invites = new ObservableCollection<OnlineSearchUser>();
 
@@ -77,6 +78,7 @@ namespace ESRI.ArcGIS.MapCenter
             else
                 q = "((" + q + ") +(accountid:[0 TO \\{]))";
 
+            _query = q;
             _clearUsers = true;
             // Results are requested 100 at a time; FoundUsers requests further pages until the
             // reported total is reached.
@@ -125,9 +127,8 @@ namespace ESRI.ArcGIS.MapCenter
             if (usersresp.Total > usersresp.Start + usersresp.Num)
             {
                 _clearUsers = false;
-                // Later pages are built from the raw box text, without the accountid clause added
-                // for the first page.
-                string q = SearchTextBox.Text;
+                // Later pages reuse the first page's query, including its accountid clause.
+                string q = _query;
                 q += "&num=100";
                 q += "&start=" + (usersresp.Start + usersresp.Num).ToString();
                 MapCenterEnvironment.OnlineSearch.DoUserSearch(q, FoundUsers);
@@ -206,7 +207,7 @@ namespace ESRI.ArcGIS.MapCenter
         {
             // The dialog closes only when both the transport and the portal response report no
             // error; otherwise it stays open so the user can retry.
-            if (e.Error == null && e.result.Error == null)
+            if (e.Error == null && e.result != null && e.result.Error == null)
             {
                 DialogResult = true;
                 Close();
@@ -216,7 +217,8 @@ namespace ESRI.ArcGIS.MapCenter
             StringBuilder sb = new StringBuilder();
             sb.AppendLine(Properties.Resources.InviteUsersFailed);
             sb.AppendLine();
-            sb.AppendLine(e.result.Error.Message);
+            if (e.result != null && e.result.Error != null)
+                sb.AppendLine(e.result.Error.Message);
 
             MessageBox.Show(sb.ToString(), Properties.Resources.InviteUsers, MessageBoxButton.OK, MessageBoxImage.Error);
         }

@@ -353,7 +353,28 @@ namespace ESRI.ArcGIS.ArcGlobe
 /// </summary>
 public void Dispose()
 {
-	// Only finalization is suppressed; advised sinks are detached solely by the remove methods.
+	// Detaches every advised sink, releases the connection point and suppresses finalization.
+	lock (this)
+	{
+		try
+		{
+			if (m_ConnectionPoint != null)
+			{
+				for (int i = 0; i < m_aEventSinkHelpers.Count; i++)
+				{
+					IGMxDocumentEventsDisp_SinkHelper sinkHelper = m_aEventSinkHelpers[i] as IGMxDocumentEventsDisp_SinkHelper;
+					m_ConnectionPoint.Unadvise(sinkHelper.m_dwCookie);
+				}
+				object connectionPoint = m_ConnectionPoint;
+				m_ConnectionPoint = null;
+				m_aEventSinkHelpers = null;
+				System.Runtime.InteropServices.Marshal.ReleaseComObject(connectionPoint);
+			}
+		}
+		catch (Exception)
+		{
+		}
+	}
 	GC.SuppressFinalize(this);
 }
 }
@@ -636,7 +657,28 @@ public void Dispose()
 /// </summary>
 public void Dispose()
 {
-	// Only finalization is suppressed; sinks stay advised until their handlers are removed.
+	// Detaches every advised sink, releases the connection point and suppresses finalization.
+	lock (this)
+	{
+		try
+		{
+			if (m_ConnectionPoint != null)
+			{
+				for (int i = 0; i < m_aEventSinkHelpers.Count; i++)
+				{
+					IGMxDocumentEvents_SinkHelper sinkHelper = m_aEventSinkHelpers[i] as IGMxDocumentEvents_SinkHelper;
+					m_ConnectionPoint.Unadvise(sinkHelper.m_dwCookie);
+				}
+				object connectionPoint = m_ConnectionPoint;
+				m_ConnectionPoint = null;
+				m_aEventSinkHelpers = null;
+				System.Runtime.InteropServices.Marshal.ReleaseComObject(connectionPoint);
+			}
+		}
+		catch (Exception)
+		{
+		}
+	}
 	GC.SuppressFinalize(this);
 }
 }

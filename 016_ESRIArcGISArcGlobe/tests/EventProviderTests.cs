@@ -4,11 +4,11 @@ using Xunit;
 public class EventProviderTests
 {
 	// Every event reaches its subscribers with the document's arguments, and a handler's answer
-	// (OnContextMenu's) goes back to the document.
+	// (OnContextMenu's) goes back to the document; disposal detaches the sinks still advised.
 	[Fact]
-	public void GlobeDocumentEventsReachSubscribers()
+	public void GlobeDocumentEventsReachSubscribersUntilDisposal()
 	{
-		ConnectionPointDouble.CheckEvents<IGMxDocumentEventsDisp_Event>(new ConnectionPointDouble());
-		ConnectionPointDouble.CheckEvents<IGMxDocumentEvents_Event>(new ConnectionPointDouble());
+		ConnectionPointDouble.CheckEventsAndDisposal<IGMxDocumentEventsDisp_Event>();
+		ConnectionPointDouble.CheckEventsAndDisposal<IGMxDocumentEvents_Event>();
 	}
 }

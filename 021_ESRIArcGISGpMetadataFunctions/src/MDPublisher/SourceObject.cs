@@ -2,6 +2,7 @@ using System;
 using System.Collections.Generic;
 using System.IO;
 using System.Text;
+using System.Globalization;
 using System.Xml.XPath;
 using ESRI.ArcGIS.Geodatabase;
 using System.Collections;
@@ -463,14 +464,14 @@ namespace ESRI.ArcGIS.GpMetadataFunctions.MDPublisher
                 strCoord = propSet1.SimpleGetProperty(alt1);
                 if (null != strCoord && 0 < strCoord.Length)
                 {
-                    coord = Convert.ToDouble(strCoord);
+                    coord = Convert.ToDouble(strCoord, CultureInfo.InvariantCulture);
                 }
                 else
                 {
                     strCoord = propSet1.SimpleGetProperty(alt2);
                     if (null != strCoord && 0 < strCoord.Length)
                     {
-                        coord = Convert.ToDouble(strCoord);
+                        coord = Convert.ToDouble(strCoord, CultureInfo.InvariantCulture);
                     }
                     else
                     {

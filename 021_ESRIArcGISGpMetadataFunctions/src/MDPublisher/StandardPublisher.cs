@@ -351,6 +351,10 @@ namespace ESRI.ArcGIS.GpMetadataFunctions.MDPublisher
                 string[] files = Directory.GetFiles(strPath);
                 for (int i = 0 ; i < files.Length ; ++i)
                 {
+                    if (string.Equals(Path.GetFullPath(files[i]), Path.GetFullPath(filename), StringComparison.OrdinalIgnoreCase))
+                    {
+                        continue;
+                    }
                     _extractDatasets(files[i]);
                 }
             }

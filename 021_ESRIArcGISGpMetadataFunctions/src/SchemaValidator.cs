@@ -90,7 +90,7 @@ namespace ESRI.ArcGIS.GpMetadataFunctions
       param.DataType = new GPStringTypeClass() as IGPDataType;
       IGPString strDef2 = new GPStringClass();
       // The namespace is optional. When it is left empty, the empty text is passed on as the
-      // target namespace or as the DOCTYPE name.
+      // target namespace.
       strDef2.Value = "";      
       param.Value = strDef2 as IGPValue;
       param.Name = PARAM_NAME_NSURI;
@@ -237,7 +237,7 @@ namespace ESRI.ArcGIS.GpMetadataFunctions
           doc.XmlResolver = null;
           doc.LoadXml(mdXML);
           // add DTD into the xml
-          System.Xml.XmlDocumentType dTD = doc.CreateDocumentType(uri, null, url, null);
+          System.Xml.XmlDocumentType dTD = doc.CreateDocumentType(doc.DocumentElement.Name, null, url, null);
           // The DOCTYPE has to come before the root element to be valid, which is why it is
           // inserted before DocumentElement.
           doc.InsertBefore(dTD, doc.DocumentElement);

@@ -57,6 +57,7 @@ public class ToolJobTests
 	[InlineData("md.xsd", "", true, null)]
 	[InlineData("md.xsd", "", false, "invalid child element 'metainfo'")]
 	[InlineData("md.dtd", "metadata", true, null)]
+	[InlineData("md.dtd", "", true, null)]
 	[InlineData("md.dtd", "metadata", false, "invalid child element 'metainfo'")]
 	public void SchemaValidatorChecksAgainstXsdAndDtd(string schema, string nsuri, bool valid, string error)
 	{

@@ -197,15 +197,20 @@ namespace ESRI.ArcGIS.GpMetadataFunctions
 			}
 
 			// Synchronizing is only attempted on editable metadata; any exception it throws is
-			// swallowed and execution continues.
+			// reported as an error message.
 			if (sourceMetadata is IMetadataEdit && ((IMetadataEdit) sourceMetadata).CanEditMetadata)
 			{
 				try
 				{
 					sourceMetadata.Synchronize(action, 0);
 				}
-				catch (Exception) 
-				{}
+				catch (Exception ex) 
+				{
+					IGPMessage syncError = new GPMessageClass();
+					syncError.Type = esriGPMessageType.esriGPMessageTypeError;
+					syncError.Description = ex.Message;
+					messages.Add(syncError);
+				}
 			}
 
 			// Update GPItemInfo in ArcCatalog.

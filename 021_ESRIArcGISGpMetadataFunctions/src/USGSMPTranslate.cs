@@ -402,7 +402,7 @@ namespace ESRI.ArcGIS.GpMetadataFunctions {
 			}
 
 			// wait until the MP program runs to completion
-			mpProcess.WaitForExit(5 * 1000);
+			mpProcess.WaitForExit();
 
 
 			// the mp-tool may have returned some errors to the error-file

@@ -1,5 +1,6 @@
 using System;
 using System.Collections.Generic;
+using System.Globalization;
 using System.IO;
 using System.Linq;
 using System.Reflection;
@@ -183,15 +184,24 @@ public class ToolJobTests
 		Assert.Empty(Directory.GetFiles(dir, "bad_*"));
 	}
 
-	[Fact]
-	public void MdPublisherPublishesToTheCatalogueServer()
+	[Theory]
+	[InlineData("en-US", false)]
+	// The coordinates are read alike where the decimal separator is a comma.
+	[InlineData("de-DE", false)]
+	// A folder is published once, through its metadata.xml.
+	[InlineData("en-US", true)]
+	public void MdPublisherPublishesToTheCatalogueServer(string culture, bool folder)
 	{
-		string source = Gp.Write(dir, "roads.xml", Gp.Roads.Replace("</idinfo>", "<spdom><bounding><westbc>-120.5</westbc><eastbc>-119</eastbc><northbc>35.25</northbc><southbc>34</southbc></bounding></spdom></idinfo>")
+		string source = Gp.Write(dir, folder ? "metadata.xml" : "roads.xml", Gp.Roads.Replace("</idinfo>", "<spdom><bounding><westbc>-120.5</westbc><eastbc>-119</eastbc><northbc>35.25</northbc><southbc>34</southbc></bounding></spdom></idinfo>")
 			.Replace("</metadata>", "<distinfo><resdesc>downloadable data</resdesc></distinfo></metadata>"));
 		string publisher = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Publishers", "ArcXMLPublisher.xml");
 		using (CatalogueServer.Server server = new CatalogueServer.Server())
 		{
-			IGPMessages messages = Gp.Run("MDPublisher", "source=" + source, "publisher=" + publisher, "url=" + server.Url);
+			CultureInfo before = CultureInfo.CurrentCulture;
+			CultureInfo.CurrentCulture = new CultureInfo(culture);
+			IGPMessages messages;
+			try { messages = Gp.Run("MDPublisher", "source=" + (folder ? dir : source), "publisher=" + publisher, "url=" + server.Url); }
+			finally { CultureInfo.CurrentCulture = before; }
 
 			Assert.Equal("", Gp.Errors(messages) + Gp.Text(messages, esriGPMessageType.esriGPMessageTypeWarning));
 			KeyValuePair<string, XmlElement> stored = Assert.Single(server.Documents);

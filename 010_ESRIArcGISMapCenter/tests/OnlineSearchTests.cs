@@ -225,6 +225,27 @@ namespace ESRI.ArcGIS.MapCenter.Tests
         }
 
         [Fact]
+        public void ARelativeRedirectGoesToTheHostThatGaveIt()
+        {
+            using (var first = new TestPortal())
+            using (var second = new TestPortal())
+            {
+                first.Answer("/item.pkinfo", "302 " + second.Url + "moved");
+                second.Answer("/moved", "302 sharing/item.pkinfo");
+                second.Answer("/sharing/item.pkinfo", "{}");
+                var search = Open(first, null);
+                string file = Path.GetTempFileName();
+
+                var download = Call<System.ComponentModel.AsyncCompletedEventArgs>(cb => search.DownloadExternalFile(first.Url + "item.pkinfo", file, (s, e) => cb(e)));
+
+                Assert.Null(download.Error);
+                Assert.Equal("{}", File.ReadAllText(file));
+                File.Delete(file);
+                Assert.Equal(new[] { "/moved", "/sharing/item.pkinfo" }, second.Requests);
+            }
+        }
+
+        [Fact]
         public void FeaturedContentIsTheFeaturedGroupsRelatedItems()
         {
             using (var portal = new TestPortal())
@@ -307,9 +328,14 @@ namespace ESRI.ArcGIS.MapCenter.Tests
         public void ErrorsReachTheCallbacks()
         {
             var portal = new TestPortal();
+            // A page that is not JSON, such as a proxy's.
+            portal.Answer(Self, "<html>Proxy error</html>");
+            var search = Open(portal, null);
+            Assert.NotNull(Call<Exception>(cb => search.GetOrganization(cb)));
+            Assert.Null(search.Organization);
+
             // error.code 403: asked once more over https, which this portal doesn't speak.
             portal.Answer(Self, "{\"error\":{\"code\":403,\"message\":\"You do not have permissions to access this resource or perform this operation.\"}}");
-            var search = Open(portal, null);
             Assert.NotNull(Call<Exception>(cb => search.GetOrganization(cb)));
             Assert.True(search.IsHttps);
             Assert.StartsWith("https://127.0.0.1:", search.AGOLUrl);

@@ -125,9 +125,9 @@ namespace ESRI.ArcGIS.SystemUtility
 			}
 		}
 		}
-		public IWorkspaceEvents_EventProvider(Object A_1)
+		public IWorkspaceEvents_EventProvider(Object connectionPointContainer)
 		{
-			m_wkConnectionPointContainer = new System.WeakReference((IConnectionPointContainer)A_1, false);
+			m_wkConnectionPointContainer = new System.WeakReference((IConnectionPointContainer)connectionPointContainer, false);
 		}
 		// Unadvises every sink still held and drops it with the connection point; Dispose runs this
 		// through reflection. What the source does not accept is dropped, as disposal must not throw.

@@ -299,12 +299,12 @@ namespace ESRI.ArcGIS.ArcScan
 			}
 		}
 		}
-		public IVectorizationEvents_EventProvider(Object A_1)
+		public IVectorizationEvents_EventProvider(Object connectionPointContainer)
 		{
-			// The cast throws InvalidCastException if A_1 is not a connection point container.
+			// The cast throws InvalidCastException if the argument is not a connection point container.
 			// With trackResurrection false, the reference is cleared as soon as the source becomes
 			// unreachable.
-			m_wkConnectionPointContainer = new System.WeakReference((IConnectionPointContainer)A_1, false);
+			m_wkConnectionPointContainer = new System.WeakReference((IConnectionPointContainer)connectionPointContainer, false);
 		}
 		// Unadvises every sink still held and drops it with the connection point; Dispose runs this
 		// through reflection. What the source does not accept is dropped, as disposal must not throw.

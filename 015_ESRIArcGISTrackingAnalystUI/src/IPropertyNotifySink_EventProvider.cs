@@ -149,9 +149,9 @@ namespace ESRI.ArcGIS.TrackingAnalystUI
 		//
 		// For internal use only.
 		//
-		public IPropertyNotifySink_EventProvider(Object A_1)
+		public IPropertyNotifySink_EventProvider(Object connectionPointContainer)
 		{
-			m_wkConnectionPointContainer = new System.WeakReference((System.Runtime.InteropServices.ComTypes.IConnectionPointContainer) A_1, false);
+			m_wkConnectionPointContainer = new System.WeakReference((System.Runtime.InteropServices.ComTypes.IConnectionPointContainer) connectionPointContainer, false);
 		}
 
 		//

@@ -98,9 +98,9 @@ namespace ESRI.ArcGIS.TrackingAnalystUI
 		//
 		// For internal use only.
 		//
-		public _IAnimationToolEvents_EventProvider(Object A_1)
+		public _IAnimationToolEvents_EventProvider(Object connectionPointContainer)
 		{
-			m_wkConnectionPointContainer = new System.WeakReference((System.Runtime.InteropServices.ComTypes.IConnectionPointContainer) A_1, false);
+			m_wkConnectionPointContainer = new System.WeakReference((System.Runtime.InteropServices.ComTypes.IConnectionPointContainer) connectionPointContainer, false);
 		}
 
 		//

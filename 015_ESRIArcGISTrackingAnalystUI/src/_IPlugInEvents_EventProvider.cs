@@ -147,12 +147,12 @@ namespace ESRI.ArcGIS.TrackingAnalystUI
 		//
 		// For internal use only.
 		//
-		public _IPlugInEvents_EventProvider(Object A_1)
+		public _IPlugInEvents_EventProvider(Object connectionPointContainer)
 		{
 			// Only a weak reference to the container is kept, so this provider does not keep the
 			// native object alive. An argument that is not a connection point container fails the
 			// cast here.
-			m_wkConnectionPointContainer = new System.WeakReference((System.Runtime.InteropServices.ComTypes.IConnectionPointContainer) A_1, false);
+			m_wkConnectionPointContainer = new System.WeakReference((System.Runtime.InteropServices.ComTypes.IConnectionPointContainer) connectionPointContainer, false);
 		}
 
 		//

@@ -243,12 +243,12 @@ namespace ESRI.ArcGIS.CartoUI
         }
 
         /// <summary>
-        /// A_1 must implement IConnectionPointContainer. Otherwise the cast throws here, not at the
+        /// The argument must implement IConnectionPointContainer. Otherwise the cast throws here, not at the
         /// first subscription.
         /// </summary>
-        public IDataGraphTEvents_EventProvider(object A_1)
+        public IDataGraphTEvents_EventProvider(object connectionPointContainer)
         {
-            this.m_wkConnectionPointContainer = new WeakReference((IConnectionPointContainer) A_1, false);
+            this.m_wkConnectionPointContainer = new WeakReference((IConnectionPointContainer) connectionPointContainer, false);
         }
 
         /// <summary>

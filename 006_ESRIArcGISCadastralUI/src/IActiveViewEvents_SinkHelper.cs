@@ -17,11 +17,11 @@ public sealed class IActiveViewEvents_SinkHelper : ESRI.ArcGIS.Carto.IActiveView
   public IActiveViewEvents_SpatialReferenceChangedEventHandler m_SpatialReferenceChangedDelegate;
   public int m_dwCookie;
 
-  public void AfterDraw(ESRI.ArcGIS.Display.IDisplay A_1, ESRI.ArcGIS.Carto.esriViewDrawPhase A_2)
+  public void AfterDraw(ESRI.ArcGIS.Display.IDisplay Display, ESRI.ArcGIS.Carto.esriViewDrawPhase phase)
   {
     if ((m_AfterDrawDelegate != null))
     {
-      m_AfterDrawDelegate(A_1, A_2);
+      m_AfterDrawDelegate(Display, phase);
       return;
     }
   }

@@ -54,22 +54,22 @@ namespace ESRI.ArcGIS.CadastralUI
         /// <summary>
         /// The editor passes the layer argument through unchanged; a null layer is forwarded as is.
         /// </summary>
-        public void OnFabricLayerChanged(ICadastralFabricLayer A_1)
+        public void OnFabricLayerChanged(ICadastralFabricLayer pFabricLayer)
         {
             // Reads the field once per call, so a handler cleared between calls just stops
             // receiving events.
             if (!object.Equals(this.m_OnFabricLayerChangedDelegate, null))
             {
-                this.m_OnFabricLayerChangedDelegate(A_1);
+                this.m_OnFabricLayerChangedDelegate(pFabricLayer);
                 return;
             }
         }
 
-        public void OnJobChanged(string A_1)
+        public void OnJobChanged(string job)
         {
             if (!object.Equals(this.m_OnJobChangedDelegate, null))
             {
-                this.m_OnJobChangedDelegate(A_1);
+                this.m_OnJobChangedDelegate(job);
                 return;
             }
         }
@@ -87,11 +87,11 @@ namespace ESRI.ArcGIS.CadastralUI
         /// The flag reaches the handler unchanged, and no value is handed back to the editor from
         /// here.
         /// </summary>
-        public void OnBeforeStopEditingFabric(bool A_1)
+        public void OnBeforeStopEditingFabric(bool Save)
         {
             if (!object.Equals(this.m_OnBeforeStopEditingFabricDelegate, null))
             {
-                this.m_OnBeforeStopEditingFabricDelegate(A_1);
+                this.m_OnBeforeStopEditingFabricDelegate(Save);
                 return;
             }
         }

@@ -38,9 +38,9 @@ namespace ESRI.ArcGIS.CadastralUI
         /// The delegate's result goes back to the caller; with no delegate the method returns
         /// false.
         /// </summary>
-        public bool OnContextMenu(int A_1, int A_2)
+        public bool OnContextMenu(int x, int y)
         {
-            if (m_OnContextMenuDelegate != null) return m_OnContextMenuDelegate(A_1, A_2);
+            if (m_OnContextMenuDelegate != null) return m_OnContextMenuDelegate(x, y);
             return false;
         }
         public void NewDocument()

@@ -16,21 +16,21 @@ public sealed class IMapEvents_SinkHelper : ESRI.ArcGIS.Carto.IMapEvents
   /// </summary>
   public int m_dwCookie;
 
-  public void VersionChanged(ESRI.ArcGIS.Geodatabase.IVersion A_1, ESRI.ArcGIS.Geodatabase.IVersion A_2)
+  public void VersionChanged(ESRI.ArcGIS.Geodatabase.IVersion oldVersion, ESRI.ArcGIS.Geodatabase.IVersion newVersion)
   {
     if ((m_VersionChangedDelegate != null))
     {
       // Both arguments go to the handler unchanged, with no null check on them.
-      m_VersionChangedDelegate(A_1, A_2);
+      m_VersionChangedDelegate(oldVersion, newVersion);
       return;
     }
   }
 
-  public void FeatureClassChanged(ESRI.ArcGIS.Geodatabase.IFeatureClass A_1, ESRI.ArcGIS.Geodatabase.IFeatureClass A_2)
+  public void FeatureClassChanged(ESRI.ArcGIS.Geodatabase.IFeatureClass oldClass, ESRI.ArcGIS.Geodatabase.IFeatureClass newClass)
   {
     if ((m_FeatureClassChangedDelegate != null))
     {
-      m_FeatureClassChangedDelegate(A_1, A_2);
+      m_FeatureClassChangedDelegate(oldClass, newClass);
       return;
     }
   }

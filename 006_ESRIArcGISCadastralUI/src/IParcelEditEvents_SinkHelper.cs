@@ -20,11 +20,11 @@ public sealed class IParcelEditEvents_SinkHelper : IParcelEditEvents
   /// </summary>
   public int m_dwCookie;
 
-  public void OnStartParcelEditing(esriParcelEditMode A_1)
+  public void OnStartParcelEditing(esriParcelEditMode eParcelEditMode)
   {
     if ((m_OnStartParcelEditingDelegate != null))
     {
-      m_OnStartParcelEditingDelegate(A_1);
+      m_OnStartParcelEditingDelegate(eParcelEditMode);
       return;
     }
   }
@@ -32,11 +32,11 @@ public sealed class IParcelEditEvents_SinkHelper : IParcelEditEvents
   /// <summary>
   /// The flag is passed through unchanged; this sink gives it no meaning.
   /// </summary>
-  public void OnBeforeStopParcelEditing(bool A_1)
+  public void OnBeforeStopParcelEditing(bool Save)
   {
     if ((m_OnBeforeStopParcelEditingDelegate != null))
     {
-      m_OnBeforeStopParcelEditingDelegate(A_1);
+      m_OnBeforeStopParcelEditingDelegate(Save);
       return;
     }
   }
@@ -50,11 +50,11 @@ public sealed class IParcelEditEvents_SinkHelper : IParcelEditEvents
     }
   }
 
-  public void OnBeforeSwitchParcelEditMode(esriParcelEditMode A_1)
+  public void OnBeforeSwitchParcelEditMode(esriParcelEditMode eParcelEditMode)
   {
     if ((m_OnBeforeSwitchParcelEditModeDelegate != null))
     {
-      m_OnBeforeSwitchParcelEditModeDelegate(A_1);
+      m_OnBeforeSwitchParcelEditModeDelegate(eParcelEditMode);
       return;
     }
   }
@@ -71,11 +71,11 @@ public sealed class IParcelEditEvents_SinkHelper : IParcelEditEvents
   /// <summary>
   /// Only event here that returns a value: the handler's result goes back to the caller.
   /// </summary>
-  public object OnGridCellEdit(int A_1, int A_2, object A_3)
+  public object OnGridCellEdit(int Row, int Column, object inValue)
   {
     // With no handler attached, null is returned, so callers must accept null.
     if ((m_OnGridCellEditDelegate != null))
-      return m_OnGridCellEditDelegate(A_1, A_2, A_3);
+      return m_OnGridCellEditDelegate(Row, Column, inValue);
     else
       return null;
   }

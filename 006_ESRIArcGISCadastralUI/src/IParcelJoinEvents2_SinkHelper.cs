@@ -41,16 +41,16 @@ namespace ESRI.ArcGIS.CadastralUI
     /// <summary>
     /// The integer argument is forwarded to the handler unchanged.
     /// </summary>
-    public void OnStartJoining(int A_1)
+    public void OnStartJoining(int hResStartJoin)
     {
       if (this.m_OnStartJoiningDelegate != null)
-        this.m_OnStartJoiningDelegate(A_1);
+        this.m_OnStartJoiningDelegate(hResStartJoin);
     }
 
-    public void OnEndJoining(int A_1)
+    public void OnEndJoining(int hResStopJoin)
     {
       if (this.m_OnEndJoiningDelegate != null)
-        this.m_OnEndJoiningDelegate(A_1);
+        this.m_OnEndJoiningDelegate(hResStopJoin);
     }
   }
 }

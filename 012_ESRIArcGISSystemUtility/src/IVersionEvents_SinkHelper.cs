@@ -20,10 +20,10 @@ namespace ESRI.ArcGIS.SystemUtility
             {m_OnRefreshVersionDelegate();return ;}
 
         }
-        public void OnConflictsDetected(ref bool A_1, ref bool A_2, ref string A_3)
+        public void OnConflictsDetected(ref bool conflictsRemoved, ref bool errorOccurred, ref string errorString)
         {
             if (m_OnConflictsDetectedDelegate != null)
-            {m_OnConflictsDetectedDelegate(ref A_1, ref A_2, ref A_3);return ;}
+            {m_OnConflictsDetectedDelegate(ref conflictsRemoved, ref errorOccurred, ref errorString);return ;}
 
         }
         internal IVersionEvents_SinkHelper()

@@ -19,16 +19,16 @@ namespace ESRI.ArcGIS.SystemUtility
         public IWorkspaceEditEvents_OnRedoEditOperationEventHandler m_OnRedoEditOperationDelegate;
         public int m_dwCookie;
 
-        public void OnStartEditing(bool A_1)
+        public void OnStartEditing(bool withUndoRedo)
         {
             if (m_OnStartEditingDelegate != null)
-            {m_OnStartEditingDelegate(A_1);return ;}
+            {m_OnStartEditingDelegate(withUndoRedo);return ;}
 
         }
-        public void OnStopEditing(bool A_1)
+        public void OnStopEditing(bool saveEdits)
         {
             if (m_OnStopEditingDelegate != null)
-            {m_OnStopEditingDelegate(A_1);return ;}
+            {m_OnStopEditingDelegate(saveEdits);return ;}
 
         }
         public void OnStartEditOperation()

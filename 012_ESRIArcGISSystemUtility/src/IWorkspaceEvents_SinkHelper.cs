@@ -14,16 +14,16 @@ namespace ESRI.ArcGIS.SystemUtility
         public IWorkspaceEvents_OnDeleteDatasetEventHandler m_OnDeleteDatasetDelegate;
         public int m_dwCookie;
 
-        public void OnCreateDataset(ESRI.ArcGIS.Geodatabase.IDataset A_1)
+        public void OnCreateDataset(ESRI.ArcGIS.Geodatabase.IDataset Dataset)
         {
             if (m_OnCreateDatasetDelegate != null)
-            {m_OnCreateDatasetDelegate(A_1);return ;}
+            {m_OnCreateDatasetDelegate(Dataset);return ;}
 
         }
-        public void OnDeleteDataset(ESRI.ArcGIS.Geodatabase.IDataset A_1)
+        public void OnDeleteDataset(ESRI.ArcGIS.Geodatabase.IDataset Dataset)
         {
             if (m_OnDeleteDatasetDelegate != null)
-            {m_OnDeleteDatasetDelegate(A_1);return ;}
+            {m_OnDeleteDatasetDelegate(Dataset);return ;}
 
         }
         internal IWorkspaceEvents_SinkHelper()

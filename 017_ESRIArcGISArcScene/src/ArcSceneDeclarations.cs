@@ -187,9 +187,9 @@ namespace ESRI.ArcGIS.ArcScene
         public ISxDocumentEventsDisp_VBAResetEventHandler m_VBAResetDelegate;
         public int m_dwCookie;
 
-        public bool OnContextMenu(int A_1, int A_2)
+        public bool OnContextMenu(int x, int y)
         {
-            if (m_OnContextMenuDelegate != null) return m_OnContextMenuDelegate(A_1, A_2);
+            if (m_OnContextMenuDelegate != null) return m_OnContextMenuDelegate(x, y);
             return false;
         }
         public void NewDocument()
@@ -237,9 +237,9 @@ namespace ESRI.ArcGIS.ArcScene
         public ISxDocumentEvents_CloseDocumentEventHandler m_CloseDocumentDelegate;
         public int m_dwCookie;
 
-        public bool OnContextMenu(int A_1, int A_2)
+        public bool OnContextMenu(int x, int y)
         {
-            if (m_OnContextMenuDelegate != null) return m_OnContextMenuDelegate(A_1, A_2);
+            if (m_OnContextMenuDelegate != null) return m_OnContextMenuDelegate(x, y);
             return false;
         }
         public void NewDocument()

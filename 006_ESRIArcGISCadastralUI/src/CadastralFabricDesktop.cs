@@ -129,7 +129,7 @@ namespace ESRI.ArcGIS.CadastralUI
 
 			Guid gEvent = new Guid(new byte[] {0xCC, 0x32, 0xDB, 0x6E, 0x58, 0x70, 0x48, 0x44, 0x97, 0xEA, 0xF6, 0xD9, 0x09, 0xF3, 0x0A, 0x28});
 			((IConnectionPointContainer)m_wkConnectionPointContainer.Target).FindConnectionPoint(ref gEvent, out pICP);
-			m_ConnectionPoint = (IConnectionPoint) pICP;
+			m_ConnectionPoint = pICP;
 
 			m_aEventSinkHelpers = new System.Collections.ArrayList();
 		}
@@ -487,7 +487,7 @@ namespace ESRI.ArcGIS.CadastralUI
 
 			Guid gEvent = new Guid(new byte[] {0x69, 0xA0, 0x14, 0xF5, 0x4F, 0xBD, 0x56, 0x44, 0x9F, 0xA0, 0xA8, 0x38, 0xF4, 0x1F, 0x66, 0x9B});
 			((IConnectionPointContainer)m_wkConnectionPointContainer.Target).FindConnectionPoint(ref gEvent, out pICP);
-			m_ConnectionPoint = (IConnectionPoint) pICP;
+			m_ConnectionPoint = pICP;
 
 			m_aEventSinkHelpers = new System.Collections.ArrayList();
 		}

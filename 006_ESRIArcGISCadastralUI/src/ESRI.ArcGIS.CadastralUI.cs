@@ -45,7 +45,7 @@ namespace ESRI.ArcGIS.CadastralUI
 			// has to match the interface the sink helper implements.
 			Guid eventsGuid = new Guid (new byte [] {116, 86, 213, 4, 198, 39, 1, 79, 142, 12, 105, 6, 249, 33, 19, 33});
 			((IConnectionPointContainer) m_wkConnectionPointContainer.Target).FindConnectionPoint (ref eventsGuid, out connectionPoint);
-			m_ConnectionPoint = (IConnectionPoint) connectionPoint;
+			m_ConnectionPoint = connectionPoint;
 			m_aEventSinkHelpers = new System.Collections.ArrayList ();
 		}
 
@@ -328,7 +328,7 @@ namespace ESRI.ArcGIS.CadastralUI
 			// the editor sink helper implements.
 			Guid eventsGuid = new Guid (new byte [] {149, 119, 38, 251, 66, 141, 161, 65, 184, 165, 35, 39, 57, 18, 141, 169});
 			((IConnectionPointContainer) m_wkConnectionPointContainer.Target).FindConnectionPoint (ref eventsGuid, out connectionPoint);
-			m_ConnectionPoint = (IConnectionPoint) connectionPoint;
+			m_ConnectionPoint = connectionPoint;
 			m_aEventSinkHelpers = new System.Collections.ArrayList ();
 		}
 

@@ -22,7 +22,7 @@ namespace ESRI.ArcGIS.CadastralUI
 			// The IID that the source interface's type declares.
 			Guid IID_IActiveViewEvents = typeof(ESRI.ArcGIS.Carto.IActiveViewEvents).GUID;
 			((IConnectionPointContainer)m_wkConnectionPointContainer.Target).FindConnectionPoint(ref IID_IActiveViewEvents, out pConnectionPoint);
-			m_ConnectionPoint = (IConnectionPoint)pConnectionPoint;
+			m_ConnectionPoint = pConnectionPoint;
 			m_aEventSinkHelpers = new ArrayList();
 		}
 

@@ -32,7 +32,7 @@ namespace ESRI.ArcGIS.CadastralUI
 			// yields no connection point to advise on.
 			Guid IID_IDocumentEvents_Event = new Guid("{6DB7C4BD-0A7C-11D1-86AA-0000F8751720}");
 			((IConnectionPointContainer)m_wkConnectionPointContainer.Target).FindConnectionPoint(ref IID_IDocumentEvents_Event, out pConnectionPoint);
-			m_ConnectionPoint = (IConnectionPoint)pConnectionPoint;
+			m_ConnectionPoint = pConnectionPoint;
 
 			// A fresh list is paired with every new connection point, so cookies from a released
 			// connection point are never unadvised on a new one.

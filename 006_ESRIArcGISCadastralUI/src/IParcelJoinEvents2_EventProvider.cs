@@ -48,7 +48,7 @@ namespace ESRI.ArcGIS.CadastralUI {
                         35,
                         168});
             ((System.Runtime.InteropServices.ComTypes.IConnectionPointContainer)(this.m_wkConnectionPointContainer.Target)).FindConnectionPoint(ref pIID, out pConnectionPoint);
-            this.m_ConnectionPoint = ((System.Runtime.InteropServices.ComTypes.IConnectionPoint)(pConnectionPoint));
+            this.m_ConnectionPoint = pConnectionPoint;
             // A new list replaces the one dropped on the last removal, so stale helpers are never
             // reused.
             this.m_aEventSinkHelpers = new System.Collections.ArrayList();

@@ -48,7 +48,7 @@ namespace ESRI.ArcGIS.CadastralUI {
                         91,
                         16});
             ((System.Runtime.InteropServices.ComTypes.IConnectionPointContainer)(this.m_wkConnectionPointContainer.Target)).FindConnectionPoint(ref pIID, out pConnectionPoint);
-            this.m_ConnectionPoint = ((System.Runtime.InteropServices.ComTypes.IConnectionPoint)(pConnectionPoint));
+            this.m_ConnectionPoint = pConnectionPoint;
             // A fresh list is needed because the previous one was dropped when the last
             // subscription went away.
             this.m_aEventSinkHelpers = new System.Collections.ArrayList();

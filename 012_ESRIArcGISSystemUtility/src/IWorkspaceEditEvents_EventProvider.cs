@@ -23,7 +23,7 @@ namespace ESRI.ArcGIS.SystemUtility
 			// The interface ID that the source interface's type declares.
 			System.Guid rIID = typeof(ESRI.ArcGIS.Geodatabase.IWorkspaceEditEvents).GUID;
 			((IConnectionPointContainer)m_wkConnectionPointContainer.Target).FindConnectionPoint(ref rIID, out tmp);
-			m_ConnectionPoint = (IConnectionPoint)tmp;
+			m_ConnectionPoint = tmp;
 			m_aEventSinkHelpers = new ArrayList();
 		}
 		// Add the given delegate to the delegate list for the OnStartEditing event

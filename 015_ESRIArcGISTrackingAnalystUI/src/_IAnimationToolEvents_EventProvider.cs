@@ -33,7 +33,7 @@ namespace ESRI.ArcGIS.TrackingAnalystUI
 
 			System.Runtime.InteropServices.ComTypes.IConnectionPointContainer oConnectionPointContainer = (System.Runtime.InteropServices.ComTypes.IConnectionPointContainer)m_wkConnectionPointContainer.Target;
 			oConnectionPointContainer.FindConnectionPoint(ref iid, out oConnectionPoint);
-			m_ConnectionPoint = (System.Runtime.InteropServices.ComTypes.IConnectionPoint) oConnectionPoint;
+			m_ConnectionPoint = oConnectionPoint;
 			m_aEventSinkHelpers = new ArrayList();
 		}
 		//

@@ -37,7 +37,7 @@ namespace ESRI.ArcGIS.ArcScene
 				(System.Runtime.InteropServices.ComTypes.IConnectionPointContainer) this.m_wkConnectionPointContainer.Target;
 
 			container.FindConnectionPoint(ref guid, out connectionPoint);
-			this.m_ConnectionPoint = (System.Runtime.InteropServices.ComTypes.IConnectionPoint) connectionPoint;
+			this.m_ConnectionPoint = connectionPoint;
 			
 			// The list and the connection point are set together here and cleared together on the
 			// last removal, so a non-null connection point always comes with a list.

@@ -37,7 +37,7 @@ namespace ESRI.ArcGIS.ArcScene
 				(System.Runtime.InteropServices.ComTypes.IConnectionPointContainer) this.m_wkConnectionPointContainer.Target;
 			
 			container.FindConnectionPoint(ref guid, out connectionPoint);
-			m_ConnectionPoint = (System.Runtime.InteropServices.ComTypes.IConnectionPoint) connectionPoint;
+			m_ConnectionPoint = connectionPoint;
 			// A new empty list for each connection. It is nulled in the same step as the
 			// connection point.
 			m_aEventSinkHelpers =

@@ -28,7 +28,7 @@ namespace ESRI.ArcGIS.CartoUI
             // Interface ID passed to FindConnectionPoint to select the event connection point.
             Guid riid = new Guid(new byte[] { 0x2c, 0x8d, 0x6d, 0xcd, 210, 0x5f, 0x62, 0x49, 0xba, 4, 0xbb, 0x38, 0x39, 0x34, 0xef, 200 });
             ((IConnectionPointContainer) this.m_wkConnectionPointContainer.Target).FindConnectionPoint(ref riid, out ppCP);
-            this.m_ConnectionPoint = (IConnectionPoint) ppCP;
+            this.m_ConnectionPoint = ppCP;
             this.m_aEventSinkHelpers = new ArrayList();
         }
 

@@ -35,7 +35,7 @@ namespace ESRI.ArcGIS.ArcGlobe
 			// Identifies the outgoing event interface whose connection point is requested from the
 			// container.
 			Guid guid = new Guid( new byte[]{
-				(byte)210, (byte)205, (byte)97, (byte)180, (byte)109, (byte)33, (byte)214, (byte)17, (byte)178, (byte)179, (byte)0, (byte)80, (byte)139, (byte)205, (byte)222, (byte)40} /* {B461CDD2-216D-11D6-B2B3-00508BCDDE28} */ );
+				210, 205, 97, 180, 109, 33, 214, 17, 178, 179, 0, 80, 139, 205, 222, 40} /* {B461CDD2-216D-11D6-B2B3-00508BCDDE28} */ );
 			((System.Runtime.InteropServices.ComTypes.IConnectionPointContainer)m_wkConnectionPointContainer.Target).FindConnectionPoint(ref guid, out icp);
 			m_ConnectionPoint = icp;
 			// The list is created together with the connection point, so the two fields are either
@@ -407,7 +407,7 @@ public void Dispose()
 		{
 			System.Runtime.InteropServices.ComTypes.IConnectionPoint icp = null;
 			Guid guid = new Guid( new byte[]{
-				(byte)213, (byte)205, (byte)97, (byte)180, (byte)109, (byte)33, (byte)214, (byte)17, (byte)178, (byte)179, (byte)0, (byte)80, (byte)139, (byte)205, (byte)222, (byte)40} /* {B461CDD5-216D-11D6-B2B3-00508BCDDE28} */ );
+				213, 205, 97, 180, 109, 33, 214, 17, 178, 179, 0, 80, 139, 205, 222, 40} /* {B461CDD5-216D-11D6-B2B3-00508BCDDE28} */ );
 			((System.Runtime.InteropServices.ComTypes.IConnectionPointContainer)m_wkConnectionPointContainer.Target).FindConnectionPoint(ref guid, out icp);
 			m_ConnectionPoint = icp;
 			// Created together with the connection point, so both fields are either set or null.

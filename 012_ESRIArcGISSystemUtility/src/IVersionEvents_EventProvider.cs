@@ -23,7 +23,7 @@ namespace ESRI.ArcGIS.SystemUtility
 			// The interface ID that the source interface's type declares.
 			System.Guid rIID = typeof(ESRI.ArcGIS.Geodatabase.IVersionEvents).GUID;
 			((IConnectionPointContainer)m_wkConnectionPointContainer.Target).FindConnectionPoint(ref rIID, out tmp);
-			m_ConnectionPoint = (IConnectionPoint)tmp;
+			m_ConnectionPoint = tmp;
 			m_aEventSinkHelpers = new ArrayList();
 		}
 		// Add the given delegate to the delegate list for the OnRefreshVersion event
@@ -125,9 +125,9 @@ namespace ESRI.ArcGIS.SystemUtility
 			}
 		}
 		}
-		public IVersionEvents_EventProvider(Object A_1)
+		public IVersionEvents_EventProvider(Object connectionPointContainer)
 		{
-			m_wkConnectionPointContainer = new System.WeakReference((IConnectionPointContainer)A_1, false);
+			m_wkConnectionPointContainer = new System.WeakReference((IConnectionPointContainer)connectionPointContainer, false);
 		}
 		// Unadvises every sink still held and drops it with the connection point; Dispose runs this
 		// through reflection. What the source does not accept is dropped, as disposal must not throw.

@@ -33,7 +33,7 @@ namespace ESRI.ArcGIS.TrackingAnalystUI
 
 			System.Runtime.InteropServices.ComTypes.IConnectionPointContainer oConnectionPointContainer = (System.Runtime.InteropServices.ComTypes.IConnectionPointContainer)m_wkConnectionPointContainer.Target;
 			oConnectionPointContainer.FindConnectionPoint(ref iid, out oConnectionPoint);
-			m_ConnectionPoint = (System.Runtime.InteropServices.ComTypes.IConnectionPoint) oConnectionPoint;
+			m_ConnectionPoint = oConnectionPoint;
 			m_aEventSinkHelpers = new ArrayList();
 		}
 		//
@@ -147,12 +147,12 @@ namespace ESRI.ArcGIS.TrackingAnalystUI
 		//
 		// For internal use only.
 		//
-		public _IPlugInEvents_EventProvider(Object A_1)
+		public _IPlugInEvents_EventProvider(Object connectionPointContainer)
 		{
 			// Only a weak reference to the container is kept, so this provider does not keep the
 			// native object alive. An argument that is not a connection point container fails the
 			// cast here.
-			m_wkConnectionPointContainer = new System.WeakReference((System.Runtime.InteropServices.ComTypes.IConnectionPointContainer) A_1, false);
+			m_wkConnectionPointContainer = new System.WeakReference((System.Runtime.InteropServices.ComTypes.IConnectionPointContainer) connectionPointContainer, false);
 		}
 
 		//

@@ -78,7 +78,7 @@ namespace ESRI.ArcGIS.ServerTools
         private string ResolveDirectory()
         {
             // Resolve the toolbox install directory.
-            string sProd = "[SYSTEMTOOLBOXLOCATION]";
+            string sTbxLocation = "[SYSTEMTOOLBOXLOCATION]";
             System.Reflection.Assembly currentAssembly = System.Reflection.Assembly.GetExecutingAssembly();
             string filePath = currentAssembly.Location + ".config";
             System.IO.FileInfo fileInfo = new System.IO.FileInfo(filePath);
@@ -90,9 +90,9 @@ namespace ESRI.ArcGIS.ServerTools
                 xmlDoc.Load(filePath);
                 System.Xml.XmlNode xmlNode = xmlDoc.SelectSingleNode("configuration/toolbox");
                 if (xmlNode != null)
-                    sProd = xmlNode.Attributes["directory"].Value;
+                    sTbxLocation = xmlNode.Attributes["directory"].Value;
             }
-            return sProd;
+            return sTbxLocation;
         }
     }
 }

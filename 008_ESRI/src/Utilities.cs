@@ -59,7 +59,7 @@ partial class Utilities
     {
         // Returns IntPtr.Zero when either the wrapper or the outer unknown is null, so callers
         // must test for zero rather than expect an exception.
-        if (rcw != null && null != (void*)pOuter)
+        if (rcw != null && null != pOuter)
         {
             IntPtr ptrOuter = new IntPtr(pOuter);
             return Marshal.CreateAggregatedObject(ptrOuter, rcw);
@@ -95,17 +95,17 @@ partial class Utilities
     {
         // Reads the 16 bytes as a 4-byte field, 2-byte fields at offsets 4 and 6, then single
         // bytes 8 to 15, in host byte order. guid must point at 16 readable bytes.
-        Guid id = new Guid((int)(*(Int32*)guid),
-                              (Int16)(*(Int16*)((byte*)guid + 4)),
-                              (Int16)(*(Int16*)((byte*)guid + 6)),
-                              (byte)(*(byte*)((byte*)guid + 8)),  
-                              (byte)(*(byte*)((byte*)guid + 9)),
-                              (byte)(*(byte*)((byte*)guid + 10)),
-                              (byte)(*(byte*)((byte*)guid + 11)),
-                              (byte)(*(byte*)((byte*)guid + 12)),
-                              (byte)(*(byte*)((byte*)guid + 13)),
-                              (byte)(*(byte*)((byte*)guid + 14)),
-                              (byte)(*(byte*)((byte*)guid + 15)));
+        Guid id = new Guid(*(Int32*)guid,
+                              *(Int16*)((byte*)guid + 4),
+                              *(Int16*)((byte*)guid + 6),
+                              *((byte*)guid + 8),  
+                              *((byte*)guid + 9),
+                              *((byte*)guid + 10),
+                              *((byte*)guid + 11),
+                              *((byte*)guid + 12),
+                              *((byte*)guid + 13),
+                              *((byte*)guid + 14),
+                              *((byte*)guid + 15));
         return id;
     }
 
@@ -122,7 +122,7 @@ partial class Utilities
 
     /// <summary>
     /// Order matters: tracked CCWs are disposed, then the marshaller, then entry-point and metadata
-    /// state. Every non-null entry must also implement IDisposable, or the cast throws.
+    /// state.
     /// </summary>
     static public void Cleanup()
     {
@@ -132,7 +132,7 @@ partial class Utilities
             {
                 if (null != ccw)
                 {
-                    ((IDisposable)ccw).Dispose();
+                    ccw.Dispose();
                 }
             }
             // The list is cleared but kept, so a second Cleanup disposes nothing twice.

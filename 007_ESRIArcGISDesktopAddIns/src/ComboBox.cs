@@ -104,9 +104,9 @@ namespace ESRI.ArcGIS.Desktop.AddIns
       // string.
       int iCookie = _comboBoxHook.Add(str);
 
-      ComboBox.Item i = new ComboBox.Item { Caption = str, Tag = tag, Cookie = iCookie };
+      ComboBox.Item item = new ComboBox.Item { Caption = str, Tag = tag, Cookie = iCookie };
       if (_items != null)
-        _items.Add(iCookie, i);
+        _items.Add(iCookie, item);
 
       return iCookie;
     }

@@ -13,7 +13,7 @@ namespace ESRI.ArcGIS.Desktop.AddIns
       /// for managed ccw, after a object create, pass the addin support so we
       /// can retrieve the config
       /// </summary>
-      void ExtractProperties(IAddInSupport a);
+      void ExtractProperties(IAddInSupport addInSupport);
 
       /// <summary>
       /// for ccw, called when the RCW part is passed to AddIn

@@ -53,28 +53,28 @@ namespace ESRI.ArcGIS.Desktop.AddIns
     /// </summary>
     internal void InternalMouseEvent(int pressState, int button, int shift, int x, int y)
     {
-      MouseEventArgs a = new MouseEventArgs(button, shift, x, y);
+      MouseEventArgs arg = new MouseEventArgs(button, shift, x, y);
       switch (pressState)
       {
         case 0:
-          this.OnMouseDown(a);
+          this.OnMouseDown(arg);
           break;
         case 1:
-          this.OnMouseMove(a);
+          this.OnMouseMove(arg);
           break;
         case 2:
-          this.OnMouseUp(a);
+          this.OnMouseUp(arg);
           break;
       }
     }
     internal void InternalKeyEvent(bool down, int key, int shift)
     {
       // KeyEventArgs takes the shift state first, the reverse of this method's parameter order.
-      KeyEventArgs a = new KeyEventArgs(shift, key);
+      KeyEventArgs arg = new KeyEventArgs(shift, key);
       if (down)
-        this.OnKeyDown(a);
+        this.OnKeyDown(arg);
       else
-        this.OnKeyUp(a);
+        this.OnKeyUp(arg);
     }
     /// <summary>
     /// A cursor is reported only after one was assigned, and only when its handle is non-zero.

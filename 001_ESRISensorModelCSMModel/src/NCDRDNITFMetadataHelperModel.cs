@@ -52,9 +52,9 @@ namespace ESRI.SensorModel.CSM.Model
         }
 
         [System.Runtime.ExceptionServices.HandleProcessCorruptedStateExceptions]
-        protected override void Dispose([MarshalAs(UnmanagedType.U1)] bool A_0)
+        protected override void Dispose([MarshalAs(UnmanagedType.U1)] bool disposing)
         {
-            if (A_0)
+            if (disposing)
             {
                 // Base Dispose sits in finally so it runs even if Cleanup throws. The else branch
                 // is the finalizer path.

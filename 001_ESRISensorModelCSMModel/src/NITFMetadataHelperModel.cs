@@ -42,7 +42,7 @@ namespace ESRI.SensorModel.CSM.Model
             return true;
         }
 
-        protected virtual void Dispose([MarshalAs(UnmanagedType.U1)] bool A_0)
+        protected virtual void Dispose([MarshalAs(UnmanagedType.U1)] bool disposing)
         {
             if (!this.m_disposed)
             {

@@ -28,8 +28,8 @@ namespace ESRI.SensorModel.CSM.View
             InputBoxTitle = (string.IsNullOrEmpty(InputBoxTitle) ? "Input Box" : InputBoxTitle);
             InputPromptTxt = (string.IsNullOrEmpty(InputPromptTxt) ? "Please enter requested data in the text field below" : InputPromptTxt);
 
+            Button cancel_button = new System.Windows.Forms.Button();
             Button ok_button = new System.Windows.Forms.Button();
-            Button cancel_create_button = new System.Windows.Forms.Button();
             Form user_created_form = new System.Windows.Forms.Form();
             Label prompt_label = new System.Windows.Forms.Label();
             TextBox input_textbox = new System.Windows.Forms.TextBox();
@@ -37,29 +37,29 @@ namespace ESRI.SensorModel.CSM.View
             // initialize the caller parameter.
             aInputValue = string.Empty;
 
-            if (!(ok_button == null | cancel_create_button == null | prompt_label == null | input_textbox == null | user_created_form == null))
+            if (!(cancel_button == null | ok_button == null | prompt_label == null | input_textbox == null | user_created_form == null))
             {
 
 
                 // This button shows "Cancel", returns Cancel and is the form's CancelButton, so
                 // pressing Escape also picks it.
-                ok_button.Anchor = AnchorStyles.Bottom | AnchorStyles.Right;
-                ok_button.DialogResult = System.Windows.Forms.DialogResult.Cancel;
-                ok_button.Text = "Cancel";
+                cancel_button.Anchor = AnchorStyles.Bottom | AnchorStyles.Right;
+                cancel_button.DialogResult = System.Windows.Forms.DialogResult.Cancel;
+                cancel_button.Text = "Cancel";
 
                 // This button shows "OK", returns OK and is the form's AcceptButton, so pressing
                 // Enter picks it.
-                cancel_create_button.Anchor = AnchorStyles.Bottom | AnchorStyles.Right;
-                cancel_create_button.DialogResult = System.Windows.Forms.DialogResult.OK;
-                cancel_create_button.Text = "OK";
+                ok_button.Anchor = AnchorStyles.Bottom | AnchorStyles.Right;
+                ok_button.DialogResult = System.Windows.Forms.DialogResult.OK;
+                ok_button.Text = "OK";
 
                 prompt_label.AutoSize = true;
                 prompt_label.Text = InputPromptTxt;
                 input_textbox.Anchor = input_textbox.Anchor | AnchorStyles.Right;
                 input_textbox.Text = InputValue;
 
-                user_created_form.AcceptButton = cancel_create_button;
-                user_created_form.CancelButton = ok_button;
+                user_created_form.AcceptButton = ok_button;
+                user_created_form.CancelButton = cancel_button;
                 user_created_form.ClientSize = new Size(396, 107);
                 user_created_form.FormBorderStyle = System.Windows.Forms.FormBorderStyle.FixedDialog;
                 user_created_form.MaximizeBox = false;
@@ -67,8 +67,8 @@ namespace ESRI.SensorModel.CSM.View
                 user_created_form.StartPosition = FormStartPosition.CenterScreen;
                 user_created_form.Text = InputBoxTitle;
 
-                ok_button.SetBounds(309, 72, 75, 23);
-                cancel_create_button.SetBounds(228, 72, 75, 23);
+                cancel_button.SetBounds(309, 72, 75, 23);
+                ok_button.SetBounds(228, 72, 75, 23);
                 prompt_label.SetBounds(9, 20, 372, 13);
                 input_textbox.SelectAll();
                 input_textbox.SetBounds(12, 36, 372, 20);
@@ -79,8 +79,8 @@ namespace ESRI.SensorModel.CSM.View
                 user_created_form.Controls.AddRange(new Control[] {
                         prompt_label,
                         input_textbox,
-                        cancel_create_button,
-                        ok_button });
+                        ok_button,
+                        cancel_button });
 
                 var result = user_created_form.ShowDialog();
 

@@ -373,12 +373,12 @@ namespace ESRI.ArcGIS.MapCenter
     /// Every GET goes through this client. The referer header is added only when a referer is
     /// known, because tokens issued by single sign-on are tied to it.
     /// </summary>
-    public WebClient GetWebClient(System.Security.Cryptography.X509Certificates.X509Certificate cerificate, ICredentials credentials)
+    public WebClient GetWebClient(System.Security.Cryptography.X509Certificates.X509Certificate certificate, ICredentials credentials)
     {
       // NOTE: using compression in WebClient to improve download time. 
       Utilities.CompressResponseWebClient webclient = new Utilities.CompressResponseWebClient();
       webclient.Encoding = Encoding.UTF8;
-      webclient.ClientCertificate = cerificate;
+      webclient.ClientCertificate = certificate;
       webclient.Credentials = credentials;
       webclient.Headers.Add("user-agent", "ArcGIS Desktop");
       if (!string.IsNullOrEmpty(m_referer))

@@ -31,17 +31,17 @@ namespace ESRI.ArcGIS.MapCenter.Internal {
         protected override bool Initialize(object hook) {
             // Only the first instance registers itself and returns true; later calls return false
             // and add their hook to the first instance's list, skipping duplicates.
-            bool intiliazed = _sAddInHostManager == null;
-            if (intiliazed) {
+            bool initialized = _sAddInHostManager == null;
+            if (initialized) {
                 _sAddInHostManager = this;
                 this.m_addinHooks = new System.Collections.Generic.List<object>();
                 this.m_addinHooks.Add(hook);
-                return intiliazed;
+                return initialized;
             }
             if (!_sAddInHostManager.m_addinHooks.Contains(hook)) {
                 _sAddInHostManager.m_addinHooks.Add(hook);
             }
-            return intiliazed;
+            return initialized;
         }
 
 

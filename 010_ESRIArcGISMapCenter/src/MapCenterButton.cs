@@ -92,7 +92,7 @@ namespace ESRI.ArcGIS.MapCenter
       }
     }
 
-    protected void AddOrOpenItem(object sender1, AddOrOpenItemEventArgs args)
+    protected void AddOrOpenItem(object sender, AddOrOpenItemEventArgs args)
     {
       args.result = DesktopUtils.AddArcGISOnlineItemToDesktopApp(args.item, args.type, args.itemType, args.guid, args.id, args.userToken);
     }

@@ -82,7 +82,7 @@ namespace ESRI.ArcGIS.MapCenter
       try
       {
         JavaScriptSerializer ser = new JavaScriptSerializer();
-        OnlineSearchGroupItem grp = (OnlineSearchGroupItem)ser.Deserialize<OnlineSearchGroupItem>(e.Result);
+        OnlineSearchGroupItem grp = ser.Deserialize<OnlineSearchGroupItem>(e.Result);
         // Only the membership is copied from the fresh group record; the other fields of _group
         // stay as passed in to the page.
         _group.UserMembership = grp.UserMembership;
@@ -158,8 +158,7 @@ namespace ESRI.ArcGIS.MapCenter
       try
       {
         JavaScriptSerializer ser = new JavaScriptSerializer();
-        OnlineSearchResponse resp = (OnlineSearchResponse)ser.Deserialize<OnlineSearchResponse>(e.Result);
-        _searchResult = resp;
+        _searchResult = ser.Deserialize<OnlineSearchResponse>(e.Result);
       }
       catch
       {

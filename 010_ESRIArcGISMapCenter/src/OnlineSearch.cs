@@ -737,8 +737,7 @@ namespace ESRI.ArcGIS.MapCenter
     public void DownloadExternalFile(string url, string destination, AsyncCompletedEventHandler callback)
     {
       WebClient wc = GetWebClient(Certificate, Credentials);
-      string fullUrl = url;
-      wc.DownloadFileAsync2(new Uri(fullUrl), destination, destination, callback);
+      wc.DownloadFileAsync2(new Uri(url), destination, destination, callback);
     }
 
     /// <summary>

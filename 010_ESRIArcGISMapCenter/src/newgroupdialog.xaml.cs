@@ -150,14 +150,13 @@ namespace ESRI.ArcGIS.MapCenter
                     int readBytes;
                     // The file is copied into memory so the thumbnail stays available after the
                     // file stream is disposed at the end of this block.
-                    Stream inputStream = s;
                     Stream outputStream = new MemoryStream();
                     byte[] buffer = new byte[2048];
-                    readBytes = inputStream.Read(buffer, 0, buffer.Length);
+                    readBytes = s.Read(buffer, 0, buffer.Length);
                     while (readBytes > 0)
                     {
                         outputStream.Write(buffer, 0, readBytes);
-                        readBytes = inputStream.Read(buffer, 0, buffer.Length);
+                        readBytes = s.Read(buffer, 0, buffer.Length);
                     }
 
                     ImageStream = outputStream;

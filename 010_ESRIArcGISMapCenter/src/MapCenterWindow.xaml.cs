@@ -215,8 +215,8 @@ namespace ESRI.ArcGIS.MapCenter
         /// </summary>
         void ShowProxyDialog()
         {
-            ISyncProxyAdmin theInterface = new ArcGISSingleSignonClass() as ISyncProxyAdmin;
-            theInterface.InitProxy();
+            ISyncProxyAdmin proxyAdmin = new ArcGISSingleSignonClass() as ISyncProxyAdmin;
+            proxyAdmin.InitProxy();
         }
 
         /// <summary>
@@ -442,26 +442,26 @@ namespace ESRI.ArcGIS.MapCenter
         /// <param name="e"></param>
         void MapCenter_DownloadFeaturedGroupCompleted(object sender, DownloadStringCompletedEventArgs2 e)
         {
-            OnlineSearchGroupsResponse seachResults = null;
+            OnlineSearchGroupsResponse searchResults = null;
             try
             {
                 var jsonSerializer = new JavaScriptSerializer();
-                seachResults = jsonSerializer.Deserialize<OnlineSearchGroupsResponse>(e.Result);
+                searchResults = jsonSerializer.Deserialize<OnlineSearchGroupsResponse>(e.Result);
             }
             catch (Exception ex)
             {
                 System.Diagnostics.Trace.WriteLine(ex.Message);
                 return;
             }
-            if (seachResults == null || seachResults.Results == null || seachResults.Results.Count != 1)
+            if (searchResults == null || searchResults.Results == null || searchResults.Results.Count != 1)
                 return;
 
-            _featuredItemsId = seachResults.Results[0].FeaturedItemsId;
-            _featuredGroup = seachResults.Results[0];
+            _featuredItemsId = searchResults.Results[0].FeaturedItemsId;
+            _featuredGroup = searchResults.Results[0];
             //Check to see if featured items id is null
             if (_featuredItemsId == null)
             {
-                string query = "group:" + seachResults.Results[0].Id;
+                string query = "group:" + searchResults.Results[0].Id;
                 DoSearch(query, 0, true, -1);
                 searchBox.ClearSearch();
             }
@@ -497,13 +497,13 @@ namespace ESRI.ArcGIS.MapCenter
         /// <param name="e"></param>
         void MapCenter_DownloadFeaturedRelItemsCompleted(object sender, DownloadStringCompletedEventArgs2 e)
         {
-            RelatedItemsResult seachResults = null;
+            RelatedItemsResult searchResults = null;
 
             try
             {
                 // parse the result
                 var jsonSerializer = new JavaScriptSerializer();
-                seachResults = jsonSerializer.Deserialize<RelatedItemsResult>(e.Result);
+                searchResults = jsonSerializer.Deserialize<RelatedItemsResult>(e.Result);
 
             }
             catch (Exception ex)
@@ -513,7 +513,7 @@ namespace ESRI.ArcGIS.MapCenter
             }
 
             // some error occurred...
-            if (seachResults == null || seachResults.RelatedItems == null)
+            if (searchResults == null || searchResults.RelatedItems == null)
             {
                 return;
             }
@@ -522,7 +522,7 @@ namespace ESRI.ArcGIS.MapCenter
             // for some reason some types are missing from the main queries, so, exclude 
             // those from this list
             var resultsCollection = new SortableObservableCollection<OnlineSearchItem>();
-            foreach (var item in seachResults.RelatedItems)
+            foreach (var item in searchResults.RelatedItems)
             {
                 // just add valid items
                 if (Utilities.IsValidItem(item.Type))
@@ -572,16 +572,16 @@ namespace ESRI.ArcGIS.MapCenter
             }
 
             // setup a page using the related items data
-            OnlineSearchResponse seachResults2 = new OnlineSearchResponse();
-            seachResults2.NextStart = -1;
-            seachResults2.Num = resultsCollection.Count;
-            seachResults2.Query = "";
-            seachResults2.Results = resultsCollection;
-            seachResults2.Start = 1;
-            seachResults2.Total = resultsCollection.Count;
+            OnlineSearchResponse searchResponse = new OnlineSearchResponse();
+            searchResponse.NextStart = -1;
+            searchResponse.Num = resultsCollection.Count;
+            searchResponse.Query = "";
+            searchResponse.Results = resultsCollection;
+            searchResponse.Start = 1;
+            searchResponse.Total = resultsCollection.Count;
 
             // show the results
-            FeaturedPage page = new FeaturedPage(searchBox.SearchString(), seachResults2, sortType, true);
+            FeaturedPage page = new FeaturedPage(searchBox.SearchString(), searchResponse, sortType, true);
             searchFrame.NavigationService.Navigate(page);
         }
         #endregion 
@@ -956,34 +956,34 @@ namespace ESRI.ArcGIS.MapCenter
                     MapCenterEnvironment.OnlineSearch.FindUserContentInFolder(folder.Id,
                         (senderFolder, eFolder) =>
                         {
-                            OnlineUserContentResponse searchResult2;
+                            OnlineUserContentResponse folderContent;
 
                             foundFolder++;
                             try
                             {
                                 // load JSON response
                                 var jsonSerializer = new JavaScriptSerializer();
-                                searchResult2 = jsonSerializer.Deserialize<OnlineUserContentResponse>(eFolder.Result);
+                                folderContent = jsonSerializer.Deserialize<OnlineUserContentResponse>(eFolder.Result);
                             }
                             catch (Exception ex)
                             {
                                 System.Diagnostics.Trace.WriteLine(ex.Message);
                                 return;
                             }
-                            if (searchResult2.Items != null)
+                            if (folderContent.Items != null)
                             {
-                                foreach (OnlineUserItem item2 in searchResult2.Items)
+                                foreach (OnlineUserItem folderItem in folderContent.Items)
                                 {
                                     // just add valid items
-                                    if (Utilities.IsValidItem(item2.Type))
+                                    if (Utilities.IsValidItem(folderItem.Type))
                                     {
                                         if (ShowMapsAndData == false)
                                         {
                                             // any items shown are not editable under add data mode
-                                            item2.Editable = false;
+                                            folderItem.Editable = false;
                                         }
-                                        item2.FolderId = eFolder.UserState as string;
-                                        goodItems.Add(item2);
+                                        folderItem.FolderId = eFolder.UserState as string;
+                                        goodItems.Add(folderItem);
                                     }
                                 }
                             }

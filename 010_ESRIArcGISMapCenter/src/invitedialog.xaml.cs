@@ -200,10 +200,10 @@ namespace ESRI.ArcGIS.MapCenter
                 users += user.Username + ",";
             users = users.Remove(users.Length - 1);
 
-            MapCenterEnvironment.OnlineSearch.InviteToGroup(_group.Id, users, GroupDetailsPage_InviteToGroupCompleted);
+            MapCenterEnvironment.OnlineSearch.InviteToGroup(_group.Id, users, InviteDialog_InviteToGroupCompleted);
         }
 
-        void GroupDetailsPage_InviteToGroupCompleted(object sender, GroupOpEventArgs e)
+        void InviteDialog_InviteToGroupCompleted(object sender, GroupOpEventArgs e)
         {
             // The dialog closes only when both the transport and the portal response report no
             // error; otherwise it stays open so the user can retry.

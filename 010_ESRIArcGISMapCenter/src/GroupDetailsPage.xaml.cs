@@ -187,8 +187,8 @@ namespace ESRI.ArcGIS.MapCenter
     {
       var hyper = sender as HyperlinkButton;
       var query = "owner:" + hyper.hyperlinkContentText.Text;
-      var selp =Utilities.GetParentOfType<MapCenterWindow>(sender as DependencyObject);
-      selp.DoSearch(query, 0, false);  
+      var window =Utilities.GetParentOfType<MapCenterWindow>(sender as DependencyObject);
+      window.DoSearch(query, 0, false);  
     }
 
     private void AddButton_Click(object sender, System.Windows.RoutedEventArgs e)

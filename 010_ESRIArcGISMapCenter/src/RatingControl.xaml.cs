@@ -44,22 +44,22 @@ namespace ESRI.ArcGIS.MapCenter
             RatingControl rc = (RatingControl)sender;
             // Math.Round uses banker's rounding, so 2.5 becomes 2 and 3.5 becomes 4 before
             // clamping to the range 0..5.
-            int temp = (int)Math.Round((float)e.NewValue, 0);
+            int stars = (int)Math.Round((float)e.NewValue, 0);
 
-            if (temp <= 0)
+            if (stars <= 0)
             {
-                temp = 0;
+                stars = 0;
             }
-            if (temp >= 6)
+            if (stars >= 6)
             {
-                temp = 5;
+                stars = 5;
             }
 
             // Stack holds exactly the five buttons R1..R5 in order, so index i is the button for
             // rating i+1.
             UIElementCollection children = rc.Stack.Children;
 
-            for (int i = 0; i < temp; i++)
+            for (int i = 0; i < stars; i++)
             {
                 ToggleButton rate = children[i] as ToggleButton;
                 rate.IsChecked = true;
@@ -67,7 +67,7 @@ namespace ESRI.ArcGIS.MapCenter
                 rate.Tag = null;
             }
 
-            for (int i = temp; i < children.Count; i++)
+            for (int i = stars; i < children.Count; i++)
             {
                 ToggleButton rate = children[i] as ToggleButton;
                 rate.IsChecked = false;

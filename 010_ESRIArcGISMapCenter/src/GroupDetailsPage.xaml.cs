@@ -82,7 +82,7 @@ namespace ESRI.ArcGIS.MapCenter
       try
       {
         JavaScriptSerializer ser = new JavaScriptSerializer();
-        OnlineSearchGroupItem grp = (OnlineSearchGroupItem)ser.Deserialize<OnlineSearchGroupItem>(e.Result);
+        OnlineSearchGroupItem grp = ser.Deserialize<OnlineSearchGroupItem>(e.Result);
         // Only the membership is copied from the fresh group record; the other fields of _group
         // stay as passed in to the page.
         _group.UserMembership = grp.UserMembership;
@@ -158,8 +158,7 @@ namespace ESRI.ArcGIS.MapCenter
       try
       {
         JavaScriptSerializer ser = new JavaScriptSerializer();
-        OnlineSearchResponse resp = (OnlineSearchResponse)ser.Deserialize<OnlineSearchResponse>(e.Result);
-        _searchResult = resp;
+        _searchResult = ser.Deserialize<OnlineSearchResponse>(e.Result);
       }
       catch
       {
@@ -188,8 +187,8 @@ namespace ESRI.ArcGIS.MapCenter
     {
       var hyper = sender as HyperlinkButton;
       var query = "owner:" + hyper.hyperlinkContentText.Text;
-      var selp =Utilities.GetParentOfType<MapCenterWindow>(sender as DependencyObject);
-      selp.DoSearch(query, 0, false);  
+      var window =Utilities.GetParentOfType<MapCenterWindow>(sender as DependencyObject);
+      window.DoSearch(query, 0, false);  
     }
 
     private void AddButton_Click(object sender, System.Windows.RoutedEventArgs e)

@@ -655,7 +655,7 @@ namespace ESRI.ArcGIS.GpMetadataFunctions
             {
                 MetadataToolsFactory factory = new MetadataToolsFactory();
                 // The function name is taken from the tools factory at index 1.
-                IName name = (IName)factory.CreateGPFunctionNames((long)1);
+                IName name = (IName)factory.CreateGPFunctionNames(MetadataToolsFactory.INDEX_ESRITranslate);
                 return name;
             }
         }

@@ -415,7 +415,7 @@ namespace ESRI.ArcGIS.GpMetadataFunctions
         MetadataToolsFactory fac = new MetadataToolsFactory();
         // The argument selects this tool's entry in the factory's function names. It must stay in
         // step with the factory, and ImportMetadata uses 4.
-        IName fn = (IName)fac.CreateGPFunctionNames(3L);
+        IName fn = (IName)fac.CreateGPFunctionNames(MetadataToolsFactory.INDEX_AIMSPublish);
         return fn;
       }
     }

@@ -274,7 +274,7 @@ namespace ESRI.ArcGIS.GpMetadataFunctions
         MetadataToolsFactory factory = new MetadataToolsFactory();
         // The argument selects this tool's entry in the factory's function names. It must stay in
         // step with the factory, and IMSMDPublisher uses 3.
-        IName fn = (IName)factory.CreateGPFunctionNames(4L);
+        IName fn = (IName)factory.CreateGPFunctionNames(MetadataToolsFactory.INDEX_ImportMetadata);
         return fn;
       }
     }

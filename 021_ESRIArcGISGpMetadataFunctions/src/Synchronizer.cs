@@ -242,8 +242,8 @@ namespace ESRI.ArcGIS.GpMetadataFunctions
 			get 
 			{
 				MetadataToolsFactory feFactory = new MetadataToolsFactory ();
-				// The 5 selects this tool's entry among the names the factory creates.
-				IName gpName = (IName) feFactory.CreateGPFunctionNames (5);
+				// The index selects this tool's entry among the names the factory creates.
+				IName gpName = (IName) feFactory.CreateGPFunctionNames (MetadataToolsFactory.INDEX_Synchronize);
 				return gpName;
 			}
 		}

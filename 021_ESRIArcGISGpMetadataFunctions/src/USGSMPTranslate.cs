@@ -458,7 +458,7 @@ namespace ESRI.ArcGIS.GpMetadataFunctions {
 			get {
 				MetadataToolsFactory factory = new MetadataToolsFactory();
 				// Index 0 is the function name entry the factory returns for this tool.
-				IName name = (IName)factory.CreateGPFunctionNames(0);
+				IName name = (IName)factory.CreateGPFunctionNames(MetadataToolsFactory.INDEX_MPTranslate);
 				return name;
 			}
 		}

@@ -307,7 +307,7 @@ namespace ESRI.ArcGIS.GpMetadataFunctions
             get
             {
                 MetadataToolsFactory factory = new MetadataToolsFactory();
-                IName fullname = (IName)factory.CreateGPFunctionNames(2);
+                IName fullname = (IName)factory.CreateGPFunctionNames(MetadataToolsFactory.INDEX_XSLTransform);
                 return fullname;
             }
         }

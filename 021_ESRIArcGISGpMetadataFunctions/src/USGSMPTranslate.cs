@@ -165,14 +165,13 @@ namespace ESRI.ArcGIS.GpMetadataFunctions {
 
 			// set intelligent defaults if requested
 			if (updateValues) {
-				// Despite its name, this variable holds the output parameter, so defaults are only
-				// generated while the output path is still empty and a user-entered path is never
-				// overwritten.
-				IGPParameterEdit conversionParameter = (IGPParameterEdit) paramvalues.get_Element(PARAM_NAME_OUTPUT_INDEX);
-				string conversion = gpUtilities.UnpackGPValue(conversionParameter).GetAsText();
+				// Defaults are only generated while the output path is still empty, so a
+				// user-entered path is never overwritten.
+				IGPParameterEdit outputParam = (IGPParameterEdit) paramvalues.get_Element(PARAM_NAME_OUTPUT_INDEX);
+				string outputPath = gpUtilities.UnpackGPValue(outputParam).GetAsText();
 				
 				// don't do anything if the output is already set
-				if (conversion == null || conversion.Length == 0) {
+				if (outputPath == null || outputPath.Length == 0) {
 					// setup some defaults
 					IGPParameterEdit inputParameter = (IGPParameterEdit) paramvalues.get_Element(PARAM_NAME_INPUT_INDEX);
 					IGPValue inGPValue = gpUtilities.UnpackGPValue(inputParameter);
@@ -206,7 +205,7 @@ namespace ESRI.ArcGIS.GpMetadataFunctions {
 							// The suggested output name is built from the tool name, the input
 							// value and the extension. For example, the XML format gives an "xml"
 							// extension and FAQ gives "html", because FAQ output is an HTML page.
-							Utils.GenerateDefaultOutputValue(envMgr, DEFAULT_OUTPUT_FUNCTIONNAME, (IGPParameter) conversionParameter, inGPValue, defaultFileExtension);
+							Utils.GenerateDefaultOutputValue(envMgr, DEFAULT_OUTPUT_FUNCTIONNAME, (IGPParameter) outputParam, inGPValue, defaultFileExtension);
 						}
 					}
 				}
@@ -221,18 +220,18 @@ namespace ESRI.ArcGIS.GpMetadataFunctions {
 
 			// update the output enabled-ness based on the MP-Conversion type
 
-			IGPParameterEdit conversionParameter2 = null;
-			IGPValue conversionValue2 = null; 
-			string conversionString2 = null;
+			IGPParameterEdit conversionParameter = null;
+			IGPValue conversionValue = null; 
+			string conversionString = null;
 
-			conversionParameter2 = (IGPParameterEdit) paramvalues.get_Element(PARAM_NAME_CONVERSION_INDEX);
-			conversionValue2 = gpUtilities.UnpackGPValue(conversionParameter2);
-			conversionString2 = conversionValue2.GetAsText();
+			conversionParameter = (IGPParameterEdit) paramvalues.get_Element(PARAM_NAME_CONVERSION_INDEX);
+			conversionValue = gpUtilities.UnpackGPValue(conversionParameter);
+			conversionString = conversionValue.GetAsText();
 
 			IGPParameterEdit outputParameter = (IGPParameterEdit) paramvalues.get_Element(PARAM_NAME_OUTPUT_INDEX);
 			// With no conversion the program is only run to check the metadata. The output file is
 			// meaningless then, so the parameter is disabled instead of being required.
-			if (MPConversion_NONE.Equals(conversionString2)) {
+			if (MPConversion_NONE.Equals(conversionString)) {
 				outputParameter.Enabled = false;
 			} else {
 				outputParameter.Enabled = true;

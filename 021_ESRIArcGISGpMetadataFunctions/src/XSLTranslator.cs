@@ -89,10 +89,10 @@ namespace ESRI.ArcGIS.GpMetadataFunctions
             // fourth parameter specifies additional parameters to the xsl transform
             paramEdit = new ESRI.ArcGIS.Geoprocessing.GPParameterClass();
             IGPCompositeDataType compositeDataType = new GPCompositeDataTypeClass();
-            IGPDataType dataType2 = new ESRI.ArcGIS.Geoprocessing.GPStringTypeClass();
-            IGPDataType dataType5 = new DEFileTypeClass();
-            compositeDataType.AddDataType(dataType2);
-            compositeDataType.AddDataType(dataType5);
+            IGPDataType stringDataType = new ESRI.ArcGIS.Geoprocessing.GPStringTypeClass();
+            IGPDataType fileDataType = new DEFileTypeClass();
+            compositeDataType.AddDataType(stringDataType);
+            compositeDataType.AddDataType(fileDataType);
             paramEdit.DataType = compositeDataType as IGPDataType;
             paramEdit.Value = new ESRI.ArcGIS.Geoprocessing.GPStringClass();
             paramEdit.Name = PARAM_NAME_XSLTPARAM;

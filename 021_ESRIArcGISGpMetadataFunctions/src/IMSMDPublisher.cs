@@ -375,7 +375,7 @@ namespace ESRI.ArcGIS.GpMetadataFunctions
       IGPValue value = gpUtilities.UnpackGPValue(param);
       // The output gets a clone of the input value, so later changes to the output do not change
       // the input parameter's value. A null input value throws here.
-      IGPValue target = ((IClone)value as IClone).Clone() as IGPValue;
+      IGPValue target = ((IClone)value).Clone() as IGPValue;
       string uriString = value.GetAsText();
       uriString = target.GetAsText();
       

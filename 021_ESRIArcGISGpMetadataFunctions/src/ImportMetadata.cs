@@ -125,7 +125,7 @@ namespace ESRI.ArcGIS.GpMetadataFunctions
     {
       IGPParameter param = (IGPParameter)paramvalues.get_Element(PARAM_NAME_TARGET_INDEX);
       IGPValue value = gpUtilities.UnpackGPValue(param);
-      IGPValue target = ((IClone)value as IClone).Clone() as IGPValue;
+      IGPValue target = ((IClone)value).Clone() as IGPValue;
       IGPParameter outparam = (IGPParameter)paramvalues.get_Element(PARAM_NAME_OUTPUT_INDEX);
             
       gpUtilities.PackGPValue(target, outparam);

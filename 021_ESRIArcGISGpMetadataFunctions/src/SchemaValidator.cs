@@ -62,9 +62,9 @@ namespace ESRI.ArcGIS.GpMetadataFunctions
       IArray parameterArray = new ArrayClass();
       IGPParameterEdit3 param = null;
 
-      param = new GPParameterClass() as IGPParameterEdit3;
-      param.DataType = Utils.GetInputMetadataDataType() as IGPDataType;
-      param.Value = new DEFileClass() as IGPValue;
+      param = new GPParameterClass();
+      param.DataType = Utils.GetInputMetadataDataType();
+      param.Value = new DEFileClass();
       param.Name = PARAM_NAME_INPUT;
       param.DisplayName = Utils.GetResString("IDS_VALIDATE_PARAM_INPUT");
       param.Enabled = true;
@@ -72,8 +72,8 @@ namespace ESRI.ArcGIS.GpMetadataFunctions
       param.ParameterType = esriGPParameterType.esriGPParameterTypeRequired;
       parameterArray.Add(param);
 
-      param = new GPParameterClass() as IGPParameterEdit3;
-      param.DataType = new GPStringTypeClass() as IGPDataType;
+      param = new GPParameterClass();
+      param.DataType = new GPStringTypeClass();
       IGPString strDef = new GPStringClass();
       // An empty default leaves this required parameter unset, so internal validation reports it
       // until the user fills it in.
@@ -86,8 +86,8 @@ namespace ESRI.ArcGIS.GpMetadataFunctions
       param.ParameterType = esriGPParameterType.esriGPParameterTypeRequired;
       parameterArray.Add(param);
 
-      param = new GPParameterClass() as IGPParameterEdit3;
-      param.DataType = new GPStringTypeClass() as IGPDataType;
+      param = new GPParameterClass();
+      param.DataType = new GPStringTypeClass();
       IGPString strDef2 = new GPStringClass();
       // The namespace is optional. When it is left empty, the empty text is passed on as the
       // target namespace.
@@ -100,9 +100,9 @@ namespace ESRI.ArcGIS.GpMetadataFunctions
       param.ParameterType = esriGPParameterType.esriGPParameterTypeOptional;
       parameterArray.Add(param);
 
-      param = new GPParameterClass() as IGPParameterEdit3;
-      param.DataType = Utils.GetInputMetadataDataType() as IGPDataType;
-      param.Value = new DEFileClass() as IGPValue;
+      param = new GPParameterClass();
+      param.DataType = Utils.GetInputMetadataDataType();
+      param.Value = new DEFileClass();
       param.Name = PARAM_NAME_OUTPUT;
       param.DisplayName = Utils.GetResString("IDS_VALIDATE_PARAM_OUTPUT");
       param.Enabled = true;

@@ -79,7 +79,7 @@ namespace ESRI.ArcGIS.GpMetadataFunctions {
 			// define the input Source parameter
 			parameter = new GPParameterClass();
 			parameter.DataType = Utils.GetInputMetadataDataType();
-			parameter.Value = (IGPValue)new DEFileClass();
+			parameter.Value = new DEFileClass();
 			parameter.Name = PARAM_NAME_INPUT;
 			parameter.DisplayName = Utils.GetResString("IDS_MP_PARAM_INPUT");
 			parameter.Enabled = true;
@@ -89,8 +89,8 @@ namespace ESRI.ArcGIS.GpMetadataFunctions {
 
 			// define the input config parameter
 			parameter = new GPParameterClass();
-			parameter.DataType = (IGPDataType)new DEFileTypeClass(); ;
-			parameter.Value = (IGPValue)new DEFileClass(); ;
+			parameter.DataType = new DEFileTypeClass();
+			parameter.Value = new DEFileClass();
 			parameter.Enabled = true;
 			parameter.Name = PARAM_NAME_CONFIG;
 			parameter.DisplayName = Utils.GetResString("IDS_MP_PARAM_CONFIG");
@@ -100,7 +100,7 @@ namespace ESRI.ArcGIS.GpMetadataFunctions {
 
 			// define the conversion type parameter
 			parameter = new GPParameterClass();
-			parameter.DataType = (IGPDataType)new GPStringTypeClass();
+			parameter.DataType = new GPStringTypeClass();
 			IGPString gpString = new GPStringClass();
 			// XML is the default conversion, so a new tool run produces XML output unless the user
 			// chooses otherwise.
@@ -116,8 +116,8 @@ namespace ESRI.ArcGIS.GpMetadataFunctions {
 
 			// define the output translated parameter
 			parameter = new GPParameterClass();
-			parameter.DataType = (IGPDataType)new DEFileTypeClass();
-			parameter.Value = (IGPValue)new DEFileClass();
+			parameter.DataType = new DEFileTypeClass();
+			parameter.Value = new DEFileClass();
 			parameter.Direction = esriGPParameterDirection.esriGPParameterDirectionOutput;
 			parameter.DisplayName = Utils.GetResString("IDS_MP_PARAM_OUTPUT");
 			parameter.Enabled = true;
@@ -127,8 +127,8 @@ namespace ESRI.ArcGIS.GpMetadataFunctions {
 
 			// define the output MP ERROR parameter
 			parameter = new GPParameterClass();
-			parameter.DataType = (IGPDataType)new DEFileTypeClass();
-			parameter.Value = (IGPValue)new DEFileClass();
+			parameter.DataType = new DEFileTypeClass();
+			parameter.Value = new DEFileClass();
 			parameter.Enabled = true;
 			parameter.Name = PARAM_NAME_ERRORS;
 			parameter.DisplayName = Utils.GetResString("IDS_MP_PARAM_ERROR");

@@ -106,8 +106,7 @@ namespace ESRI.ArcGIS.GpMetadataFunctions
             // output file
             pParamEdit = new GPParameterClass();
             pParamEdit.DataType = new DEFileTypeClass();
-            DEFileClass pFile = new DEFileClass();
-            pParamEdit.Value = pFile;
+            pParamEdit.Value = new DEFileClass();
             pParamEdit.Direction = esriGPParameterDirection.esriGPParameterDirectionOutput;
             pParamEdit.DisplayName = Utils.GetResString("IDS_TRANSLATOR_PARAM_OUTPUT");
             pParamEdit.Enabled = true;
@@ -121,8 +120,7 @@ namespace ESRI.ArcGIS.GpMetadataFunctions
             // log file
             pParamEdit = new GPParameterClass();
             pParamEdit.DataType = new DEFileTypeClass();
-            DEFileClass pFile2 = new DEFileClass();
-            pParamEdit.Value = pFile2;
+            pParamEdit.Value = new DEFileClass();
             pParamEdit.Enabled = true;
             pParamEdit.Name = PARAM_NAME_LOG;
             pParamEdit.DisplayName = Utils.GetResString("IDS_TRANSLATOR_PARAM_LOG");
@@ -343,7 +341,6 @@ namespace ESRI.ArcGIS.GpMetadataFunctions
 
                 // load the xslt
                 string xsltUrl = translator.ExtractUrl(translator.XSLT);
-                string xsltFile = translator.XSLT;
                 XslCompiledTransform xslt = null;
 
                 try

@@ -104,7 +104,6 @@ namespace ESRI.ArcGIS.GpMetadataFunctions
       
       param = new ESRI.ArcGIS.Geoprocessing.GPParameterClass();
       param.DataType = new GPStringTypeClass();
-      IGPParameter stringParam = (IGPParameter)param;
       param.DisplayName = Utils.GetResString("IDS_PUB_PARAM_URL");
       param.Enabled = true;
       param.Direction = ESRI.ArcGIS.Geoprocessing.esriGPParameterDirection.esriGPParameterDirectionInput;
@@ -114,7 +113,6 @@ namespace ESRI.ArcGIS.GpMetadataFunctions
       
       param = new ESRI.ArcGIS.Geoprocessing.GPParameterClass();
       param.DataType = new GPStringTypeClass();
-      stringParam = (IGPParameter)param;
       param.DisplayName = Utils.GetResString("IDS_PUB_PARAM_SERVICE");
       param.Enabled = true;
       param.Direction = ESRI.ArcGIS.Geoprocessing.esriGPParameterDirection.esriGPParameterDirectionInput;
@@ -124,7 +122,6 @@ namespace ESRI.ArcGIS.GpMetadataFunctions
       
       param = new ESRI.ArcGIS.Geoprocessing.GPParameterClass();
       param.DataType = new GPStringTypeClass();
-      stringParam = (IGPParameter)param;
       param.DisplayName = Utils.GetResString("IDS_PUB_PARAM_USER");
       param.Enabled = true;
       param.Direction = ESRI.ArcGIS.Geoprocessing.esriGPParameterDirection.esriGPParameterDirectionInput;
@@ -134,7 +131,6 @@ namespace ESRI.ArcGIS.GpMetadataFunctions
 
       param = new ESRI.ArcGIS.Geoprocessing.GPParameterClass();
       param.DataType = new GPStringTypeClass();
-      stringParam = (IGPParameter)param;
       param.DisplayName = Utils.GetResString("IDS_PUB_PARAM_PASSWORD");
       param.Enabled = true;
       param.Direction = ESRI.ArcGIS.Geoprocessing.esriGPParameterDirection.esriGPParameterDirectionInput;
@@ -145,7 +141,6 @@ namespace ESRI.ArcGIS.GpMetadataFunctions
       param = new ESRI.ArcGIS.Geoprocessing.GPParameterClass();
       param.DataType = Utils.GetInputMetadataDataType();
       param.Value = new ESRI.ArcGIS.DataSourcesFile.DEFileClass();
-      IGPParameter output = (IGPParameter)param;
       param.Direction = ESRI.ArcGIS.Geoprocessing.esriGPParameterDirection.esriGPParameterDirectionOutput;
       param.DisplayName = Utils.GetResString("IDS_PUB_PARAM_OUTPUT");
       param.Enabled = true;
@@ -376,8 +371,6 @@ namespace ESRI.ArcGIS.GpMetadataFunctions
       // The output gets a clone of the input value, so later changes to the output do not change
       // the input parameter's value. A null input value throws here.
       IGPValue target = ((IClone)value).Clone() as IGPValue;
-      string uriString = value.GetAsText();
-      uriString = target.GetAsText();
       
       IGPParameter outparam = (IGPParameter)paramvalues.get_Element(PARAM_NAME_OUTPUT_INDEX);
       gpUtilities.PackGPValue(target, outparam);      

@@ -61,7 +61,6 @@ namespace ESRI.ArcGIS.GpMetadataFunctions
       param = new ESRI.ArcGIS.Geoprocessing.GPParameterClass();
       param.DataType = Utils.GetInputMetadataDataType();
       param.Value = new ESRI.ArcGIS.DataSourcesFile.DEFileClass();
-      IGPParameter status = (IGPParameter)param;
       param.Direction = ESRI.ArcGIS.Geoprocessing.esriGPParameterDirection.esriGPParameterDirectionInput;
       param.DisplayName = Utils.GetResString("IDS_IMPORT_METADATA_PARAM_TARGET");
       param.Enabled = true;
@@ -72,7 +71,6 @@ namespace ESRI.ArcGIS.GpMetadataFunctions
       param = new ESRI.ArcGIS.Geoprocessing.GPParameterClass();
       param.DataType = Utils.GetInputMetadataDataType();
       param.Value = new ESRI.ArcGIS.DataSourcesFile.DEFileClass();
-      IGPParameter input = (IGPParameter)param;
       param.Direction = ESRI.ArcGIS.Geoprocessing.esriGPParameterDirection.esriGPParameterDirectionOutput;
       param.DisplayName = Utils.GetResString("IDS_IMPORT_METADATA_PARAM_OUTPUT");
       param.Enabled = true;

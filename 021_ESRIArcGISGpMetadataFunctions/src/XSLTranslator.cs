@@ -62,7 +62,6 @@ namespace ESRI.ArcGIS.GpMetadataFunctions
             paramEdit = new ESRI.ArcGIS.Geoprocessing.GPParameterClass();
             paramEdit.DataType = new DEFileTypeClass();
             paramEdit.Value = new DEFileClass();
-            IGPParameter transformParam = paramEdit as IGPParameter;
             paramEdit.Direction = ESRI.ArcGIS.Geoprocessing.esriGPParameterDirection.esriGPParameterDirectionOutput;
             paramEdit.DisplayName = Utils.GetResString("IDS_XSL_PARAM_XSLT");//"XSLT_File";
             paramEdit.Enabled = true;
@@ -76,7 +75,6 @@ namespace ESRI.ArcGIS.GpMetadataFunctions
             paramEdit = new ESRI.ArcGIS.Geoprocessing.GPParameterClass();
             paramEdit.DataType = new ESRI.ArcGIS.DataSourcesFile.DEFileTypeClass();
             paramEdit.Value = new DEFileClass();
-            IGPParameter outputParam = paramEdit as IGPParameter;
             paramEdit.Direction = ESRI.ArcGIS.Geoprocessing.esriGPParameterDirection.esriGPParameterDirectionOutput;
             paramEdit.DisplayName = Utils.GetResString("IDS_XSL_PARAM_OUTPUT");//"Tranformed_Output";
             paramEdit.Enabled = true;

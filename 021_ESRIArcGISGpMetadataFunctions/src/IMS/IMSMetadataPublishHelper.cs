@@ -216,7 +216,6 @@ namespace ESRI.ArcGIS.GpMetadataFunctions.IMS
                 return new MetadataPublishResponse(res.Trim(), false, false);
             }
             
-            string sMessage = string.Format(Utils.GetResString(IDS_IMS_UNKNOWN_ERROR));
             return new MetadataPublishResponse(Utils.GetResString(IDS_IMS_UNKNOWN_ERROR), false, false);
         }
 

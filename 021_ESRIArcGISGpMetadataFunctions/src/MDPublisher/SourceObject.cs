@@ -167,8 +167,7 @@ namespace ESRI.ArcGIS.GpMetadataFunctions.MDPublisher
         /// </summary>
         public void prepareStripDDash()
         {
-            IXmlPropertySet2 propSet = publishPropSet;
-            string xml = propSet.GetXml("");
+            string xml = publishPropSet.GetXml("");
             xml = xml.Replace("--", "&#45;&#45;");
             mdDataset.Document = xml;
         }

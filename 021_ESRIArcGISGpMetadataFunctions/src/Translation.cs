@@ -223,29 +223,29 @@ namespace ESRI.ArcGIS.GpMetadataFunctions
 		public void Import (IAssert model, IAssertionReaderErrorHandler errorHandler)
 		{
 			// Imports run in file order, each one reading into the same model.
-			IEnumerator<ModelImport> reader = imports.GetEnumerator();
-			while (reader.MoveNext())
+			IEnumerator<ModelImport> modelImports = imports.GetEnumerator();
+			while (modelImports.MoveNext())
 			{
-				IAssertionReader r = getReader (reader.Current, model);
-				if (r != null)
+				IAssertionReader reader = getReader (modelImports.Current, model);
+				if (reader != null)
 				{
 					if (errorHandler != null)
-						r.ErrorHandler = errorHandler;
+						reader.ErrorHandler = errorHandler;
 
-					if (reader.Current.BaseUri != null)
-						r.Resolver.BaseUri = reader.Current.BaseUri;
+					if (modelImports.Current.BaseUri != null)
+						reader.Resolver.BaseUri = modelImports.Current.BaseUri;
 
 					// Relative names are resolved against workingFolder before reading; the
 					// unresolved name is only tested for null.
-					string filename = ExtractUrl (reader.Current.Filename);
+					string filename = ExtractUrl (modelImports.Current.Filename);
 
-					if (reader.Current.Filename != null)
-						r.Resolver.SourceLocator = filename;
+					if (modelImports.Current.Filename != null)
+						reader.Resolver.SourceLocator = filename;
 
 					if (log.IsInfoEnabled)
 						log.Info ("Importing: " + filename);
 
-					r.Read (filename);
+					reader.Read (filename);
 				}
 			}
 		}

@@ -125,10 +125,10 @@ namespace ESRI.ArcGIS.GpMetadataFunctions
 		private void CopyDerived(IArray paramvalues)
 		{
 			IGPParameter inputFGDC = (IGPParameter) paramvalues.get_Element (PARAM_NAME_INPUT_INDEX);
-			IGPValue outGPValue = gpUtilities.UnpackGPValue (inputFGDC);
+			IGPValue inGPValue = gpUtilities.UnpackGPValue (inputFGDC);
 			// A clone is packed rather than the source value itself, so the output parameter does
 			// not share one value object with the input.
-			IGPValue inCopy = (IGPValue) ((IClone) outGPValue).Clone ();
+			IGPValue inCopy = (IGPValue) ((IClone) inGPValue).Clone ();
 
 			IGPParameter synchronizedMetadata = (IGPParameter) paramvalues.get_Element (PARAM_NAME_OUTPUT_INDEX);
 			gpUtilities.PackGPValue(inCopy, synchronizedMetadata);

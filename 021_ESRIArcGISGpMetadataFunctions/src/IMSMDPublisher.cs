@@ -251,7 +251,7 @@ namespace ESRI.ArcGIS.GpMetadataFunctions
       }
 
       IMetadataPublisher publisher = null;
-      IList responses = new ArrayList();
+      IList datasets = new ArrayList();
       Publisher publish = null;
       IMetadataPublishHelper publishHelper = null;
 
@@ -307,10 +307,10 @@ namespace ESRI.ArcGIS.GpMetadataFunctions
       
       try
       {
-        // SetExtract and ErrorHandler must be in place before ExtractDatasets fills responses.
+        // SetExtract and ErrorHandler must be in place before ExtractDatasets fills datasets.
         publisher.SetExtract(extract);
         publisher.ErrorHandler = error;
-        publisher.ExtractDatasets(responses);
+        publisher.ExtractDatasets(datasets);
       }
       catch (Exception e)
       {
@@ -324,7 +324,7 @@ namespace ESRI.ArcGIS.GpMetadataFunctions
 
       // Each dataset is published on its own. A failed or throwing publish adds a warning and the
       // loop moves on, so one bad item does not stop the rest.
-      foreach (IMetadataDataset dataset in responses)
+      foreach (IMetadataDataset dataset in datasets)
       {
         IMetadataPublishResponse response = null;
         try

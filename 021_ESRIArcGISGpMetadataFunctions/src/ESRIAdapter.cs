@@ -408,8 +408,8 @@ namespace ESRI.ArcGIS.GpMetadataFunctions
                 : ((translator.LogFile != null) ? translator.LogFile : System.IO.Path.GetTempFileName());
 
             // setup the log file with appender
-            FileStream output2 = new FileStream(logOut, FileMode.Append, FileAccess.Write);
-            logWriter = new StreamWriter(output2);
+            FileStream logStream = new FileStream(logOut, FileMode.Append, FileAccess.Write);
+            logWriter = new StreamWriter(logStream);
 
             // The appender must be configured before CreateLog, so the log created below writes to
             // this file.

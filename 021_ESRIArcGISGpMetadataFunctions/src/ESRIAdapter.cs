@@ -106,8 +106,7 @@ namespace ESRI.ArcGIS.GpMetadataFunctions
             // output file
             pParamEdit = new GPParameterClass();
             pParamEdit.DataType = new DEFileTypeClass();
-            DEFileClass pFile = new DEFileClass();
-            pParamEdit.Value = pFile;
+            pParamEdit.Value = new DEFileClass();
             pParamEdit.Direction = esriGPParameterDirection.esriGPParameterDirectionOutput;
             pParamEdit.DisplayName = Utils.GetResString("IDS_TRANSLATOR_PARAM_OUTPUT");
             pParamEdit.Enabled = true;
@@ -121,8 +120,7 @@ namespace ESRI.ArcGIS.GpMetadataFunctions
             // log file
             pParamEdit = new GPParameterClass();
             pParamEdit.DataType = new DEFileTypeClass();
-            DEFileClass pFile2 = new DEFileClass();
-            pParamEdit.Value = pFile2;
+            pParamEdit.Value = new DEFileClass();
             pParamEdit.Enabled = true;
             pParamEdit.Name = PARAM_NAME_LOG;
             pParamEdit.DisplayName = Utils.GetResString("IDS_TRANSLATOR_PARAM_LOG");
@@ -343,7 +341,6 @@ namespace ESRI.ArcGIS.GpMetadataFunctions
 
                 // load the xslt
                 string xsltUrl = translator.ExtractUrl(translator.XSLT);
-                string xsltFile = translator.XSLT;
                 XslCompiledTransform xslt = null;
 
                 try
@@ -411,8 +408,8 @@ namespace ESRI.ArcGIS.GpMetadataFunctions
                 : ((translator.LogFile != null) ? translator.LogFile : System.IO.Path.GetTempFileName());
 
             // setup the log file with appender
-            FileStream output2 = new FileStream(logOut, FileMode.Append, FileAccess.Write);
-            logWriter = new StreamWriter(output2);
+            FileStream logStream = new FileStream(logOut, FileMode.Append, FileAccess.Write);
+            logWriter = new StreamWriter(logStream);
 
             // The appender must be configured before CreateLog, so the log created below writes to
             // this file.
@@ -655,7 +652,7 @@ namespace ESRI.ArcGIS.GpMetadataFunctions
             {
                 MetadataToolsFactory factory = new MetadataToolsFactory();
                 // The function name is taken from the tools factory at index 1.
-                IName name = (IName)factory.CreateGPFunctionNames((long)1);
+                IName name = (IName)factory.CreateGPFunctionNames(MetadataToolsFactory.INDEX_ESRITranslate);
                 return name;
             }
         }

@@ -104,7 +104,6 @@ namespace ESRI.ArcGIS.GpMetadataFunctions
       
       param = new ESRI.ArcGIS.Geoprocessing.GPParameterClass();
       param.DataType = new GPStringTypeClass();
-      IGPParameter stringParam = (IGPParameter)param;
       param.DisplayName = Utils.GetResString("IDS_PUB_PARAM_URL");
       param.Enabled = true;
       param.Direction = ESRI.ArcGIS.Geoprocessing.esriGPParameterDirection.esriGPParameterDirectionInput;
@@ -114,7 +113,6 @@ namespace ESRI.ArcGIS.GpMetadataFunctions
       
       param = new ESRI.ArcGIS.Geoprocessing.GPParameterClass();
       param.DataType = new GPStringTypeClass();
-      stringParam = (IGPParameter)param;
       param.DisplayName = Utils.GetResString("IDS_PUB_PARAM_SERVICE");
       param.Enabled = true;
       param.Direction = ESRI.ArcGIS.Geoprocessing.esriGPParameterDirection.esriGPParameterDirectionInput;
@@ -124,7 +122,6 @@ namespace ESRI.ArcGIS.GpMetadataFunctions
       
       param = new ESRI.ArcGIS.Geoprocessing.GPParameterClass();
       param.DataType = new GPStringTypeClass();
-      stringParam = (IGPParameter)param;
       param.DisplayName = Utils.GetResString("IDS_PUB_PARAM_USER");
       param.Enabled = true;
       param.Direction = ESRI.ArcGIS.Geoprocessing.esriGPParameterDirection.esriGPParameterDirectionInput;
@@ -134,7 +131,6 @@ namespace ESRI.ArcGIS.GpMetadataFunctions
 
       param = new ESRI.ArcGIS.Geoprocessing.GPParameterClass();
       param.DataType = new GPStringTypeClass();
-      stringParam = (IGPParameter)param;
       param.DisplayName = Utils.GetResString("IDS_PUB_PARAM_PASSWORD");
       param.Enabled = true;
       param.Direction = ESRI.ArcGIS.Geoprocessing.esriGPParameterDirection.esriGPParameterDirectionInput;
@@ -145,7 +141,6 @@ namespace ESRI.ArcGIS.GpMetadataFunctions
       param = new ESRI.ArcGIS.Geoprocessing.GPParameterClass();
       param.DataType = Utils.GetInputMetadataDataType();
       param.Value = new ESRI.ArcGIS.DataSourcesFile.DEFileClass();
-      IGPParameter output = (IGPParameter)param;
       param.Direction = ESRI.ArcGIS.Geoprocessing.esriGPParameterDirection.esriGPParameterDirectionOutput;
       param.DisplayName = Utils.GetResString("IDS_PUB_PARAM_OUTPUT");
       param.Enabled = true;
@@ -256,7 +251,7 @@ namespace ESRI.ArcGIS.GpMetadataFunctions
       }
 
       IMetadataPublisher publisher = null;
-      IList responses = new ArrayList();
+      IList datasets = new ArrayList();
       Publisher publish = null;
       IMetadataPublishHelper publishHelper = null;
 
@@ -312,10 +307,10 @@ namespace ESRI.ArcGIS.GpMetadataFunctions
       
       try
       {
-        // SetExtract and ErrorHandler must be in place before ExtractDatasets fills responses.
+        // SetExtract and ErrorHandler must be in place before ExtractDatasets fills datasets.
         publisher.SetExtract(extract);
         publisher.ErrorHandler = error;
-        publisher.ExtractDatasets(responses);
+        publisher.ExtractDatasets(datasets);
       }
       catch (Exception e)
       {
@@ -329,7 +324,7 @@ namespace ESRI.ArcGIS.GpMetadataFunctions
 
       // Each dataset is published on its own. A failed or throwing publish adds a warning and the
       // loop moves on, so one bad item does not stop the rest.
-      foreach (IMetadataDataset dataset in responses)
+      foreach (IMetadataDataset dataset in datasets)
       {
         IMetadataPublishResponse response = null;
         try
@@ -375,9 +370,7 @@ namespace ESRI.ArcGIS.GpMetadataFunctions
       IGPValue value = gpUtilities.UnpackGPValue(param);
       // The output gets a clone of the input value, so later changes to the output do not change
       // the input parameter's value. A null input value throws here.
-      IGPValue target = ((IClone)value as IClone).Clone() as IGPValue;
-      string uriString = value.GetAsText();
-      uriString = target.GetAsText();
+      IGPValue target = ((IClone)value).Clone() as IGPValue;
       
       IGPParameter outparam = (IGPParameter)paramvalues.get_Element(PARAM_NAME_OUTPUT_INDEX);
       gpUtilities.PackGPValue(target, outparam);      
@@ -415,7 +408,7 @@ namespace ESRI.ArcGIS.GpMetadataFunctions
         MetadataToolsFactory fac = new MetadataToolsFactory();
         // The argument selects this tool's entry in the factory's function names. It must stay in
         // step with the factory, and ImportMetadata uses 4.
-        IName fn = (IName)fac.CreateGPFunctionNames(3L);
+        IName fn = (IName)fac.CreateGPFunctionNames(MetadataToolsFactory.INDEX_AIMSPublish);
         return fn;
       }
     }

@@ -61,7 +61,6 @@ namespace ESRI.ArcGIS.GpMetadataFunctions
       param = new ESRI.ArcGIS.Geoprocessing.GPParameterClass();
       param.DataType = Utils.GetInputMetadataDataType();
       param.Value = new ESRI.ArcGIS.DataSourcesFile.DEFileClass();
-      IGPParameter status = (IGPParameter)param;
       param.Direction = ESRI.ArcGIS.Geoprocessing.esriGPParameterDirection.esriGPParameterDirectionInput;
       param.DisplayName = Utils.GetResString("IDS_IMPORT_METADATA_PARAM_TARGET");
       param.Enabled = true;
@@ -72,7 +71,6 @@ namespace ESRI.ArcGIS.GpMetadataFunctions
       param = new ESRI.ArcGIS.Geoprocessing.GPParameterClass();
       param.DataType = Utils.GetInputMetadataDataType();
       param.Value = new ESRI.ArcGIS.DataSourcesFile.DEFileClass();
-      IGPParameter input = (IGPParameter)param;
       param.Direction = ESRI.ArcGIS.Geoprocessing.esriGPParameterDirection.esriGPParameterDirectionOutput;
       param.DisplayName = Utils.GetResString("IDS_IMPORT_METADATA_PARAM_OUTPUT");
       param.Enabled = true;
@@ -125,7 +123,7 @@ namespace ESRI.ArcGIS.GpMetadataFunctions
     {
       IGPParameter param = (IGPParameter)paramvalues.get_Element(PARAM_NAME_TARGET_INDEX);
       IGPValue value = gpUtilities.UnpackGPValue(param);
-      IGPValue target = ((IClone)value as IClone).Clone() as IGPValue;
+      IGPValue target = ((IClone)value).Clone() as IGPValue;
       IGPParameter outparam = (IGPParameter)paramvalues.get_Element(PARAM_NAME_OUTPUT_INDEX);
             
       gpUtilities.PackGPValue(target, outparam);
@@ -274,7 +272,7 @@ namespace ESRI.ArcGIS.GpMetadataFunctions
         MetadataToolsFactory factory = new MetadataToolsFactory();
         // The argument selects this tool's entry in the factory's function names. It must stay in
         // step with the factory, and IMSMDPublisher uses 3.
-        IName fn = (IName)factory.CreateGPFunctionNames(4L);
+        IName fn = (IName)factory.CreateGPFunctionNames(MetadataToolsFactory.INDEX_ImportMetadata);
         return fn;
       }
     }

@@ -79,7 +79,7 @@ namespace ESRI.ArcGIS.GpMetadataFunctions {
 			// define the input Source parameter
 			parameter = new GPParameterClass();
 			parameter.DataType = Utils.GetInputMetadataDataType();
-			parameter.Value = (IGPValue)new DEFileClass();
+			parameter.Value = new DEFileClass();
 			parameter.Name = PARAM_NAME_INPUT;
 			parameter.DisplayName = Utils.GetResString("IDS_MP_PARAM_INPUT");
 			parameter.Enabled = true;
@@ -89,8 +89,8 @@ namespace ESRI.ArcGIS.GpMetadataFunctions {
 
 			// define the input config parameter
 			parameter = new GPParameterClass();
-			parameter.DataType = (IGPDataType)new DEFileTypeClass(); ;
-			parameter.Value = (IGPValue)new DEFileClass(); ;
+			parameter.DataType = new DEFileTypeClass();
+			parameter.Value = new DEFileClass();
 			parameter.Enabled = true;
 			parameter.Name = PARAM_NAME_CONFIG;
 			parameter.DisplayName = Utils.GetResString("IDS_MP_PARAM_CONFIG");
@@ -100,7 +100,7 @@ namespace ESRI.ArcGIS.GpMetadataFunctions {
 
 			// define the conversion type parameter
 			parameter = new GPParameterClass();
-			parameter.DataType = (IGPDataType)new GPStringTypeClass();
+			parameter.DataType = new GPStringTypeClass();
 			IGPString gpString = new GPStringClass();
 			// XML is the default conversion, so a new tool run produces XML output unless the user
 			// chooses otherwise.
@@ -116,8 +116,8 @@ namespace ESRI.ArcGIS.GpMetadataFunctions {
 
 			// define the output translated parameter
 			parameter = new GPParameterClass();
-			parameter.DataType = (IGPDataType)new DEFileTypeClass();
-			parameter.Value = (IGPValue)new DEFileClass();
+			parameter.DataType = new DEFileTypeClass();
+			parameter.Value = new DEFileClass();
 			parameter.Direction = esriGPParameterDirection.esriGPParameterDirectionOutput;
 			parameter.DisplayName = Utils.GetResString("IDS_MP_PARAM_OUTPUT");
 			parameter.Enabled = true;
@@ -127,8 +127,8 @@ namespace ESRI.ArcGIS.GpMetadataFunctions {
 
 			// define the output MP ERROR parameter
 			parameter = new GPParameterClass();
-			parameter.DataType = (IGPDataType)new DEFileTypeClass();
-			parameter.Value = (IGPValue)new DEFileClass();
+			parameter.DataType = new DEFileTypeClass();
+			parameter.Value = new DEFileClass();
 			parameter.Enabled = true;
 			parameter.Name = PARAM_NAME_ERRORS;
 			parameter.DisplayName = Utils.GetResString("IDS_MP_PARAM_ERROR");
@@ -165,14 +165,13 @@ namespace ESRI.ArcGIS.GpMetadataFunctions {
 
 			// set intelligent defaults if requested
 			if (updateValues) {
-				// Despite its name, this variable holds the output parameter, so defaults are only
-				// generated while the output path is still empty and a user-entered path is never
-				// overwritten.
-				IGPParameterEdit conversionParameter = (IGPParameterEdit) paramvalues.get_Element(PARAM_NAME_OUTPUT_INDEX);
-				string conversion = gpUtilities.UnpackGPValue(conversionParameter).GetAsText();
+				// Defaults are only generated while the output path is still empty, so a
+				// user-entered path is never overwritten.
+				IGPParameterEdit outputParam = (IGPParameterEdit) paramvalues.get_Element(PARAM_NAME_OUTPUT_INDEX);
+				string outputPath = gpUtilities.UnpackGPValue(outputParam).GetAsText();
 				
 				// don't do anything if the output is already set
-				if (conversion == null || conversion.Length == 0) {
+				if (outputPath == null || outputPath.Length == 0) {
 					// setup some defaults
 					IGPParameterEdit inputParameter = (IGPParameterEdit) paramvalues.get_Element(PARAM_NAME_INPUT_INDEX);
 					IGPValue inGPValue = gpUtilities.UnpackGPValue(inputParameter);
@@ -206,7 +205,7 @@ namespace ESRI.ArcGIS.GpMetadataFunctions {
 							// The suggested output name is built from the tool name, the input
 							// value and the extension. For example, the XML format gives an "xml"
 							// extension and FAQ gives "html", because FAQ output is an HTML page.
-							Utils.GenerateDefaultOutputValue(envMgr, DEFAULT_OUTPUT_FUNCTIONNAME, (IGPParameter) conversionParameter, inGPValue, defaultFileExtension);
+							Utils.GenerateDefaultOutputValue(envMgr, DEFAULT_OUTPUT_FUNCTIONNAME, (IGPParameter) outputParam, inGPValue, defaultFileExtension);
 						}
 					}
 				}
@@ -221,18 +220,18 @@ namespace ESRI.ArcGIS.GpMetadataFunctions {
 
 			// update the output enabled-ness based on the MP-Conversion type
 
-			IGPParameterEdit conversionParameter2 = null;
-			IGPValue conversionValue2 = null; 
-			string conversionString2 = null;
+			IGPParameterEdit conversionParameter = null;
+			IGPValue conversionValue = null; 
+			string conversionString = null;
 
-			conversionParameter2 = (IGPParameterEdit) paramvalues.get_Element(PARAM_NAME_CONVERSION_INDEX);
-			conversionValue2 = gpUtilities.UnpackGPValue(conversionParameter2);
-			conversionString2 = conversionValue2.GetAsText();
+			conversionParameter = (IGPParameterEdit) paramvalues.get_Element(PARAM_NAME_CONVERSION_INDEX);
+			conversionValue = gpUtilities.UnpackGPValue(conversionParameter);
+			conversionString = conversionValue.GetAsText();
 
 			IGPParameterEdit outputParameter = (IGPParameterEdit) paramvalues.get_Element(PARAM_NAME_OUTPUT_INDEX);
 			// With no conversion the program is only run to check the metadata. The output file is
 			// meaningless then, so the parameter is disabled instead of being required.
-			if (MPConversion_NONE.Equals(conversionString2)) {
+			if (MPConversion_NONE.Equals(conversionString)) {
 				outputParameter.Enabled = false;
 			} else {
 				outputParameter.Enabled = true;
@@ -458,7 +457,7 @@ namespace ESRI.ArcGIS.GpMetadataFunctions {
 			get {
 				MetadataToolsFactory factory = new MetadataToolsFactory();
 				// Index 0 is the function name entry the factory returns for this tool.
-				IName name = (IName)factory.CreateGPFunctionNames(0);
+				IName name = (IName)factory.CreateGPFunctionNames(MetadataToolsFactory.INDEX_MPTranslate);
 				return name;
 			}
 		}

@@ -62,7 +62,6 @@ namespace ESRI.ArcGIS.GpMetadataFunctions
             paramEdit = new ESRI.ArcGIS.Geoprocessing.GPParameterClass();
             paramEdit.DataType = new DEFileTypeClass();
             paramEdit.Value = new DEFileClass();
-            IGPParameter transformParam = paramEdit as IGPParameter;
             paramEdit.Direction = ESRI.ArcGIS.Geoprocessing.esriGPParameterDirection.esriGPParameterDirectionOutput;
             paramEdit.DisplayName = Utils.GetResString("IDS_XSL_PARAM_XSLT");//"XSLT_File";
             paramEdit.Enabled = true;
@@ -76,7 +75,6 @@ namespace ESRI.ArcGIS.GpMetadataFunctions
             paramEdit = new ESRI.ArcGIS.Geoprocessing.GPParameterClass();
             paramEdit.DataType = new ESRI.ArcGIS.DataSourcesFile.DEFileTypeClass();
             paramEdit.Value = new DEFileClass();
-            IGPParameter outputParam = paramEdit as IGPParameter;
             paramEdit.Direction = ESRI.ArcGIS.Geoprocessing.esriGPParameterDirection.esriGPParameterDirectionOutput;
             paramEdit.DisplayName = Utils.GetResString("IDS_XSL_PARAM_OUTPUT");//"Tranformed_Output";
             paramEdit.Enabled = true;
@@ -89,10 +87,10 @@ namespace ESRI.ArcGIS.GpMetadataFunctions
             // fourth parameter specifies additional parameters to the xsl transform
             paramEdit = new ESRI.ArcGIS.Geoprocessing.GPParameterClass();
             IGPCompositeDataType compositeDataType = new GPCompositeDataTypeClass();
-            IGPDataType dataType2 = new ESRI.ArcGIS.Geoprocessing.GPStringTypeClass();
-            IGPDataType dataType5 = new DEFileTypeClass();
-            compositeDataType.AddDataType(dataType2);
-            compositeDataType.AddDataType(dataType5);
+            IGPDataType stringDataType = new ESRI.ArcGIS.Geoprocessing.GPStringTypeClass();
+            IGPDataType fileDataType = new DEFileTypeClass();
+            compositeDataType.AddDataType(stringDataType);
+            compositeDataType.AddDataType(fileDataType);
             paramEdit.DataType = compositeDataType as IGPDataType;
             paramEdit.Value = new ESRI.ArcGIS.Geoprocessing.GPStringClass();
             paramEdit.Name = PARAM_NAME_XSLTPARAM;
@@ -307,7 +305,7 @@ namespace ESRI.ArcGIS.GpMetadataFunctions
             get
             {
                 MetadataToolsFactory factory = new MetadataToolsFactory();
-                IName fullname = (IName)factory.CreateGPFunctionNames(2);
+                IName fullname = (IName)factory.CreateGPFunctionNames(MetadataToolsFactory.INDEX_XSLTransform);
                 return fullname;
             }
         }

@@ -8,6 +8,10 @@ using ESRI.ArcGIS.Geoprocessing;
 using ESRI.ArcGIS.GpMetadataFunctions;
 using Microsoft.Win32;
 
+// The translator library logs to one appender per process, which each ESRITranslator run sets, so
+// the tests run one after another.
+[assembly: Xunit.CollectionBehavior(DisableTestParallelization = true)]
+
 /// <summary>
 /// Runs tools as the host does, in an installation and a machine registry of the test run's own,
 /// and writes the small files that the tools read.

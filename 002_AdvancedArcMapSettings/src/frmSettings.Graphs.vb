@@ -63,7 +63,7 @@ Partial Friend Class frmSettings
 					m_oPrintAndExport.ESRIExportRasterBufferSizeMB = CInt(Val(.Text))
 				Case TabEnumPrintAndExport.ai_MaxVertices To TabEnumPrintAndExport.svg_MaxVertices
 					' Boxes 2 to 5 hold MaxVerticesTypes 0 to 3.
-					m_oPrintAndExport.MaxVertices(Index - 2) = CInt(Val(.Text))
+					m_oPrintAndExport.MaxVertices(Index - TabEnumPrintAndExport.ai_MaxVertices) = CInt(Val(.Text))
 			End Select
 		End With
 	End Sub

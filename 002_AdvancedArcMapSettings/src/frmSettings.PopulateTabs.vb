@@ -214,8 +214,8 @@ Partial Friend Class frmSettings
 			
 			' Each type's text box index is the enum value plus 2, so type 3 fills box 5. Boxes 0
 			' and 1 keep the size limits.
-			For eMaxVerticesType = PrintAndExport.MaxVerticesTypes.AI To 3
-				txtPrintAndExport.Item(eMaxVerticesType + 2).Text = .MaxVertices(eMaxVerticesType)
+			For eMaxVerticesType = PrintAndExport.MaxVerticesTypes.AI To PrintAndExport.MaxVerticesTypes.SVG
+				txtPrintAndExport.Item(eMaxVerticesType + TabEnumPrintAndExport.ai_MaxVertices).Text = .MaxVertices(eMaxVerticesType)
 			Next eMaxVerticesType
 		End With
 		
@@ -325,7 +325,7 @@ Partial Friend Class frmSettings
 				Call .SetDefaults()
 			End If
 			' The text box index equals the path type value, up to 4.
-			For eTOCPath = SystemPaths.SystemPathTypes.StyleDir To 4
+			For eTOCPath = SystemPaths.SystemPathTypes.StyleDir To SystemPaths.SystemPathTypes.TempPrintOutputDir
 				txtSystemPaths.Item(eTOCPath).Text = .Path(eTOCPath)
 			Next eTOCPath
 		End With

@@ -40,7 +40,7 @@ Partial Friend Class frmSettings
 		Dim colLineFeedbackStyles As Collection
 		Dim aColor() As String
 		
-		Dim eTOCPath As SystemPaths.SystemPathTypes
+		Dim eSystemPath As SystemPaths.SystemPathTypes
 		
 		Dim colLinePatches As Collection
 		Dim colAreaPatches As Collection
@@ -325,9 +325,9 @@ Partial Friend Class frmSettings
 				Call .SetDefaults()
 			End If
 			' The text box index equals the path type value, up to 4.
-			For eTOCPath = SystemPaths.SystemPathTypes.StyleDir To SystemPaths.SystemPathTypes.TempPrintOutputDir
-				txtSystemPaths.Item(eTOCPath).Text = .Path(eTOCPath)
-			Next eTOCPath
+			For eSystemPath = SystemPaths.SystemPathTypes.StyleDir To SystemPaths.SystemPathTypes.TempPrintOutputDir
+				txtSystemPaths.Item(eSystemPath).Text = .Path(eSystemPath)
+			Next eSystemPath
 		End With
 		
 		'Data and TOC

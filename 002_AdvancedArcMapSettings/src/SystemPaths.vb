@@ -59,7 +59,7 @@ Friend Class SystemPaths
     Get
       Dim astr() As String
       Dim strVersion As String
-      Dim min As String
+      Dim strDecimal As String
 
       ' Worked example: "9.3.1" joins to 9.31, and "10.2" to 10.2. The "-1" fallback of
       ' InstallVersionString gives -1, which fails every ">= 9.1" test.
@@ -68,18 +68,18 @@ Friend Class SystemPaths
       ' Formatting 1.1 and taking its second character yields the current locale's decimal
       ' separator, so CSng below parses the joined text under either "." or "," locales.
       strVersion = VB6.Format(1.1, "0.0")
-      min = Mid(strVersion, 2, 1)
+      strDecimal = Mid(strVersion, 2, 1)
       Dim i As Integer
       i = UBound(astr)
       Select Case i
         Case 0
           InstallVersionNumber = CSng(astr(0))
         Case 1
-          InstallVersionNumber = CSng(astr(0) & min & astr(1))
+          InstallVersionNumber = CSng(astr(0) & strDecimal & astr(1))
         Case 2
-          InstallVersionNumber = CSng(astr(0) & min & astr(1) & astr(2))
+          InstallVersionNumber = CSng(astr(0) & strDecimal & astr(1) & astr(2))
         Case Is >= 3
-          InstallVersionNumber = CSng(astr(0) & min & astr(1) & astr(2) & astr(3))
+          InstallVersionNumber = CSng(astr(0) & strDecimal & astr(1) & astr(2) & astr(3))
       End Select
     End Get
   End Property

@@ -354,7 +354,7 @@ Friend Class SystemPaths
     Dim i As Integer
     m_bSuspendEvents = True
     For i = 0 To 4
-      Path(CType(i, SystemPathTypes)) = CStr(m_sDFLT_Path(i))
+      Path(CType(i, SystemPathTypes)) = m_sDFLT_Path(i)
     Next i
     Call RaiseFlaggedEvents()
   End Sub
@@ -366,7 +366,7 @@ Friend Class SystemPaths
     Dim sPath As String
 
     'get the current path
-    sPath = Path(CType(Index, SystemPathTypes))
+    sPath = Path(Index)
 
     'set the title string
     sTitle = ""

@@ -163,11 +163,9 @@ Partial Friend Class frmSettings
 		' This runs only after every settings object above exists.
 		PopulateTabs(PopulateTabsMethod.RegReadAll)
 		
-		Dim I2 As Integer
 		' The last tab defaults to 0. picContainer is indexed in tab order, so each panel must
 		' share its tab's index.
-		I2 = m_ro.ReadRegValue(Registry.CurrentUser, "Software\ESRI\Desktop" & LicenseInitializer.PRODUCT_VERSION & "\ArcMap\Settings", "Settings Dialog Last Tab", 0)
-		tabSettings.SelectedIndex = I2
+		tabSettings.SelectedIndex = m_ro.ReadRegValue(Registry.CurrentUser, "Software\ESRI\Desktop" & LicenseInitializer.PRODUCT_VERSION & "\ArcMap\Settings", "Settings Dialog Last Tab", 0)
 		picContainer(tabSettings.SelectedIndex).BringToFront()
 		picContainer(tabSettings.SelectedIndex).Visible = True
 		

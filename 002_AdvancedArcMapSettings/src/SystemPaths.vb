@@ -158,8 +158,7 @@ Friend Class SystemPaths
     m_sDFLT_Path(CInt(SystemPathTypes.RefSysDir)) = ""
 
     ' If TEMP is not set, GetFullPath receives Nothing and throws, so the constructor fails.
-    Dim tdir As String = System.Environment.GetEnvironmentVariable("TEMP")
-    m_sDFLT_Path(CInt(SystemPathTypes.TempPrintOutputDir)) = System.IO.Path.GetFullPath(tdir)
+    m_sDFLT_Path(CInt(SystemPathTypes.TempPrintOutputDir)) = System.IO.Path.GetFullPath(System.Environment.GetEnvironmentVariable("TEMP"))
   End Sub
 
   Public Sub New()

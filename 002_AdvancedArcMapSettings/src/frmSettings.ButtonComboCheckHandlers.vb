@@ -217,7 +217,7 @@ Partial Friend Class frmSettings
         If m_bDontSetValues = True Then Exit Sub
         With chkDataFrame.Item(index)
             Select Case index
-                Case 3
+                Case TabEnumDataFrame.RotateWithTransform
                     m_oDataFrame.RotateWithTransform = (.CheckState = System.Windows.Forms.CheckState.Checked)
             End Select
         End With

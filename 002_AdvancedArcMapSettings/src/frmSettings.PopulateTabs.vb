@@ -52,10 +52,10 @@ Partial Friend Class frmSettings
 			Else
 				Call .SetDefaults()
 			End If
-			txtDataFrame.Item(0).Text = .RefreshRate
-			txtDataFrame.Item(1).Text = .DensificationDistanceInDegrees
-			txtDataFrame.Item(2).Text = .RotationAlpha
-			chkDataFrame.Item(3).CheckState = IIf(.RotateWithTransform, CheckState.Checked, CheckState.Unchecked)
+			txtDataFrame.Item(TabEnumDataFrame.RefreshRate).Text = .RefreshRate
+			txtDataFrame.Item(TabEnumDataFrame.DensificationDistanceInDegrees).Text = .DensificationDistanceInDegrees
+			txtDataFrame.Item(TabEnumDataFrame.RotationAlpha).Text = .RotationAlpha
+			chkDataFrame.Item(TabEnumDataFrame.RotateWithTransform).CheckState = IIf(.RotateWithTransform, CheckState.Checked, CheckState.Unchecked)
 		End With
 		
 		vName = Nothing
@@ -457,13 +457,13 @@ Partial Friend Class frmSettings
 
 		With txtDataFrame.Item(Index)
 			Select Case Index
-				Case 0
+				Case TabEnumDataFrame.RefreshRate
 					m_oDataFrame.RefreshRate = Val(.Text)
-				Case 1
+				Case TabEnumDataFrame.DensificationDistanceInDegrees
 					' Kept as trimmed text rather than converted with Val, so the entry is stored
 					' as typed without surrounding spaces.
 					m_oDataFrame.DensificationDistanceInDegrees = Trim(.Text)
-				Case 2
+				Case TabEnumDataFrame.RotationAlpha
 					m_oDataFrame.RotationAlpha = Val(.Text)
 			End Select
 		End With
@@ -488,17 +488,17 @@ Partial Friend Class frmSettings
 		Dim eMax As Object
 		Dim sName As String
 		Select Case Index
-			Case 0
+			Case TabEnumDataFrame.RefreshRate
 				' Refresh rate: 1 to 1000.
 				eMin = 1
 				eMax = 1000
 				sName = i18N.GetResString(2100)
-			Case 1
+			Case TabEnumDataFrame.DensificationDistanceInDegrees
 				' Densification distance in degrees: 0.01 to 5.
 				eMin = 0.01
 				eMax = 5
 				sName = i18N.GetResString(2200)
-			Case 2
+			Case TabEnumDataFrame.RotationAlpha
 				' Rotation alpha: 0 to 255.
 				eMin = 0
 				eMax = 255

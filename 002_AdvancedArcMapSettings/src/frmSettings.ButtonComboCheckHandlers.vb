@@ -120,11 +120,11 @@ Partial Friend Class frmSettings
         If m_bDontSetValues = True Then Exit Sub
         With cboLinearReferencing.Item(index)
             Select Case index
-                Case 7
+                Case TabEnumLinearReferencing.IdentifyDecimalPlaces
                     ' The list position itself is the stored value, so reordering the items in
                     ' this combo changes what is saved.
                     m_oLinearReferencing.IdentifyDecimalPlaces = .SelectedIndex
-                Case 10 'HATCH DEFAULT PRECISION
+                Case TabEnumLinearReferencing.HatchDefaultPrecision 'HATCH DEFAULT PRECISION
                     ' Same rule as above: the stored precision is the list position, not the item
                     ' text.
                     m_oLinearReferencing.HatchDefaultPrecision = .SelectedIndex

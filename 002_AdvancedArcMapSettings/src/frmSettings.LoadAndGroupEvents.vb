@@ -325,7 +325,7 @@ ErrorHandler:
 			
 			' The value comes from button 8 whichever button fired, so the sender's index plays no
 			' part here.
-			m_oLinearReferencing.ShowIdentifyRouteLabels = optLinearReferencing(8).Checked
+			m_oLinearReferencing.ShowIdentifyRouteLabels = optLinearReferencing(TabEnumLinearReferencing.ShowIdentifyRouteLabels_Yes).Checked
 		End If
 	End Sub
 	

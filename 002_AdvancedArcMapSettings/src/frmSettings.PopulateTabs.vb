@@ -65,11 +65,11 @@ Partial Friend Class frmSettings
 			If bTabsPopulated = False Then
 				colSpatialReferences = .NumberPrecisionStrings()
 				
-				cboLinearReferencing.Item(7).Items.Clear()
-				cboLinearReferencing.Item(10).Items.Clear()
+				cboLinearReferencing.Item(TabEnumLinearReferencing.IdentifyDecimalPlaces).Items.Clear()
+				cboLinearReferencing.Item(TabEnumLinearReferencing.HatchDefaultPrecision).Items.Clear()
 				For Each vName In colSpatialReferences
-					cboLinearReferencing.Item(7).Items.Add((vName))
-					cboLinearReferencing.Item(10).Items.Add((vName))
+					cboLinearReferencing.Item(TabEnumLinearReferencing.IdentifyDecimalPlaces).Items.Add((vName))
+					cboLinearReferencing.Item(TabEnumLinearReferencing.HatchDefaultPrecision).Items.Add((vName))
 				Next vName
 				
 				colSpatialReferences = Nothing
@@ -80,24 +80,24 @@ Partial Friend Class frmSettings
 			Else
 				Call .SetDefaults()
 			End If
-			txtLinearReferencing.Item(0).Text = .RouteField
-			txtLinearReferencing.Item(1).Text = .FromField
-			txtLinearReferencing.Item(2).Text = .ToField
-			txtLinearReferencing.Item(3).Text = .MField
-			txtLinearReferencing.Item(4).Text = .OffsetField
-			txtLinearReferencing.Item(5).Text = .XField
-			txtLinearReferencing.Item(6).Text = .YField
+			txtLinearReferencing.Item(TabEnumLinearReferencing.RouteField).Text = .RouteField
+			txtLinearReferencing.Item(TabEnumLinearReferencing.FromField).Text = .FromField
+			txtLinearReferencing.Item(TabEnumLinearReferencing.ToField).Text = .ToField
+			txtLinearReferencing.Item(TabEnumLinearReferencing.MField).Text = .MField
+			txtLinearReferencing.Item(TabEnumLinearReferencing.OffsetField).Text = .OffsetField
+			txtLinearReferencing.Item(TabEnumLinearReferencing.XField).Text = .XField
+			txtLinearReferencing.Item(TabEnumLinearReferencing.YField).Text = .YField
 			' The stored decimal places value is used directly as a list index, so it must be
 			' below the number of precision strings.
-			cboLinearReferencing.Item(7).SelectedIndex = .IdentifyDecimalPlaces
+			cboLinearReferencing.Item(TabEnumLinearReferencing.IdentifyDecimalPlaces).SelectedIndex = .IdentifyDecimalPlaces
 			
 			If .ShowIdentifyRouteLabels Then
-				optLinearReferencing.Item(8).Checked = True
+				optLinearReferencing.Item(TabEnumLinearReferencing.ShowIdentifyRouteLabels_Yes).Checked = True
 			Else
-				optLinearReferencing.Item(9).Checked = True
+				optLinearReferencing.Item(TabEnumLinearReferencing.ShowIdentifyRouteLabels_No).Checked = True
 			End If
 			
-			cboLinearReferencing.Item(10).SelectedIndex = .HatchDefaultPrecision
+			cboLinearReferencing.Item(TabEnumLinearReferencing.HatchDefaultPrecision).SelectedIndex = .HatchDefaultPrecision
 		End With
 		
 		'Editor
@@ -540,20 +540,20 @@ Partial Friend Class frmSettings
 		If m_bDontSetValues Then Exit Sub
 		With txtLinearReferencing.Item(Index)
 			Select Case Index
-				Case 0
+				Case TabEnumLinearReferencing.RouteField
 					' Field names are stored exactly as typed, with no trimming or checks.
 					m_oLinearReferencing.RouteField = .Text
-				Case 1
+				Case TabEnumLinearReferencing.FromField
 					m_oLinearReferencing.FromField = .Text
-				Case 2
+				Case TabEnumLinearReferencing.ToField
 					m_oLinearReferencing.ToField = .Text
-				Case 3
+				Case TabEnumLinearReferencing.MField
 					m_oLinearReferencing.MField = .Text
-				Case 4
+				Case TabEnumLinearReferencing.OffsetField
 					m_oLinearReferencing.OffsetField = .Text
-				Case 5
+				Case TabEnumLinearReferencing.XField
 					m_oLinearReferencing.XField = .Text
-				Case 6
+				Case TabEnumLinearReferencing.YField
 					m_oLinearReferencing.YField = .Text
 			End Select
 		End With

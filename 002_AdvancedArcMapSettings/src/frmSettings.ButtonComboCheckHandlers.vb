@@ -232,17 +232,17 @@ Partial Friend Class frmSettings
         If m_bDontSetValues = True Then Exit Sub
         With chkEditor.Item(index)
             Select Case index
-                Case 0
+                Case TabEnumEditor.EmptyStringIsNull
                     ' Each option is True only when the box is Checked; Unchecked and
                     ' Indeterminate both give False.
                     m_oEditor.EmptyStringIsNull = (.CheckState = System.Windows.Forms.CheckState.Checked)
-                Case 1
+                Case TabEnumEditor.WarnOnSubtypeChange
                     m_oEditor.WarnOnSubtypeChange = (.CheckState = System.Windows.Forms.CheckState.Checked)
-                Case 2
+                Case TabEnumEditor.InitDefaultsOnSubtypeChange
                     m_oEditor.InitDefaultsOnSubtypeChange = (.CheckState = System.Windows.Forms.CheckState.Checked)
-                Case 3
+                Case TabEnumEditor.ShowFollowWarning
                     m_oEditor.ShowFollowWarning = (.CheckState = System.Windows.Forms.CheckState.Checked)
-                Case 4
+                Case TabEnumEditor.CreateFeatUsingTemplts
                     m_oEditor.CreateFeatUsingTemplts = (.CheckState = System.Windows.Forms.CheckState.Checked)
             End Select
         End With

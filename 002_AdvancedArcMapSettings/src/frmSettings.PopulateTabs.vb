@@ -107,15 +107,15 @@ Partial Friend Class frmSettings
 			Else
 				Call .SetDefaults()
 			End If
-			chkEditor.Item(0).CheckState = IIf(.EmptyStringIsNull, CheckState.Checked, CheckState.Unchecked)
-			chkEditor.Item(1).CheckState = IIf(.WarnOnSubtypeChange, CheckState.Checked, CheckState.Unchecked)
-			chkEditor.Item(2).CheckState = IIf(.InitDefaultsOnSubtypeChange, CheckState.Checked, CheckState.Unchecked)
-			chkEditor.Item(3).CheckState = IIf(.ShowFollowWarning, CheckState.Checked, CheckState.Unchecked)
-			chkEditor.Item(4).CheckState = IIf(.CreateFeatUsingTemplts, CheckState.Checked, CheckState.Unchecked)
+			chkEditor.Item(TabEnumEditor.EmptyStringIsNull).CheckState = IIf(.EmptyStringIsNull, CheckState.Checked, CheckState.Unchecked)
+			chkEditor.Item(TabEnumEditor.WarnOnSubtypeChange).CheckState = IIf(.WarnOnSubtypeChange, CheckState.Checked, CheckState.Unchecked)
+			chkEditor.Item(TabEnumEditor.InitDefaultsOnSubtypeChange).CheckState = IIf(.InitDefaultsOnSubtypeChange, CheckState.Checked, CheckState.Unchecked)
+			chkEditor.Item(TabEnumEditor.ShowFollowWarning).CheckState = IIf(.ShowFollowWarning, CheckState.Checked, CheckState.Unchecked)
+			chkEditor.Item(TabEnumEditor.CreateFeatUsingTemplts).CheckState = IIf(.CreateFeatUsingTemplts, CheckState.Checked, CheckState.Unchecked)
 			
-			txtEditor.Item(5).Text = .VertexSearchFactor
-			txtEditor.Item(6).Text = .ZControlWidth
-			txtEditor.Item(7).Text = .MaxLocksPerFile
+			txtEditor.Item(TabEnumEditor.VertexSearchFactor).Text = .VertexSearchFactor
+			txtEditor.Item(TabEnumEditor.ZControlWidth).Text = .ZControlWidth
+			txtEditor.Item(TabEnumEditor.MaxLocksPerFile).Text = .MaxLocksPerFile
 		End With
 		
 		'Advanced Editing
@@ -519,12 +519,12 @@ Partial Friend Class frmSettings
 		If m_bDontSetValues Then Exit Sub
 		With txtEditor.Item(Index)
 			Select Case Index
-				Case 7
+				Case TabEnumEditor.MaxLocksPerFile
 					' Each Editor value goes through Val, so non-numeric text is stored as 0.
 					m_oEditor.MaxLocksPerFile = Val(.Text)
-				Case 6
+				Case TabEnumEditor.ZControlWidth
 					m_oEditor.ZControlWidth = Val(.Text)
-				Case 5
+				Case TabEnumEditor.VertexSearchFactor
 					m_oEditor.VertexSearchFactor = Val(.Text)
 			End Select
 		End With

@@ -198,11 +198,11 @@ Partial Friend Class frmSettings
         If m_bDontSetValues = True Then Exit Sub
         With chkAdvancedEditing.Item(index)
             Select Case index
-                Case 7
+                Case TabEnumAdvancedEditing.ClearCOGOAttributes
                     ' An Indeterminate box counts as False here, because only Checked compares
                     ' equal.
                     m_oAdvancedEditing.ClearCOGOAttributes = (.CheckState = System.Windows.Forms.CheckState.Checked)
-                Case 8
+                Case TabEnumAdvancedEditing.ShowDirtyAreas
                     m_oAdvancedEditing.ShowDirtyAreas = (.CheckState = System.Windows.Forms.CheckState.Checked)
             End Select
         End With

@@ -125,18 +125,18 @@ Partial Friend Class frmSettings
 			Else
 				Call .SetDefaults()
 			End If
-			txtAdvancedEditing.Item(0).Text = .Angle
-			txtAdvancedEditing.Item(1).Text = .Distance
-			txtAdvancedEditing.Item(2).Text = .Radius
-			txtAdvancedEditing.Item(3).Text = .Delta
-			txtAdvancedEditing.Item(4).Text = .Tangent
-			txtAdvancedEditing.Item(5).Text = .ArcLength
-			txtAdvancedEditing.Item(6).Text = .Side
-			chkAdvancedEditing.Item(7).CheckState = IIf(.ClearCOGOAttributes, CheckState.Checked, CheckState.Unchecked)
-			chkAdvancedEditing.Item(8).CheckState = IIf(.ShowDirtyAreas, CheckState.Checked, CheckState.Unchecked)
+			txtAdvancedEditing.Item(TabEnumAdvancedEditing.Angle).Text = .Angle
+			txtAdvancedEditing.Item(TabEnumAdvancedEditing.Distance).Text = .Distance
+			txtAdvancedEditing.Item(TabEnumAdvancedEditing.Radius).Text = .Radius
+			txtAdvancedEditing.Item(TabEnumAdvancedEditing.Delta).Text = .Delta
+			txtAdvancedEditing.Item(TabEnumAdvancedEditing.Tangent).Text = .Tangent
+			txtAdvancedEditing.Item(TabEnumAdvancedEditing.ArcLength).Text = .ArcLength
+			txtAdvancedEditing.Item(TabEnumAdvancedEditing.Side).Text = .Side
+			chkAdvancedEditing.Item(TabEnumAdvancedEditing.ClearCOGOAttributes).CheckState = IIf(.ClearCOGOAttributes, CheckState.Checked, CheckState.Unchecked)
+			chkAdvancedEditing.Item(TabEnumAdvancedEditing.ShowDirtyAreas).CheckState = IIf(.ShowDirtyAreas, CheckState.Checked, CheckState.Unchecked)
 			
-			txtAdvancedEditing.Item(9).Text = .PointErrorZoomFactor
-			txtAdvancedEditing.Item(10).Text = .TopologyControlWidth
+			txtAdvancedEditing.Item(TabEnumAdvancedEditing.PointErrorZoomFactor).Text = .PointErrorZoomFactor
+			txtAdvancedEditing.Item(TabEnumAdvancedEditing.TopologyControlWidth).Text = .TopologyControlWidth
 		End With
 		
 		'Miscellaneous
@@ -421,26 +421,26 @@ Partial Friend Class frmSettings
 		
 		With txtAdvancedEditing.Item(Index)
 			Select Case Index
-				Case 0
+				Case TabEnumAdvancedEditing.Angle
 					' The COGO fields are passed on as raw text.
 					m_oAdvancedEditing.Angle = .Text
-				Case 1
+				Case TabEnumAdvancedEditing.Distance
 					m_oAdvancedEditing.Distance = .Text
-				Case 2
+				Case TabEnumAdvancedEditing.Radius
 					m_oAdvancedEditing.Radius = .Text
-				Case 3
+				Case TabEnumAdvancedEditing.Delta
 					m_oAdvancedEditing.Delta = .Text
-				Case 4
+				Case TabEnumAdvancedEditing.Tangent
 					m_oAdvancedEditing.Tangent = .Text
-				Case 5
+				Case TabEnumAdvancedEditing.ArcLength
 					m_oAdvancedEditing.ArcLength = .Text
-				Case 6
+				Case TabEnumAdvancedEditing.Side
 					m_oAdvancedEditing.Side = .Text
-				Case 9
+				Case TabEnumAdvancedEditing.PointErrorZoomFactor
 					' Val takes only the leading number, so "12abc" gives 12 and empty or
 					' non-numeric text gives 0.
 					m_oAdvancedEditing.PointErrorZoomFactor = Val(.Text)
-				Case 10
+				Case TabEnumAdvancedEditing.TopologyControlWidth
 					m_oAdvancedEditing.TopologyControlWidth = Val(.Text)
 			End Select
 		End With

@@ -39,7 +39,7 @@ Partial Friend Class frmSettings
             m_oSystemPaths.RegWriteAll()
             ' After the write, the delete button for monitor settings is enabled only if saved
             ' monitor settings now exist.
-            btnMiscellanous(2).Enabled = m_oMiscellaneous.MonitorSettingsExist
+            btnMiscellanous(TabEnumMiscellaneous.DeleteCustomizedSettings).Enabled = m_oMiscellaneous.MonitorSettingsExist
             ' Apply is disabled once every class has been written.
             btnApply.Enabled = False
         Catch ex As Exception
@@ -60,12 +60,12 @@ Partial Friend Class frmSettings
         Dim index As Short = btnMiscellanous.GetIndex(eventSender)
         If m_bDontSetValues = True Then Exit Sub
 		Select Case index
-			Case 2
+			Case TabEnumMiscellaneous.DeleteCustomizedSettings
                 ' Delete the monitor settings first, then show the height and width the object
                 ' reports afterwards in the text boxes.
                 m_oMiscellaneous.SetMonitorDelete()
-                txtMiscellaneous(0).Text = m_oMiscellaneous.MonitorHeight
-                txtMiscellaneous(1).Text = m_oMiscellaneous.MonitorWidth
+                txtMiscellaneous(TabEnumMiscellaneous.MonitorHeight).Text = m_oMiscellaneous.MonitorHeight
+                txtMiscellaneous(TabEnumMiscellaneous.MonitorWidth).Text = m_oMiscellaneous.MonitorWidth
         End Select
     End Sub
     Private Sub btnReread_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles btnReread.Click
@@ -140,10 +140,10 @@ Partial Friend Class frmSettings
         Dim index As Short = cboMiscellaneous.GetIndex(eventSender)
         If m_bDontSetValues = True Then Exit Sub
         Select Case index
-            Case 9 'Processing Spatial Reference
+            Case TabEnumMiscellaneous.ProcessingSpatialReference 'Processing Spatial Reference
                 ' Saved as the list position, so the item order of combo 9 must match the values
                 ' the setting expects.
-                m_oMiscellaneous.ProcessingSpatialReference = cboMiscellaneous.Item(9).SelectedIndex
+                m_oMiscellaneous.ProcessingSpatialReference = cboMiscellaneous.Item(TabEnumMiscellaneous.ProcessingSpatialReference).SelectedIndex
         End Select
     End Sub
     Private Sub cboSymbolsAndGraphics_SelectedIndexChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cboSymbolsAndGraphics.SelectedIndexChanged
@@ -257,12 +257,12 @@ Partial Friend Class frmSettings
         If m_bDontSetValues = True Then Exit Sub
         With chkMiscellaneous.Item(index)
             Select Case index
-                Case 3
+                Case TabEnumMiscellaneous.HyperlinkBase
                     ' The case order does not matter; each index maps to one property.
                     m_oMiscellaneous.HyperlinkBase = (.CheckState = System.Windows.Forms.CheckState.Checked)
-                Case 11
+                Case TabEnumMiscellaneous.TimeoutWarning
                     m_oMiscellaneous.TimeoutWarning = (.CheckState = System.Windows.Forms.CheckState.Checked)
-                Case 10
+                Case TabEnumMiscellaneous.SimplifyShapesDuringProcessing
                     m_oMiscellaneous.SimplifyShapesDuringProcessing = (.CheckState = System.Windows.Forms.CheckState.Checked)
             End Select
         End With

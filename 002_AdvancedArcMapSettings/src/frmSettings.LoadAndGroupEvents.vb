@@ -335,14 +335,14 @@ ErrorHandler:
 			If m_bDontSetValues Then Exit Sub
 			
 			Select Case Index
-				Case 4, 5
+				Case TabEnumMiscellaneous.ScrollUpDown, TabEnumMiscellaneous.ZoomInOut
 					' Buttons 4 and 5 are a pair: 4 sets True and 5 sets False.
-					m_oMiscellaneous.MouseWheelScroll = (Index = 4)
-				Case 7
+					m_oMiscellaneous.MouseWheelScroll = (Index = TabEnumMiscellaneous.ScrollUpDown)
+				Case TabEnumMiscellaneous.Rings
 					' Button 7 maps to "Rings" and button 8 to "Disks". Any other index changes
 					' nothing.
 					m_oMiscellaneous.RingShapeType = "Rings"
-				Case 8
+				Case TabEnumMiscellaneous.Disks
 					m_oMiscellaneous.RingShapeType = "Disks"
 			End Select
 		End If

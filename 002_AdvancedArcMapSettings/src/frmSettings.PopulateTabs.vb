@@ -143,9 +143,9 @@ Partial Friend Class frmSettings
 		With m_oMiscellaneous
 			If bTabsPopulated = False Then
 				colSpatialReferenceObjects = .ProcessingSpatialReferences()
-				cboMiscellaneous.Item(9).Items.Clear()
+				cboMiscellaneous.Item(TabEnumMiscellaneous.ProcessingSpatialReference).Items.Clear()
 				For Each vName In colSpatialReferenceObjects
-					cboMiscellaneous.Item(9).Items.Add((vName))
+					cboMiscellaneous.Item(TabEnumMiscellaneous.ProcessingSpatialReference).Items.Add((vName))
 				Next vName
 			End If
 			
@@ -155,30 +155,30 @@ Partial Friend Class frmSettings
 				Call .SetDefaults()
 			End If
 			
-			txtMiscellaneous.Item(0).Text = .MonitorHeight
-			txtMiscellaneous.Item(1).Text = .MonitorWidth
-			chkMiscellaneous.Item(3).CheckState = IIf(.HyperlinkBase, CheckState.Checked, CheckState.Unchecked)
+			txtMiscellaneous.Item(TabEnumMiscellaneous.MonitorHeight).Text = .MonitorHeight
+			txtMiscellaneous.Item(TabEnumMiscellaneous.MonitorWidth).Text = .MonitorWidth
+			chkMiscellaneous.Item(TabEnumMiscellaneous.HyperlinkBase).CheckState = IIf(.HyperlinkBase, CheckState.Checked, CheckState.Unchecked)
 			
 			If .MouseWheelScroll Then
-				optMiscellaneous.Item(4).Checked = True
+				optMiscellaneous.Item(TabEnumMiscellaneous.ScrollUpDown).Checked = True
 			Else
-				optMiscellaneous.Item(5).Checked = True
+				optMiscellaneous.Item(TabEnumMiscellaneous.ZoomInOut).Checked = True
 			End If
 			
-			txtMiscellaneous.Item(6).Text = .ScrollDelay
+			txtMiscellaneous.Item(TabEnumMiscellaneous.ScrollDelay).Text = .ScrollDelay
 			' The compare ignores case. Any value other than "Disks", including an empty one,
 			' selects option 7.
 			If StrComp(.RingShapeType, "Disks", CompareMethod.Text) = 0 Then
-				optMiscellaneous.Item(8).Checked = True
+				optMiscellaneous.Item(TabEnumMiscellaneous.Disks).Checked = True
 			Else
-				optMiscellaneous.Item(7).Checked = True
+				optMiscellaneous.Item(TabEnumMiscellaneous.Rings).Checked = True
 			End If
 			' The stored value is used as an index into the processing spatial reference list.
-			cboMiscellaneous.Item(9).SelectedIndex = .ProcessingSpatialReference
-			chkMiscellaneous.Item(10).CheckState = IIf(.SimplifyShapesDuringProcessing, CheckState.Checked, CheckState.Unchecked)
-			chkMiscellaneous.Item(11).CheckState = IIf(.TimeoutWarning, CheckState.Checked, CheckState.Unchecked)
+			cboMiscellaneous.Item(TabEnumMiscellaneous.ProcessingSpatialReference).SelectedIndex = .ProcessingSpatialReference
+			chkMiscellaneous.Item(TabEnumMiscellaneous.SimplifyShapesDuringProcessing).CheckState = IIf(.SimplifyShapesDuringProcessing, CheckState.Checked, CheckState.Unchecked)
+			chkMiscellaneous.Item(TabEnumMiscellaneous.TimeoutWarning).CheckState = IIf(.TimeoutWarning, CheckState.Checked, CheckState.Unchecked)
 			' Enabled only when stored monitor settings exist.
-			btnMiscellanous.Item(2).Enabled = .MonitorSettingsExist()
+			btnMiscellanous.Item(TabEnumMiscellaneous.DeleteCustomizedSettings).Enabled = .MonitorSettingsExist()
 		End With
 		
 		'Graphs
@@ -569,12 +569,12 @@ Partial Friend Class frmSettings
 		If m_bDontSetValues Then Exit Sub
 		With txtMiscellaneous.Item(Index)
 			Select Case Index
-				Case 0
+				Case TabEnumMiscellaneous.MonitorHeight
 					' Monitor sizes and scroll delay go through Val, so empty text is stored as 0.
 					m_oMiscellaneous.MonitorHeight = Val(.Text)
-				Case 1
+				Case TabEnumMiscellaneous.MonitorWidth
 					m_oMiscellaneous.MonitorWidth = Val(.Text)
-				Case 6
+				Case TabEnumMiscellaneous.ScrollDelay
 					m_oMiscellaneous.ScrollDelay = Val(.Text)
 			End Select
 		End With

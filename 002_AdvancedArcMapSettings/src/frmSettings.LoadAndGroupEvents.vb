@@ -354,13 +354,13 @@ ErrorHandler:
 			If m_bDontSetValues Then Exit Sub
 			
 			Select Case Index
-				Case 0 To 2
+				Case TabEnumRaster.NearestNeighbor To TabEnumRaster.CubicConvolution
 					' Buttons 0 to 2 map directly to ResampleMode 0 to 2. Buttons 3 to 5 map to
 					' DrawingMode 0 to 2, so button 4 gives 1. The button order must match the
 					' mode values.
 					m_oRaster.ResampleMode = Index
-				Case 3 To 5
-					m_oRaster.DrawingMode = Index - 3
+				Case TabEnumRaster.BlockByBlock To TabEnumRaster.ByFullScreen
+					m_oRaster.DrawingMode = Index - TabEnumRaster.BlockByBlock
 			End Select
 		End If
 	End Sub

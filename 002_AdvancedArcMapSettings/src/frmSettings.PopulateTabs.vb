@@ -231,10 +231,10 @@ Partial Friend Class frmSettings
 			' The resample mode value is itself the option button index.
 			optRaster.Item(.ResampleMode).Checked = True
 			' Drawing mode buttons start at index 3, so DrawingMode 0 checks button 3.
-			optRaster.Item(.DrawingMode + 3).Checked = True
-			txtRaster.Item(6).Text = .UniqueValueDefaultRendererValuesLimit
-			txtRaster.Item(7).Text = .MaxGridAttributeTableRange
-			txtRaster.Item(8).Text = .TMPDIR
+			optRaster.Item(.DrawingMode + TabEnumRaster.BlockByBlock).Checked = True
+			txtRaster.Item(TabEnumRaster.UniqueValueDefaultRendererValuesLimit).Text = .UniqueValueDefaultRendererValuesLimit
+			txtRaster.Item(TabEnumRaster.MaxGridAttributeTableRange).Text = .MaxGridAttributeTableRange
+			txtRaster.Item(TabEnumRaster.ProxyFileLocation).Text = .TMPDIR
 		End With
 		
 		'Symbols and Graphics

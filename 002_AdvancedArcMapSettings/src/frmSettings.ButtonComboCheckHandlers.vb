@@ -93,11 +93,11 @@ Partial Friend Class frmSettings
                 Exit Sub
             End If
             Select Case index
-                Case 2
+                Case TabEnumSymbolsAndGraphics.BackgroundRGB
                     ' This setting is stored as a formatted decimal text of the three channels,
                     ' not as a number, unlike the line feedback colour below.
                     m_oSymbolsAndGraphics.BackgroundRGB = .FormatColor(ColorSelectors.FormatColorEnum.RGB_Decimal__RRR_GGG_BBB_)
-                Case 7
+                Case TabEnumSymbolsAndGraphics.LineFeedbackColor
                     ' Stored as an OLE colour, which packs the channels as R + G*256 + B*65536, so
                     ' pure red (255,0,0) is saved as 255 and pure blue (0,0,255) as 16711680.
                     m_oSymbolsAndGraphics.LineFeedbackColor = ColorTranslator.ToOle(.RGB_Renamed)
@@ -156,13 +156,13 @@ Partial Friend Class frmSettings
         If m_bDontSetValues = True Then Exit Sub
         With cboSymbolsAndGraphics.Item(index)
             Select Case index
-                Case 0
+                Case TabEnumSymbolsAndGraphics.DefaultRamp
                     ' The ramp and scheme are saved by their item text, so renaming an item
                     ' changes the stored value, while reordering does not.
                     m_oSymbolsAndGraphics.DefaultRamp = Compatibility.VB6.Support.GetItemString(cboSymbolsAndGraphics.Item(index), .SelectedIndex)
-                Case 1
+                Case TabEnumSymbolsAndGraphics.DefaultScheme
                     m_oSymbolsAndGraphics.DefaultScheme = Compatibility.VB6.Support.GetItemString(cboSymbolsAndGraphics.Item(index), .SelectedIndex)
-                Case 5
+                Case TabEnumSymbolsAndGraphics.LineFeedbackStyle
                     ' The line feedback style is saved by list position, unlike the ramp and
                     ' scheme above.
                     m_oSymbolsAndGraphics.LineFeedbackStyle = .SelectedIndex
@@ -278,11 +278,11 @@ Partial Friend Class frmSettings
         Dim checkBoxTemp As System.Windows.Forms.CheckBox
         checkBoxTemp = chkSymbolsAndGraphics.Item(intIndex)
         Select Case intIndex
-            Case 8
+            Case TabEnumSymbolsAndGraphics.RotateSymbolsOnTheFly
                 m_oSymbolsAndGraphics.RotateSymbolsOnTheFly = (checkBoxTemp.CheckState = System.Windows.Forms.CheckState.Checked)
-            Case 9
+            Case TabEnumSymbolsAndGraphics.RotateSymbolsOnConvert
                 m_oSymbolsAndGraphics.RotateSymbolsOnConvert = (checkBoxTemp.CheckState = System.Windows.Forms.CheckState.Checked)
-            Case 10
+            Case TabEnumSymbolsAndGraphics.DensifyAnnoBaseline
                 m_oSymbolsAndGraphics.DensifyAnnoBaseline = checkBoxTemp.CheckState = System.Windows.Forms.CheckState.Checked
         End Select
         checkBoxTemp = Nothing

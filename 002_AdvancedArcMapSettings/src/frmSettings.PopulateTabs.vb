@@ -249,7 +249,7 @@ Partial Friend Class frmSettings
 				Call .SetDefaults()
 			End If
 			'Theme
-			With cboSymbolsAndGraphics.Item(0)
+			With cboSymbolsAndGraphics.Item(TabEnumSymbolsAndGraphics.DefaultRamp)
 				' On the first call the list is built and searched. Later calls only search and
 				' stop at the first match.
 				If bTabsPopulated = False Then .Items.Clear()
@@ -272,7 +272,7 @@ Partial Friend Class frmSettings
 			End With
 			
 			'Default Color Scheme
-			With cboSymbolsAndGraphics.Item(1)
+			With cboSymbolsAndGraphics.Item(TabEnumSymbolsAndGraphics.DefaultScheme)
 				If bTabsPopulated = False Then .Items.Clear()
 				lIndex = -1
 				lCounter = 0
@@ -289,7 +289,7 @@ Partial Friend Class frmSettings
 			End With
 			
 			'linefeedbackstyles
-			With cboSymbolsAndGraphics.Item(5)
+			With cboSymbolsAndGraphics.Item(TabEnumSymbolsAndGraphics.LineFeedbackStyle)
 				If bTabsPopulated = False Then
 					.Items.Clear()
 					For Each vName In colLineFeedbackStyles
@@ -305,16 +305,16 @@ Partial Friend Class frmSettings
 			aColor = Split(.BackgroundRGB, " ")
 			' The color is applied only when there are exactly three parts. Otherwise the button
 			' keeps its current color.
-			If UBound(aColor) = 2 Then btnSymbolsAndGraphics.Item(2).BackColor = System.Drawing.ColorTranslator.FromOle(RGB(aColor(0), aColor(1), aColor(2)))
-			txtSymbolsAndGraphics.Item(3).Text = .MarkerSize
-			txtSymbolsAndGraphics.Item(4).Text = .LineWidth
-			txtSymbolsAndGraphics.Item(6).Text = .LineFeedbackWidth
+			If UBound(aColor) = 2 Then btnSymbolsAndGraphics.Item(TabEnumSymbolsAndGraphics.BackgroundRGB).BackColor = System.Drawing.ColorTranslator.FromOle(RGB(aColor(0), aColor(1), aColor(2)))
+			txtSymbolsAndGraphics.Item(TabEnumSymbolsAndGraphics.MarkerSize).Text = .MarkerSize
+			txtSymbolsAndGraphics.Item(TabEnumSymbolsAndGraphics.LineWidth).Text = .LineWidth
+			txtSymbolsAndGraphics.Item(TabEnumSymbolsAndGraphics.LineFeedbackWidth).Text = .LineFeedbackWidth
 			
 			' LineFeedbackColor is an OLE color value.
-			btnSymbolsAndGraphics.Item(7).BackColor = System.Drawing.ColorTranslator.FromOle(.LineFeedbackColor)
-			chkSymbolsAndGraphics.Item(8).CheckState = IIf(.RotateSymbolsOnTheFly, CheckState.Checked, CheckState.Unchecked)
-			chkSymbolsAndGraphics.Item(9).CheckState = IIf(.RotateSymbolsOnConvert, CheckState.Checked, CheckState.Unchecked)
-			chkSymbolsAndGraphics.Item(10).CheckState = IIf(.DensifyAnnoBaseline, CheckState.Checked, CheckState.Unchecked)
+			btnSymbolsAndGraphics.Item(TabEnumSymbolsAndGraphics.LineFeedbackColor).BackColor = System.Drawing.ColorTranslator.FromOle(.LineFeedbackColor)
+			chkSymbolsAndGraphics.Item(TabEnumSymbolsAndGraphics.RotateSymbolsOnTheFly).CheckState = IIf(.RotateSymbolsOnTheFly, CheckState.Checked, CheckState.Unchecked)
+			chkSymbolsAndGraphics.Item(TabEnumSymbolsAndGraphics.RotateSymbolsOnConvert).CheckState = IIf(.RotateSymbolsOnConvert, CheckState.Checked, CheckState.Unchecked)
+			chkSymbolsAndGraphics.Item(TabEnumSymbolsAndGraphics.DensifyAnnoBaseline).CheckState = IIf(.DensifyAnnoBaseline, CheckState.Checked, CheckState.Unchecked)
 		End With
 		
 		'System Paths

@@ -180,10 +180,10 @@ Partial Friend Class frmSettings
         Dim comboTemp As System.Windows.Forms.ComboBox
         comboTemp = cboTOCAndData.Item(intIndex)
         Select Case intIndex
-            Case 2
+            Case TabEnumTOCAndData.LinePatch
                 ' Line and area patches are saved by item text, not by position in the list.
                 m_oTOCAndData.LinePatch = Compatibility.VB6.Support.GetItemString(cboTOCAndData.Item(intIndex), comboTemp.SelectedIndex)
-            Case 3
+            Case TabEnumTOCAndData.AreaPatch
                 m_oTOCAndData.AreaPatch = Compatibility.VB6.Support.GetItemString(cboTOCAndData.Item(intIndex), comboTemp.SelectedIndex)
         End Select
         comboTemp = Nothing
@@ -297,13 +297,13 @@ Partial Friend Class frmSettings
         If m_bDontSetValues = True Then Exit Sub
         With chkTOCAndData.Item(index)
             Select Case index
-                Case 4
+                Case TabEnumTOCAndData.SkipDatumCheck
                     m_oTOCAndData.SkipDatumCheck = (.CheckState = System.Windows.Forms.CheckState.Checked)
-                Case 5
+                Case TabEnumTOCAndData.SkipUnknownSpatialRefWarning
                     m_oTOCAndData.SkipUnknownSpatialRefWarning = (.CheckState = System.Windows.Forms.CheckState.Checked)
-                Case 6
+                Case TabEnumTOCAndData.WarnSpatialRefMismatch
                     m_oTOCAndData.WarnSpatialRefMismatch = (.CheckState = System.Windows.Forms.CheckState.Checked)
-                Case 10
+                Case TabEnumTOCAndData.SuppressDrawingErrors
                     ' Inverted on purpose by the comparison: SuppressDrawingErrors is True when
                     ' the box is unchecked and False when it is checked.
                     m_oTOCAndData.SuppressDrawingErrors = (.CheckState = System.Windows.Forms.CheckState.Unchecked)

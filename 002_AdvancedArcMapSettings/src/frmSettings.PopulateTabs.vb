@@ -340,10 +340,10 @@ Partial Friend Class frmSettings
 			Else
 				Call .SetDefaults()
 			End If
-			txtTOCAndData.Item(0).Text = .PatchWidth
-			txtTOCAndData.Item(1).Text = .PatchHeight
+			txtTOCAndData.Item(TabEnumTOCAndData.PatchWidth).Text = .PatchWidth
+			txtTOCAndData.Item(TabEnumTOCAndData.PatchHeight).Text = .PatchHeight
 			
-			With cboTOCAndData.Item(2)
+			With cboTOCAndData.Item(TabEnumTOCAndData.LinePatch)
 				If bTabsPopulated = False Then .Items.Clear()
 				lIndex = -1
 				lCounter = 0
@@ -359,7 +359,7 @@ Partial Friend Class frmSettings
 			End With
 			
 			
-			With cboTOCAndData.Item(3)
+			With cboTOCAndData.Item(TabEnumTOCAndData.AreaPatch)
 				If bTabsPopulated = False Then .Items.Clear()
 				lIndex = -1
 				lCounter = 0
@@ -375,14 +375,14 @@ Partial Friend Class frmSettings
 			End With
 			
 			
-			chkTOCAndData.Item(4).CheckState = IIf(.SkipDatumCheck, CheckState.Checked, CheckState.Unchecked)
-			chkTOCAndData.Item(5).CheckState = IIf(.SkipUnknownSpatialRefWarning, CheckState.Checked, CheckState.Unchecked)
-			chkTOCAndData.Item(6).CheckState = IIf(.WarnSpatialRefMismatch, CheckState.Checked, CheckState.Unchecked)
-			txtTOCAndData.Item(7).Text = .MaxNumOverflowLabels
-			txtTOCAndData.Item(8).Text = .MaxNumCachedImages
-			txtTOCAndData.Item(9).Text = .MaximumLegendCount
+			chkTOCAndData.Item(TabEnumTOCAndData.SkipDatumCheck).CheckState = IIf(.SkipDatumCheck, CheckState.Checked, CheckState.Unchecked)
+			chkTOCAndData.Item(TabEnumTOCAndData.SkipUnknownSpatialRefWarning).CheckState = IIf(.SkipUnknownSpatialRefWarning, CheckState.Checked, CheckState.Unchecked)
+			chkTOCAndData.Item(TabEnumTOCAndData.WarnSpatialRefMismatch).CheckState = IIf(.WarnSpatialRefMismatch, CheckState.Checked, CheckState.Unchecked)
+			txtTOCAndData.Item(TabEnumTOCAndData.MaxNumOverflowLabels).Text = .MaxNumOverflowLabels
+			txtTOCAndData.Item(TabEnumTOCAndData.MaxNumCachedImages).Text = .MaxNumCachedImages
+			txtTOCAndData.Item(TabEnumTOCAndData.MaximumLegendCount).Text = .MaximumLegendCount
 			' This box is inverted: it is checked when SuppressDrawingErrors is False.
-			chkTOCAndData.Item(10).CheckState = IIf(.SuppressDrawingErrors, CheckState.Unchecked, CheckState.Checked)
+			chkTOCAndData.Item(TabEnumTOCAndData.SuppressDrawingErrors).CheckState = IIf(.SuppressDrawingErrors, CheckState.Unchecked, CheckState.Checked)
 		End With
 		
 		' Only a registry read shows the restart warning and disables Apply. Resetting to defaults

@@ -59,7 +59,7 @@ Friend Class SystemPaths
     Get
       Dim astr() As String
       Dim strVersion As String
-      Dim min As String
+      Dim strDecimal As String
 
       ' Worked example: "9.3.1" joins to 9.31, and "10.2" to 10.2. The "-1" fallback of
       ' InstallVersionString gives -1, which fails every ">= 9.1" test.
@@ -68,18 +68,18 @@ Friend Class SystemPaths
       ' Formatting 1.1 and taking its second character yields the current locale's decimal
       ' separator, so CSng below parses the joined text under either "." or "," locales.
       strVersion = VB6.Format(1.1, "0.0")
-      min = Mid(strVersion, 2, 1)
+      strDecimal = Mid(strVersion, 2, 1)
       Dim i As Integer
       i = UBound(astr)
       Select Case i
         Case 0
           InstallVersionNumber = CSng(astr(0))
         Case 1
-          InstallVersionNumber = CSng(astr(0) & min & astr(1))
+          InstallVersionNumber = CSng(astr(0) & strDecimal & astr(1))
         Case 2
-          InstallVersionNumber = CSng(astr(0) & min & astr(1) & astr(2))
+          InstallVersionNumber = CSng(astr(0) & strDecimal & astr(1) & astr(2))
         Case Is >= 3
-          InstallVersionNumber = CSng(astr(0) & min & astr(1) & astr(2) & astr(3))
+          InstallVersionNumber = CSng(astr(0) & strDecimal & astr(1) & astr(2) & astr(3))
       End Select
     End Get
   End Property
@@ -158,8 +158,7 @@ Friend Class SystemPaths
     m_sDFLT_Path(CInt(SystemPathTypes.RefSysDir)) = ""
 
     ' If TEMP is not set, GetFullPath receives Nothing and throws, so the constructor fails.
-    Dim tdir As String = System.Environment.GetEnvironmentVariable("TEMP")
-    m_sDFLT_Path(CInt(SystemPathTypes.TempPrintOutputDir)) = System.IO.Path.GetFullPath(tdir)
+    m_sDFLT_Path(CInt(SystemPathTypes.TempPrintOutputDir)) = System.IO.Path.GetFullPath(System.Environment.GetEnvironmentVariable("TEMP"))
   End Sub
 
   Public Sub New()
@@ -354,7 +353,7 @@ Friend Class SystemPaths
     Dim i As Integer
     m_bSuspendEvents = True
     For i = 0 To 4
-      Path(CType(i, SystemPathTypes)) = CStr(m_sDFLT_Path(i))
+      Path(CType(i, SystemPathTypes)) = m_sDFLT_Path(i)
     Next i
     Call RaiseFlaggedEvents()
   End Sub
@@ -366,7 +365,7 @@ Friend Class SystemPaths
     Dim sPath As String
 
     'get the current path
-    sPath = Path(CType(Index, SystemPathTypes))
+    sPath = Path(Index)
 
     'set the title string
     sTitle = ""

@@ -163,11 +163,9 @@ Partial Friend Class frmSettings
 		' This runs only after every settings object above exists.
 		PopulateTabs(PopulateTabsMethod.RegReadAll)
 		
-		Dim I2 As Integer
 		' The last tab defaults to 0. picContainer is indexed in tab order, so each panel must
 		' share its tab's index.
-		I2 = m_ro.ReadRegValue(Registry.CurrentUser, "Software\ESRI\Desktop" & LicenseInitializer.PRODUCT_VERSION & "\ArcMap\Settings", "Settings Dialog Last Tab", 0)
-		tabSettings.SelectedIndex = I2
+		tabSettings.SelectedIndex = m_ro.ReadRegValue(Registry.CurrentUser, "Software\ESRI\Desktop" & LicenseInitializer.PRODUCT_VERSION & "\ArcMap\Settings", "Settings Dialog Last Tab", 0)
 		picContainer(tabSettings.SelectedIndex).BringToFront()
 		picContainer(tabSettings.SelectedIndex).Visible = True
 		
@@ -327,7 +325,7 @@ ErrorHandler:
 			
 			' The value comes from button 8 whichever button fired, so the sender's index plays no
 			' part here.
-			m_oLinearReferencing.ShowIdentifyRouteLabels = optLinearReferencing(8).Checked
+			m_oLinearReferencing.ShowIdentifyRouteLabels = optLinearReferencing(TabEnumLinearReferencing.ShowIdentifyRouteLabels_Yes).Checked
 		End If
 	End Sub
 	
@@ -337,14 +335,14 @@ ErrorHandler:
 			If m_bDontSetValues Then Exit Sub
 			
 			Select Case Index
-				Case 4, 5
+				Case TabEnumMiscellaneous.ScrollUpDown, TabEnumMiscellaneous.ZoomInOut
 					' Buttons 4 and 5 are a pair: 4 sets True and 5 sets False.
-					m_oMiscellaneous.MouseWheelScroll = (Index = 4)
-				Case 7
+					m_oMiscellaneous.MouseWheelScroll = (Index = TabEnumMiscellaneous.ScrollUpDown)
+				Case TabEnumMiscellaneous.Rings
 					' Button 7 maps to "Rings" and button 8 to "Disks". Any other index changes
 					' nothing.
 					m_oMiscellaneous.RingShapeType = "Rings"
-				Case 8
+				Case TabEnumMiscellaneous.Disks
 					m_oMiscellaneous.RingShapeType = "Disks"
 			End Select
 		End If
@@ -356,13 +354,13 @@ ErrorHandler:
 			If m_bDontSetValues Then Exit Sub
 			
 			Select Case Index
-				Case 0 To 2
+				Case TabEnumRaster.NearestNeighbor To TabEnumRaster.CubicConvolution
 					' Buttons 0 to 2 map directly to ResampleMode 0 to 2. Buttons 3 to 5 map to
 					' DrawingMode 0 to 2, so button 4 gives 1. The button order must match the
 					' mode values.
 					m_oRaster.ResampleMode = Index
-				Case 3 To 5
-					m_oRaster.DrawingMode = Index - 3
+				Case TabEnumRaster.BlockByBlock To TabEnumRaster.ByFullScreen
+					m_oRaster.DrawingMode = Index - TabEnumRaster.BlockByBlock
 			End Select
 		End If
 	End Sub

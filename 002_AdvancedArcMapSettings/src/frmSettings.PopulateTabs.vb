@@ -40,7 +40,7 @@ Partial Friend Class frmSettings
 		Dim colLineFeedbackStyles As Collection
 		Dim aColor() As String
 		
-		Dim eTOCPath As SystemPaths.SystemPathTypes
+		Dim eSystemPath As SystemPaths.SystemPathTypes
 		
 		Dim colLinePatches As Collection
 		Dim colAreaPatches As Collection
@@ -52,10 +52,10 @@ Partial Friend Class frmSettings
 			Else
 				Call .SetDefaults()
 			End If
-			txtDataFrame.Item(0).Text = .RefreshRate
-			txtDataFrame.Item(1).Text = .DensificationDistanceInDegrees
-			txtDataFrame.Item(2).Text = .RotationAlpha
-			chkDataFrame.Item(3).CheckState = IIf(.RotateWithTransform, CheckState.Checked, CheckState.Unchecked)
+			txtDataFrame.Item(TabEnumDataFrame.RefreshRate).Text = .RefreshRate
+			txtDataFrame.Item(TabEnumDataFrame.DensificationDistanceInDegrees).Text = .DensificationDistanceInDegrees
+			txtDataFrame.Item(TabEnumDataFrame.RotationAlpha).Text = .RotationAlpha
+			chkDataFrame.Item(TabEnumDataFrame.RotateWithTransform).CheckState = IIf(.RotateWithTransform, CheckState.Checked, CheckState.Unchecked)
 		End With
 		
 		vName = Nothing
@@ -65,11 +65,11 @@ Partial Friend Class frmSettings
 			If bTabsPopulated = False Then
 				colSpatialReferences = .NumberPrecisionStrings()
 				
-				cboLinearReferencing.Item(7).Items.Clear()
-				cboLinearReferencing.Item(10).Items.Clear()
+				cboLinearReferencing.Item(TabEnumLinearReferencing.IdentifyDecimalPlaces).Items.Clear()
+				cboLinearReferencing.Item(TabEnumLinearReferencing.HatchDefaultPrecision).Items.Clear()
 				For Each vName In colSpatialReferences
-					cboLinearReferencing.Item(7).Items.Add((vName))
-					cboLinearReferencing.Item(10).Items.Add((vName))
+					cboLinearReferencing.Item(TabEnumLinearReferencing.IdentifyDecimalPlaces).Items.Add((vName))
+					cboLinearReferencing.Item(TabEnumLinearReferencing.HatchDefaultPrecision).Items.Add((vName))
 				Next vName
 				
 				colSpatialReferences = Nothing
@@ -80,24 +80,24 @@ Partial Friend Class frmSettings
 			Else
 				Call .SetDefaults()
 			End If
-			txtLinearReferencing.Item(0).Text = .RouteField
-			txtLinearReferencing.Item(1).Text = .FromField
-			txtLinearReferencing.Item(2).Text = .ToField
-			txtLinearReferencing.Item(3).Text = .MField
-			txtLinearReferencing.Item(4).Text = .OffsetField
-			txtLinearReferencing.Item(5).Text = .XField
-			txtLinearReferencing.Item(6).Text = .YField
+			txtLinearReferencing.Item(TabEnumLinearReferencing.RouteField).Text = .RouteField
+			txtLinearReferencing.Item(TabEnumLinearReferencing.FromField).Text = .FromField
+			txtLinearReferencing.Item(TabEnumLinearReferencing.ToField).Text = .ToField
+			txtLinearReferencing.Item(TabEnumLinearReferencing.MField).Text = .MField
+			txtLinearReferencing.Item(TabEnumLinearReferencing.OffsetField).Text = .OffsetField
+			txtLinearReferencing.Item(TabEnumLinearReferencing.XField).Text = .XField
+			txtLinearReferencing.Item(TabEnumLinearReferencing.YField).Text = .YField
 			' The stored decimal places value is used directly as a list index, so it must be
 			' below the number of precision strings.
-			cboLinearReferencing.Item(7).SelectedIndex = .IdentifyDecimalPlaces
+			cboLinearReferencing.Item(TabEnumLinearReferencing.IdentifyDecimalPlaces).SelectedIndex = .IdentifyDecimalPlaces
 			
 			If .ShowIdentifyRouteLabels Then
-				optLinearReferencing.Item(8).Checked = True
+				optLinearReferencing.Item(TabEnumLinearReferencing.ShowIdentifyRouteLabels_Yes).Checked = True
 			Else
-				optLinearReferencing.Item(9).Checked = True
+				optLinearReferencing.Item(TabEnumLinearReferencing.ShowIdentifyRouteLabels_No).Checked = True
 			End If
 			
-			cboLinearReferencing.Item(10).SelectedIndex = .HatchDefaultPrecision
+			cboLinearReferencing.Item(TabEnumLinearReferencing.HatchDefaultPrecision).SelectedIndex = .HatchDefaultPrecision
 		End With
 		
 		'Editor
@@ -107,15 +107,15 @@ Partial Friend Class frmSettings
 			Else
 				Call .SetDefaults()
 			End If
-			chkEditor.Item(0).CheckState = IIf(.EmptyStringIsNull, CheckState.Checked, CheckState.Unchecked)
-			chkEditor.Item(1).CheckState = IIf(.WarnOnSubtypeChange, CheckState.Checked, CheckState.Unchecked)
-			chkEditor.Item(2).CheckState = IIf(.InitDefaultsOnSubtypeChange, CheckState.Checked, CheckState.Unchecked)
-			chkEditor.Item(3).CheckState = IIf(.ShowFollowWarning, CheckState.Checked, CheckState.Unchecked)
-			chkEditor.Item(4).CheckState = IIf(.CreateFeatUsingTemplts, CheckState.Checked, CheckState.Unchecked)
+			chkEditor.Item(TabEnumEditor.EmptyStringIsNull).CheckState = IIf(.EmptyStringIsNull, CheckState.Checked, CheckState.Unchecked)
+			chkEditor.Item(TabEnumEditor.WarnOnSubtypeChange).CheckState = IIf(.WarnOnSubtypeChange, CheckState.Checked, CheckState.Unchecked)
+			chkEditor.Item(TabEnumEditor.InitDefaultsOnSubtypeChange).CheckState = IIf(.InitDefaultsOnSubtypeChange, CheckState.Checked, CheckState.Unchecked)
+			chkEditor.Item(TabEnumEditor.ShowFollowWarning).CheckState = IIf(.ShowFollowWarning, CheckState.Checked, CheckState.Unchecked)
+			chkEditor.Item(TabEnumEditor.CreateFeatUsingTemplts).CheckState = IIf(.CreateFeatUsingTemplts, CheckState.Checked, CheckState.Unchecked)
 			
-			txtEditor.Item(5).Text = .VertexSearchFactor
-			txtEditor.Item(6).Text = .ZControlWidth
-			txtEditor.Item(7).Text = .MaxLocksPerFile
+			txtEditor.Item(TabEnumEditor.VertexSearchFactor).Text = .VertexSearchFactor
+			txtEditor.Item(TabEnumEditor.ZControlWidth).Text = .ZControlWidth
+			txtEditor.Item(TabEnumEditor.MaxLocksPerFile).Text = .MaxLocksPerFile
 		End With
 		
 		'Advanced Editing
@@ -125,27 +125,27 @@ Partial Friend Class frmSettings
 			Else
 				Call .SetDefaults()
 			End If
-			txtAdvancedEditing.Item(0).Text = .Angle
-			txtAdvancedEditing.Item(1).Text = .Distance
-			txtAdvancedEditing.Item(2).Text = .Radius
-			txtAdvancedEditing.Item(3).Text = .Delta
-			txtAdvancedEditing.Item(4).Text = .Tangent
-			txtAdvancedEditing.Item(5).Text = .ArcLength
-			txtAdvancedEditing.Item(6).Text = .Side
-			chkAdvancedEditing.Item(7).CheckState = IIf(.ClearCOGOAttributes, CheckState.Checked, CheckState.Unchecked)
-			chkAdvancedEditing.Item(8).CheckState = IIf(.ShowDirtyAreas, CheckState.Checked, CheckState.Unchecked)
+			txtAdvancedEditing.Item(TabEnumAdvancedEditing.Angle).Text = .Angle
+			txtAdvancedEditing.Item(TabEnumAdvancedEditing.Distance).Text = .Distance
+			txtAdvancedEditing.Item(TabEnumAdvancedEditing.Radius).Text = .Radius
+			txtAdvancedEditing.Item(TabEnumAdvancedEditing.Delta).Text = .Delta
+			txtAdvancedEditing.Item(TabEnumAdvancedEditing.Tangent).Text = .Tangent
+			txtAdvancedEditing.Item(TabEnumAdvancedEditing.ArcLength).Text = .ArcLength
+			txtAdvancedEditing.Item(TabEnumAdvancedEditing.Side).Text = .Side
+			chkAdvancedEditing.Item(TabEnumAdvancedEditing.ClearCOGOAttributes).CheckState = IIf(.ClearCOGOAttributes, CheckState.Checked, CheckState.Unchecked)
+			chkAdvancedEditing.Item(TabEnumAdvancedEditing.ShowDirtyAreas).CheckState = IIf(.ShowDirtyAreas, CheckState.Checked, CheckState.Unchecked)
 			
-			txtAdvancedEditing.Item(9).Text = .PointErrorZoomFactor
-			txtAdvancedEditing.Item(10).Text = .TopologyControlWidth
+			txtAdvancedEditing.Item(TabEnumAdvancedEditing.PointErrorZoomFactor).Text = .PointErrorZoomFactor
+			txtAdvancedEditing.Item(TabEnumAdvancedEditing.TopologyControlWidth).Text = .TopologyControlWidth
 		End With
 		
 		'Miscellaneous
 		With m_oMiscellaneous
 			If bTabsPopulated = False Then
 				colSpatialReferenceObjects = .ProcessingSpatialReferences()
-				cboMiscellaneous.Item(9).Items.Clear()
+				cboMiscellaneous.Item(TabEnumMiscellaneous.ProcessingSpatialReference).Items.Clear()
 				For Each vName In colSpatialReferenceObjects
-					cboMiscellaneous.Item(9).Items.Add((vName))
+					cboMiscellaneous.Item(TabEnumMiscellaneous.ProcessingSpatialReference).Items.Add((vName))
 				Next vName
 			End If
 			
@@ -155,30 +155,30 @@ Partial Friend Class frmSettings
 				Call .SetDefaults()
 			End If
 			
-			txtMiscellaneous.Item(0).Text = .MonitorHeight
-			txtMiscellaneous.Item(1).Text = .MonitorWidth
-			chkMiscellaneous.Item(3).CheckState = IIf(.HyperlinkBase, CheckState.Checked, CheckState.Unchecked)
+			txtMiscellaneous.Item(TabEnumMiscellaneous.MonitorHeight).Text = .MonitorHeight
+			txtMiscellaneous.Item(TabEnumMiscellaneous.MonitorWidth).Text = .MonitorWidth
+			chkMiscellaneous.Item(TabEnumMiscellaneous.HyperlinkBase).CheckState = IIf(.HyperlinkBase, CheckState.Checked, CheckState.Unchecked)
 			
 			If .MouseWheelScroll Then
-				optMiscellaneous.Item(4).Checked = True
+				optMiscellaneous.Item(TabEnumMiscellaneous.ScrollUpDown).Checked = True
 			Else
-				optMiscellaneous.Item(5).Checked = True
+				optMiscellaneous.Item(TabEnumMiscellaneous.ZoomInOut).Checked = True
 			End If
 			
-			txtMiscellaneous.Item(6).Text = .ScrollDelay
+			txtMiscellaneous.Item(TabEnumMiscellaneous.ScrollDelay).Text = .ScrollDelay
 			' The compare ignores case. Any value other than "Disks", including an empty one,
 			' selects option 7.
 			If StrComp(.RingShapeType, "Disks", CompareMethod.Text) = 0 Then
-				optMiscellaneous.Item(8).Checked = True
+				optMiscellaneous.Item(TabEnumMiscellaneous.Disks).Checked = True
 			Else
-				optMiscellaneous.Item(7).Checked = True
+				optMiscellaneous.Item(TabEnumMiscellaneous.Rings).Checked = True
 			End If
 			' The stored value is used as an index into the processing spatial reference list.
-			cboMiscellaneous.Item(9).SelectedIndex = .ProcessingSpatialReference
-			chkMiscellaneous.Item(10).CheckState = IIf(.SimplifyShapesDuringProcessing, CheckState.Checked, CheckState.Unchecked)
-			chkMiscellaneous.Item(11).CheckState = IIf(.TimeoutWarning, CheckState.Checked, CheckState.Unchecked)
+			cboMiscellaneous.Item(TabEnumMiscellaneous.ProcessingSpatialReference).SelectedIndex = .ProcessingSpatialReference
+			chkMiscellaneous.Item(TabEnumMiscellaneous.SimplifyShapesDuringProcessing).CheckState = IIf(.SimplifyShapesDuringProcessing, CheckState.Checked, CheckState.Unchecked)
+			chkMiscellaneous.Item(TabEnumMiscellaneous.TimeoutWarning).CheckState = IIf(.TimeoutWarning, CheckState.Checked, CheckState.Unchecked)
 			' Enabled only when stored monitor settings exist.
-			btnMiscellanous.Item(2).Enabled = .MonitorSettingsExist()
+			btnMiscellanous.Item(TabEnumMiscellaneous.DeleteCustomizedSettings).Enabled = .MonitorSettingsExist()
 		End With
 		
 		'Graphs
@@ -206,16 +206,16 @@ Partial Friend Class frmSettings
 			Else
 				Call .SetDefaults()
 			End If
-			txtPrintAndExport.Item(0).Text = .OutputSizeLimitMB
+			txtPrintAndExport.Item(TabEnumPrintAndExport.OutputSizeLimit).Text = .OutputSizeLimitMB
 			' Shows the byte limit with thousands separators, for example 1048576 becomes
 			' "1,048,576", in place of "#1" in resource string 12140.
 			lblPrintAndExportByteValue.Text = i18N.ResolveResString(12140, "#1", CStr(VB6.Format(.OutputSizeLimitBytes, "###,###,##0")))
-			txtPrintAndExport.Item(1).Text = .ESRIExportRasterBufferSizeMB
+			txtPrintAndExport.Item(TabEnumPrintAndExport.ESRIExportRasterBufferSizeMB).Text = .ESRIExportRasterBufferSizeMB
 			
 			' Each type's text box index is the enum value plus 2, so type 3 fills box 5. Boxes 0
 			' and 1 keep the size limits.
-			For eMaxVerticesType = PrintAndExport.MaxVerticesTypes.AI To 3
-				txtPrintAndExport.Item(eMaxVerticesType + 2).Text = .MaxVertices(eMaxVerticesType)
+			For eMaxVerticesType = PrintAndExport.MaxVerticesTypes.AI To PrintAndExport.MaxVerticesTypes.SVG
+				txtPrintAndExport.Item(eMaxVerticesType + TabEnumPrintAndExport.ai_MaxVertices).Text = .MaxVertices(eMaxVerticesType)
 			Next eMaxVerticesType
 		End With
 		
@@ -231,10 +231,10 @@ Partial Friend Class frmSettings
 			' The resample mode value is itself the option button index.
 			optRaster.Item(.ResampleMode).Checked = True
 			' Drawing mode buttons start at index 3, so DrawingMode 0 checks button 3.
-			optRaster.Item(.DrawingMode + 3).Checked = True
-			txtRaster.Item(6).Text = .UniqueValueDefaultRendererValuesLimit
-			txtRaster.Item(7).Text = .MaxGridAttributeTableRange
-			txtRaster.Item(8).Text = .TMPDIR
+			optRaster.Item(.DrawingMode + TabEnumRaster.BlockByBlock).Checked = True
+			txtRaster.Item(TabEnumRaster.UniqueValueDefaultRendererValuesLimit).Text = .UniqueValueDefaultRendererValuesLimit
+			txtRaster.Item(TabEnumRaster.MaxGridAttributeTableRange).Text = .MaxGridAttributeTableRange
+			txtRaster.Item(TabEnumRaster.ProxyFileLocation).Text = .TMPDIR
 		End With
 		
 		'Symbols and Graphics
@@ -249,7 +249,7 @@ Partial Friend Class frmSettings
 				Call .SetDefaults()
 			End If
 			'Theme
-			With cboSymbolsAndGraphics.Item(0)
+			With cboSymbolsAndGraphics.Item(TabEnumSymbolsAndGraphics.DefaultRamp)
 				' On the first call the list is built and searched. Later calls only search and
 				' stop at the first match.
 				If bTabsPopulated = False Then .Items.Clear()
@@ -272,7 +272,7 @@ Partial Friend Class frmSettings
 			End With
 			
 			'Default Color Scheme
-			With cboSymbolsAndGraphics.Item(1)
+			With cboSymbolsAndGraphics.Item(TabEnumSymbolsAndGraphics.DefaultScheme)
 				If bTabsPopulated = False Then .Items.Clear()
 				lIndex = -1
 				lCounter = 0
@@ -289,7 +289,7 @@ Partial Friend Class frmSettings
 			End With
 			
 			'linefeedbackstyles
-			With cboSymbolsAndGraphics.Item(5)
+			With cboSymbolsAndGraphics.Item(TabEnumSymbolsAndGraphics.LineFeedbackStyle)
 				If bTabsPopulated = False Then
 					.Items.Clear()
 					For Each vName In colLineFeedbackStyles
@@ -305,16 +305,16 @@ Partial Friend Class frmSettings
 			aColor = Split(.BackgroundRGB, " ")
 			' The color is applied only when there are exactly three parts. Otherwise the button
 			' keeps its current color.
-			If UBound(aColor) = 2 Then btnSymbolsAndGraphics.Item(2).BackColor = System.Drawing.ColorTranslator.FromOle(RGB(aColor(0), aColor(1), aColor(2)))
-			txtSymbolsAndGraphics.Item(3).Text = .MarkerSize
-			txtSymbolsAndGraphics.Item(4).Text = .LineWidth
-			txtSymbolsAndGraphics.Item(6).Text = .LineFeedbackWidth
+			If UBound(aColor) = 2 Then btnSymbolsAndGraphics.Item(TabEnumSymbolsAndGraphics.BackgroundRGB).BackColor = System.Drawing.ColorTranslator.FromOle(RGB(aColor(0), aColor(1), aColor(2)))
+			txtSymbolsAndGraphics.Item(TabEnumSymbolsAndGraphics.MarkerSize).Text = .MarkerSize
+			txtSymbolsAndGraphics.Item(TabEnumSymbolsAndGraphics.LineWidth).Text = .LineWidth
+			txtSymbolsAndGraphics.Item(TabEnumSymbolsAndGraphics.LineFeedbackWidth).Text = .LineFeedbackWidth
 			
 			' LineFeedbackColor is an OLE color value.
-			btnSymbolsAndGraphics.Item(7).BackColor = System.Drawing.ColorTranslator.FromOle(.LineFeedbackColor)
-			chkSymbolsAndGraphics.Item(8).CheckState = IIf(.RotateSymbolsOnTheFly, CheckState.Checked, CheckState.Unchecked)
-			chkSymbolsAndGraphics.Item(9).CheckState = IIf(.RotateSymbolsOnConvert, CheckState.Checked, CheckState.Unchecked)
-			chkSymbolsAndGraphics.Item(10).CheckState = IIf(.DensifyAnnoBaseline, CheckState.Checked, CheckState.Unchecked)
+			btnSymbolsAndGraphics.Item(TabEnumSymbolsAndGraphics.LineFeedbackColor).BackColor = System.Drawing.ColorTranslator.FromOle(.LineFeedbackColor)
+			chkSymbolsAndGraphics.Item(TabEnumSymbolsAndGraphics.RotateSymbolsOnTheFly).CheckState = IIf(.RotateSymbolsOnTheFly, CheckState.Checked, CheckState.Unchecked)
+			chkSymbolsAndGraphics.Item(TabEnumSymbolsAndGraphics.RotateSymbolsOnConvert).CheckState = IIf(.RotateSymbolsOnConvert, CheckState.Checked, CheckState.Unchecked)
+			chkSymbolsAndGraphics.Item(TabEnumSymbolsAndGraphics.DensifyAnnoBaseline).CheckState = IIf(.DensifyAnnoBaseline, CheckState.Checked, CheckState.Unchecked)
 		End With
 		
 		'System Paths
@@ -325,9 +325,9 @@ Partial Friend Class frmSettings
 				Call .SetDefaults()
 			End If
 			' The text box index equals the path type value, up to 4.
-			For eTOCPath = SystemPaths.SystemPathTypes.StyleDir To 4
-				txtSystemPaths.Item(eTOCPath).Text = .Path(eTOCPath)
-			Next eTOCPath
+			For eSystemPath = SystemPaths.SystemPathTypes.StyleDir To SystemPaths.SystemPathTypes.TempPrintOutputDir
+				txtSystemPaths.Item(eSystemPath).Text = .Path(eSystemPath)
+			Next eSystemPath
 		End With
 		
 		'Data and TOC
@@ -340,10 +340,10 @@ Partial Friend Class frmSettings
 			Else
 				Call .SetDefaults()
 			End If
-			txtTOCAndData.Item(0).Text = .PatchWidth
-			txtTOCAndData.Item(1).Text = .PatchHeight
+			txtTOCAndData.Item(TabEnumTOCAndData.PatchWidth).Text = .PatchWidth
+			txtTOCAndData.Item(TabEnumTOCAndData.PatchHeight).Text = .PatchHeight
 			
-			With cboTOCAndData.Item(2)
+			With cboTOCAndData.Item(TabEnumTOCAndData.LinePatch)
 				If bTabsPopulated = False Then .Items.Clear()
 				lIndex = -1
 				lCounter = 0
@@ -359,7 +359,7 @@ Partial Friend Class frmSettings
 			End With
 			
 			
-			With cboTOCAndData.Item(3)
+			With cboTOCAndData.Item(TabEnumTOCAndData.AreaPatch)
 				If bTabsPopulated = False Then .Items.Clear()
 				lIndex = -1
 				lCounter = 0
@@ -375,14 +375,14 @@ Partial Friend Class frmSettings
 			End With
 			
 			
-			chkTOCAndData.Item(4).CheckState = IIf(.SkipDatumCheck, CheckState.Checked, CheckState.Unchecked)
-			chkTOCAndData.Item(5).CheckState = IIf(.SkipUnknownSpatialRefWarning, CheckState.Checked, CheckState.Unchecked)
-			chkTOCAndData.Item(6).CheckState = IIf(.WarnSpatialRefMismatch, CheckState.Checked, CheckState.Unchecked)
-			txtTOCAndData.Item(7).Text = .MaxNumOverflowLabels
-			txtTOCAndData.Item(8).Text = .MaxNumCachedImages
-			txtTOCAndData.Item(9).Text = .MaximumLegendCount
+			chkTOCAndData.Item(TabEnumTOCAndData.SkipDatumCheck).CheckState = IIf(.SkipDatumCheck, CheckState.Checked, CheckState.Unchecked)
+			chkTOCAndData.Item(TabEnumTOCAndData.SkipUnknownSpatialRefWarning).CheckState = IIf(.SkipUnknownSpatialRefWarning, CheckState.Checked, CheckState.Unchecked)
+			chkTOCAndData.Item(TabEnumTOCAndData.WarnSpatialRefMismatch).CheckState = IIf(.WarnSpatialRefMismatch, CheckState.Checked, CheckState.Unchecked)
+			txtTOCAndData.Item(TabEnumTOCAndData.MaxNumOverflowLabels).Text = .MaxNumOverflowLabels
+			txtTOCAndData.Item(TabEnumTOCAndData.MaxNumCachedImages).Text = .MaxNumCachedImages
+			txtTOCAndData.Item(TabEnumTOCAndData.MaximumLegendCount).Text = .MaximumLegendCount
 			' This box is inverted: it is checked when SuppressDrawingErrors is False.
-			chkTOCAndData.Item(10).CheckState = IIf(.SuppressDrawingErrors, CheckState.Unchecked, CheckState.Checked)
+			chkTOCAndData.Item(TabEnumTOCAndData.SuppressDrawingErrors).CheckState = IIf(.SuppressDrawingErrors, CheckState.Unchecked, CheckState.Checked)
 		End With
 		
 		' Only a registry read shows the restart warning and disables Apply. Resetting to defaults
@@ -421,26 +421,26 @@ Partial Friend Class frmSettings
 		
 		With txtAdvancedEditing.Item(Index)
 			Select Case Index
-				Case 0
+				Case TabEnumAdvancedEditing.Angle
 					' The COGO fields are passed on as raw text.
 					m_oAdvancedEditing.Angle = .Text
-				Case 1
+				Case TabEnumAdvancedEditing.Distance
 					m_oAdvancedEditing.Distance = .Text
-				Case 2
+				Case TabEnumAdvancedEditing.Radius
 					m_oAdvancedEditing.Radius = .Text
-				Case 3
+				Case TabEnumAdvancedEditing.Delta
 					m_oAdvancedEditing.Delta = .Text
-				Case 4
+				Case TabEnumAdvancedEditing.Tangent
 					m_oAdvancedEditing.Tangent = .Text
-				Case 5
+				Case TabEnumAdvancedEditing.ArcLength
 					m_oAdvancedEditing.ArcLength = .Text
-				Case 6
+				Case TabEnumAdvancedEditing.Side
 					m_oAdvancedEditing.Side = .Text
-				Case 9
+				Case TabEnumAdvancedEditing.PointErrorZoomFactor
 					' Val takes only the leading number, so "12abc" gives 12 and empty or
 					' non-numeric text gives 0.
 					m_oAdvancedEditing.PointErrorZoomFactor = Val(.Text)
-				Case 10
+				Case TabEnumAdvancedEditing.TopologyControlWidth
 					m_oAdvancedEditing.TopologyControlWidth = Val(.Text)
 			End Select
 		End With
@@ -457,13 +457,13 @@ Partial Friend Class frmSettings
 
 		With txtDataFrame.Item(Index)
 			Select Case Index
-				Case 0
+				Case TabEnumDataFrame.RefreshRate
 					m_oDataFrame.RefreshRate = Val(.Text)
-				Case 1
+				Case TabEnumDataFrame.DensificationDistanceInDegrees
 					' Kept as trimmed text rather than converted with Val, so the entry is stored
 					' as typed without surrounding spaces.
 					m_oDataFrame.DensificationDistanceInDegrees = Trim(.Text)
-				Case 2
+				Case TabEnumDataFrame.RotationAlpha
 					m_oDataFrame.RotationAlpha = Val(.Text)
 			End Select
 		End With
@@ -488,17 +488,17 @@ Partial Friend Class frmSettings
 		Dim eMax As Object
 		Dim sName As String
 		Select Case Index
-			Case 0
+			Case TabEnumDataFrame.RefreshRate
 				' Refresh rate: 1 to 1000.
 				eMin = 1
 				eMax = 1000
 				sName = i18N.GetResString(2100)
-			Case 1
+			Case TabEnumDataFrame.DensificationDistanceInDegrees
 				' Densification distance in degrees: 0.01 to 5.
 				eMin = 0.01
 				eMax = 5
 				sName = i18N.GetResString(2200)
-			Case 2
+			Case TabEnumDataFrame.RotationAlpha
 				' Rotation alpha: 0 to 255.
 				eMin = 0
 				eMax = 255
@@ -519,12 +519,12 @@ Partial Friend Class frmSettings
 		If m_bDontSetValues Then Exit Sub
 		With txtEditor.Item(Index)
 			Select Case Index
-				Case 7
+				Case TabEnumEditor.MaxLocksPerFile
 					' Each Editor value goes through Val, so non-numeric text is stored as 0.
 					m_oEditor.MaxLocksPerFile = Val(.Text)
-				Case 6
+				Case TabEnumEditor.ZControlWidth
 					m_oEditor.ZControlWidth = Val(.Text)
-				Case 5
+				Case TabEnumEditor.VertexSearchFactor
 					m_oEditor.VertexSearchFactor = Val(.Text)
 			End Select
 		End With
@@ -540,20 +540,20 @@ Partial Friend Class frmSettings
 		If m_bDontSetValues Then Exit Sub
 		With txtLinearReferencing.Item(Index)
 			Select Case Index
-				Case 0
+				Case TabEnumLinearReferencing.RouteField
 					' Field names are stored exactly as typed, with no trimming or checks.
 					m_oLinearReferencing.RouteField = .Text
-				Case 1
+				Case TabEnumLinearReferencing.FromField
 					m_oLinearReferencing.FromField = .Text
-				Case 2
+				Case TabEnumLinearReferencing.ToField
 					m_oLinearReferencing.ToField = .Text
-				Case 3
+				Case TabEnumLinearReferencing.MField
 					m_oLinearReferencing.MField = .Text
-				Case 4
+				Case TabEnumLinearReferencing.OffsetField
 					m_oLinearReferencing.OffsetField = .Text
-				Case 5
+				Case TabEnumLinearReferencing.XField
 					m_oLinearReferencing.XField = .Text
-				Case 6
+				Case TabEnumLinearReferencing.YField
 					m_oLinearReferencing.YField = .Text
 			End Select
 		End With
@@ -569,12 +569,12 @@ Partial Friend Class frmSettings
 		If m_bDontSetValues Then Exit Sub
 		With txtMiscellaneous.Item(Index)
 			Select Case Index
-				Case 0
+				Case TabEnumMiscellaneous.MonitorHeight
 					' Monitor sizes and scroll delay go through Val, so empty text is stored as 0.
 					m_oMiscellaneous.MonitorHeight = Val(.Text)
-				Case 1
+				Case TabEnumMiscellaneous.MonitorWidth
 					m_oMiscellaneous.MonitorWidth = Val(.Text)
-				Case 6
+				Case TabEnumMiscellaneous.ScrollDelay
 					m_oMiscellaneous.ScrollDelay = Val(.Text)
 			End Select
 		End With

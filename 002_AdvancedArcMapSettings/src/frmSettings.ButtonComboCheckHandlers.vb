@@ -39,7 +39,7 @@ Partial Friend Class frmSettings
             m_oSystemPaths.RegWriteAll()
             ' After the write, the delete button for monitor settings is enabled only if saved
             ' monitor settings now exist.
-            btnMiscellanous(2).Enabled = m_oMiscellaneous.MonitorSettingsExist
+            btnMiscellanous(TabEnumMiscellaneous.DeleteCustomizedSettings).Enabled = m_oMiscellaneous.MonitorSettingsExist
             ' Apply is disabled once every class has been written.
             btnApply.Enabled = False
         Catch ex As Exception
@@ -60,12 +60,12 @@ Partial Friend Class frmSettings
         Dim index As Short = btnMiscellanous.GetIndex(eventSender)
         If m_bDontSetValues = True Then Exit Sub
 		Select Case index
-			Case 2
+			Case TabEnumMiscellaneous.DeleteCustomizedSettings
                 ' Delete the monitor settings first, then show the height and width the object
                 ' reports afterwards in the text boxes.
                 m_oMiscellaneous.SetMonitorDelete()
-                txtMiscellaneous(0).Text = m_oMiscellaneous.MonitorHeight
-                txtMiscellaneous(1).Text = m_oMiscellaneous.MonitorWidth
+                txtMiscellaneous(TabEnumMiscellaneous.MonitorHeight).Text = m_oMiscellaneous.MonitorHeight
+                txtMiscellaneous(TabEnumMiscellaneous.MonitorWidth).Text = m_oMiscellaneous.MonitorWidth
         End Select
     End Sub
     Private Sub btnReread_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles btnReread.Click
@@ -93,11 +93,11 @@ Partial Friend Class frmSettings
                 Exit Sub
             End If
             Select Case index
-                Case 2
+                Case TabEnumSymbolsAndGraphics.BackgroundRGB
                     ' This setting is stored as a formatted decimal text of the three channels,
                     ' not as a number, unlike the line feedback colour below.
                     m_oSymbolsAndGraphics.BackgroundRGB = .FormatColor(ColorSelectors.FormatColorEnum.RGB_Decimal__RRR_GGG_BBB_)
-                Case 7
+                Case TabEnumSymbolsAndGraphics.LineFeedbackColor
                     ' Stored as an OLE colour, which packs the channels as R + G*256 + B*65536, so
                     ' pure red (255,0,0) is saved as 255 and pure blue (0,0,255) as 16711680.
                     m_oSymbolsAndGraphics.LineFeedbackColor = ColorTranslator.ToOle(.RGB_Renamed)
@@ -120,11 +120,11 @@ Partial Friend Class frmSettings
         If m_bDontSetValues = True Then Exit Sub
         With cboLinearReferencing.Item(index)
             Select Case index
-                Case 7
+                Case TabEnumLinearReferencing.IdentifyDecimalPlaces
                     ' The list position itself is the stored value, so reordering the items in
                     ' this combo changes what is saved.
                     m_oLinearReferencing.IdentifyDecimalPlaces = .SelectedIndex
-                Case 10 'HATCH DEFAULT PRECISION
+                Case TabEnumLinearReferencing.HatchDefaultPrecision 'HATCH DEFAULT PRECISION
                     ' Same rule as above: the stored precision is the list position, not the item
                     ' text.
                     m_oLinearReferencing.HatchDefaultPrecision = .SelectedIndex
@@ -140,10 +140,10 @@ Partial Friend Class frmSettings
         Dim index As Short = cboMiscellaneous.GetIndex(eventSender)
         If m_bDontSetValues = True Then Exit Sub
         Select Case index
-            Case 9 'Processing Spatial Reference
+            Case TabEnumMiscellaneous.ProcessingSpatialReference 'Processing Spatial Reference
                 ' Saved as the list position, so the item order of combo 9 must match the values
                 ' the setting expects.
-                m_oMiscellaneous.ProcessingSpatialReference = cboMiscellaneous.Item(9).SelectedIndex
+                m_oMiscellaneous.ProcessingSpatialReference = cboMiscellaneous.Item(TabEnumMiscellaneous.ProcessingSpatialReference).SelectedIndex
         End Select
     End Sub
     Private Sub cboSymbolsAndGraphics_SelectedIndexChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cboSymbolsAndGraphics.SelectedIndexChanged
@@ -156,13 +156,13 @@ Partial Friend Class frmSettings
         If m_bDontSetValues = True Then Exit Sub
         With cboSymbolsAndGraphics.Item(index)
             Select Case index
-                Case 0
+                Case TabEnumSymbolsAndGraphics.DefaultRamp
                     ' The ramp and scheme are saved by their item text, so renaming an item
                     ' changes the stored value, while reordering does not.
                     m_oSymbolsAndGraphics.DefaultRamp = Compatibility.VB6.Support.GetItemString(cboSymbolsAndGraphics.Item(index), .SelectedIndex)
-                Case 1
+                Case TabEnumSymbolsAndGraphics.DefaultScheme
                     m_oSymbolsAndGraphics.DefaultScheme = Compatibility.VB6.Support.GetItemString(cboSymbolsAndGraphics.Item(index), .SelectedIndex)
-                Case 5
+                Case TabEnumSymbolsAndGraphics.LineFeedbackStyle
                     ' The line feedback style is saved by list position, unlike the ramp and
                     ' scheme above.
                     m_oSymbolsAndGraphics.LineFeedbackStyle = .SelectedIndex
@@ -180,10 +180,10 @@ Partial Friend Class frmSettings
         Dim comboTemp As System.Windows.Forms.ComboBox
         comboTemp = cboTOCAndData.Item(intIndex)
         Select Case intIndex
-            Case 2
+            Case TabEnumTOCAndData.LinePatch
                 ' Line and area patches are saved by item text, not by position in the list.
                 m_oTOCAndData.LinePatch = Compatibility.VB6.Support.GetItemString(cboTOCAndData.Item(intIndex), comboTemp.SelectedIndex)
-            Case 3
+            Case TabEnumTOCAndData.AreaPatch
                 m_oTOCAndData.AreaPatch = Compatibility.VB6.Support.GetItemString(cboTOCAndData.Item(intIndex), comboTemp.SelectedIndex)
         End Select
         comboTemp = Nothing
@@ -198,11 +198,11 @@ Partial Friend Class frmSettings
         If m_bDontSetValues = True Then Exit Sub
         With chkAdvancedEditing.Item(index)
             Select Case index
-                Case 7
+                Case TabEnumAdvancedEditing.ClearCOGOAttributes
                     ' An Indeterminate box counts as False here, because only Checked compares
                     ' equal.
                     m_oAdvancedEditing.ClearCOGOAttributes = (.CheckState = System.Windows.Forms.CheckState.Checked)
-                Case 8
+                Case TabEnumAdvancedEditing.ShowDirtyAreas
                     m_oAdvancedEditing.ShowDirtyAreas = (.CheckState = System.Windows.Forms.CheckState.Checked)
             End Select
         End With
@@ -217,7 +217,7 @@ Partial Friend Class frmSettings
         If m_bDontSetValues = True Then Exit Sub
         With chkDataFrame.Item(index)
             Select Case index
-                Case 3
+                Case TabEnumDataFrame.RotateWithTransform
                     m_oDataFrame.RotateWithTransform = (.CheckState = System.Windows.Forms.CheckState.Checked)
             End Select
         End With
@@ -232,17 +232,17 @@ Partial Friend Class frmSettings
         If m_bDontSetValues = True Then Exit Sub
         With chkEditor.Item(index)
             Select Case index
-                Case 0
+                Case TabEnumEditor.EmptyStringIsNull
                     ' Each option is True only when the box is Checked; Unchecked and
                     ' Indeterminate both give False.
                     m_oEditor.EmptyStringIsNull = (.CheckState = System.Windows.Forms.CheckState.Checked)
-                Case 1
+                Case TabEnumEditor.WarnOnSubtypeChange
                     m_oEditor.WarnOnSubtypeChange = (.CheckState = System.Windows.Forms.CheckState.Checked)
-                Case 2
+                Case TabEnumEditor.InitDefaultsOnSubtypeChange
                     m_oEditor.InitDefaultsOnSubtypeChange = (.CheckState = System.Windows.Forms.CheckState.Checked)
-                Case 3
+                Case TabEnumEditor.ShowFollowWarning
                     m_oEditor.ShowFollowWarning = (.CheckState = System.Windows.Forms.CheckState.Checked)
-                Case 4
+                Case TabEnumEditor.CreateFeatUsingTemplts
                     m_oEditor.CreateFeatUsingTemplts = (.CheckState = System.Windows.Forms.CheckState.Checked)
             End Select
         End With
@@ -257,12 +257,12 @@ Partial Friend Class frmSettings
         If m_bDontSetValues = True Then Exit Sub
         With chkMiscellaneous.Item(index)
             Select Case index
-                Case 3
+                Case TabEnumMiscellaneous.HyperlinkBase
                     ' The case order does not matter; each index maps to one property.
                     m_oMiscellaneous.HyperlinkBase = (.CheckState = System.Windows.Forms.CheckState.Checked)
-                Case 11
+                Case TabEnumMiscellaneous.TimeoutWarning
                     m_oMiscellaneous.TimeoutWarning = (.CheckState = System.Windows.Forms.CheckState.Checked)
-                Case 10
+                Case TabEnumMiscellaneous.SimplifyShapesDuringProcessing
                     m_oMiscellaneous.SimplifyShapesDuringProcessing = (.CheckState = System.Windows.Forms.CheckState.Checked)
             End Select
         End With
@@ -278,11 +278,11 @@ Partial Friend Class frmSettings
         Dim checkBoxTemp As System.Windows.Forms.CheckBox
         checkBoxTemp = chkSymbolsAndGraphics.Item(intIndex)
         Select Case intIndex
-            Case 8
+            Case TabEnumSymbolsAndGraphics.RotateSymbolsOnTheFly
                 m_oSymbolsAndGraphics.RotateSymbolsOnTheFly = (checkBoxTemp.CheckState = System.Windows.Forms.CheckState.Checked)
-            Case 9
+            Case TabEnumSymbolsAndGraphics.RotateSymbolsOnConvert
                 m_oSymbolsAndGraphics.RotateSymbolsOnConvert = (checkBoxTemp.CheckState = System.Windows.Forms.CheckState.Checked)
-            Case 10
+            Case TabEnumSymbolsAndGraphics.DensifyAnnoBaseline
                 m_oSymbolsAndGraphics.DensifyAnnoBaseline = checkBoxTemp.CheckState = System.Windows.Forms.CheckState.Checked
         End Select
         checkBoxTemp = Nothing
@@ -297,13 +297,13 @@ Partial Friend Class frmSettings
         If m_bDontSetValues = True Then Exit Sub
         With chkTOCAndData.Item(index)
             Select Case index
-                Case 4
+                Case TabEnumTOCAndData.SkipDatumCheck
                     m_oTOCAndData.SkipDatumCheck = (.CheckState = System.Windows.Forms.CheckState.Checked)
-                Case 5
+                Case TabEnumTOCAndData.SkipUnknownSpatialRefWarning
                     m_oTOCAndData.SkipUnknownSpatialRefWarning = (.CheckState = System.Windows.Forms.CheckState.Checked)
-                Case 6
+                Case TabEnumTOCAndData.WarnSpatialRefMismatch
                     m_oTOCAndData.WarnSpatialRefMismatch = (.CheckState = System.Windows.Forms.CheckState.Checked)
-                Case 10
+                Case TabEnumTOCAndData.SuppressDrawingErrors
                     ' Inverted on purpose by the comparison: SuppressDrawingErrors is True when
                     ' the box is unchecked and False when it is checked.
                     m_oTOCAndData.SuppressDrawingErrors = (.CheckState = System.Windows.Forms.CheckState.Unchecked)

@@ -299,8 +299,8 @@ namespace ESRI.ArcGIS.GpMetadataFunctions.MDPublisher
         }
 
         /// <summary>
-        /// For a folder, its "metadata.xml" is read first and then each file directly inside it.
-        /// Subfolders are not visited.
+        /// For a folder, its "metadata.xml" is read first and then each other file directly inside
+        /// it. Subfolders are not visited.
         /// </summary>
         private void _createDatasetFromStringFilename(string strPath)
         {

@@ -551,6 +551,9 @@ Err_Handler:
       Err.Description = Err.Description & vbCrLf & vbCrLf & "Make sure the ColorPalettes.cls file is not write-protected."
     End If
     MsgBox(Err.Description, MsgBoxStyle.Exclamation, "Unable to create new ColorPalettes class")
+    If Not (fout Is Nothing) Then fout.Close()
+    If Not (srcfile Is Nothing) Then srcfile.Close()
+    If TempFile <> "" Then IO.File.Delete(TempFile)
   End Sub
 
 

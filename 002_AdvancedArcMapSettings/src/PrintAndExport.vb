@@ -62,7 +62,7 @@ Partial Friend Class PrintAndExport
             OutputSizeLimitMB = m_lOutputSizeLimitBytes / ONE_MEGABYTE
         End Get
         Set(ByVal lOutputSizeLimitMB As Single)
-            If OutputSizeLimitMB <> lOutputSizeLimitMB Then
+            If m_lOutputSizeLimitBytes <> CalcOutputSizeLimitBytes(lOutputSizeLimitMB) Then
                 m_lOutputSizeLimitBytes = CalcOutputSizeLimitBytes(lOutputSizeLimitMB)
                 m_bPropertyChanged = True
                 m_bChangeRequiresArcMapRestart = True

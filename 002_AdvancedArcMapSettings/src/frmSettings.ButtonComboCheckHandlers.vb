@@ -43,9 +43,8 @@ Partial Friend Class frmSettings
             ' Apply is disabled once every class has been written.
             btnApply.Enabled = False
         Catch ex As Exception
-            ' Only a SecurityException is shown to the user; any other exception ends the save
-            ' with no message.
-            If TypeOf ex Is Security.SecurityException Then MsgBox(ex.Message, MsgBoxStyle.Exclamation, My.Application.Info.Title)
+            ' Any exception ends the save and is shown to the user.
+            MsgBox(ex.Message, MsgBoxStyle.Exclamation, My.Application.Info.Title)
         End Try
     End Sub
 	Private Sub btnClose_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles btnClose.Click

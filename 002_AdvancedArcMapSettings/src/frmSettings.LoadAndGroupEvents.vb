@@ -194,6 +194,7 @@ ErrorHandler:
 		m_oLinearReferencing = Nothing
 		'UPGRADE_NOTE: Object m_oEditor may not be destroyed until it is garbage collected. Click for more: 'ms-help://MS.VSCC.v90/dv_commoner/local/redirect.htm?keyword="6E35BFF6-CD74-4B09-9689-3E1A43DF8969"'
 		m_oEditor = Nothing
+		m_oGraphs = Nothing
 		'UPGRADE_NOTE: Object m_oMiscellaneous may not be destroyed until it is garbage collected. Click for more: 'ms-help://MS.VSCC.v90/dv_commoner/local/redirect.htm?keyword="6E35BFF6-CD74-4B09-9689-3E1A43DF8969"'
 		m_oMiscellaneous = Nothing
 		'UPGRADE_NOTE: Object m_oPrintAndExport may not be destroyed until it is garbage collected. Click for more: 'ms-help://MS.VSCC.v90/dv_commoner/local/redirect.htm?keyword="6E35BFF6-CD74-4B09-9689-3E1A43DF8969"'
@@ -202,6 +203,8 @@ ErrorHandler:
 		m_oRaster = Nothing
 		'UPGRADE_NOTE: Object m_oSymbolsAndGraphics may not be destroyed until it is garbage collected. Click for more: 'ms-help://MS.VSCC.v90/dv_commoner/local/redirect.htm?keyword="6E35BFF6-CD74-4B09-9689-3E1A43DF8969"'
 		m_oSymbolsAndGraphics = Nothing
+		'UPGRADE_NOTE: Object m_oTOCAndData may not be destroyed until it is garbage collected. Click for more: 'ms-help://MS.VSCC.v90/dv_commoner/local/redirect.htm?keyword="6E35BFF6-CD74-4B09-9689-3E1A43DF8969"'
+		m_oTOCAndData = Nothing
 		'UPGRADE_NOTE: Object m_oSystemPaths may not be destroyed until it is garbage collected. Click for more: 'ms-help://MS.VSCC.v90/dv_commoner/local/redirect.htm?keyword="6E35BFF6-CD74-4B09-9689-3E1A43DF8969"'
 		m_oSystemPaths = Nothing
 		'UPGRADE_NOTE: Object m_ro may not be destroyed until it is garbage collected. Click for more: 'ms-help://MS.VSCC.v90/dv_commoner/local/redirect.htm?keyword="6E35BFF6-CD74-4B09-9689-3E1A43DF8969"'

@@ -103,19 +103,19 @@ namespace ESRI.ArcGIS.ServerTools
             // from [toolbox] if all referenced files need to migrate with the tbx            
  
             // Get a full path of this assembly
-            Assembly objExecutingAssemblies;
-            objExecutingAssemblies = Assembly.GetExecutingAssembly();
+            Assembly currentAssembly;
+            currentAssembly = Assembly.GetExecutingAssembly();
 
             // Need to get the .config file from the tbx
-            string sConfigPath = objExecutingAssemblies.Location + ".config";
+            string sConfigPath = currentAssembly.Location + ".config";
 
             // Create a config file object.  If you include it then read it
-            FileInfo objFileInfo = new FileInfo(sConfigPath);
-            if (objFileInfo.Exists)
+            FileInfo fileInfo = new FileInfo(sConfigPath);
+            if (fileInfo.Exists)
             {
-                XmlDocument objXML = new XmlDocument();
-                objXML.Load(sConfigPath);
-                XmlNode node = objXML.SelectSingleNode("configuration/toolbox");
+                XmlDocument xmlDoc = new XmlDocument();
+                xmlDoc.Load(sConfigPath);
+                XmlNode node = xmlDoc.SelectSingleNode("configuration/toolbox");
                 if (node != null)
                 {
                      // Reads the directory attribute from the first configuration/toolbox node

@@ -63,7 +63,7 @@ namespace ESRI.ArcGIS.GpMetadataFunctions.MDPublisher
             if (null != metadata)
             {
                 propSet2 = (IXmlPropertySet2)metadata.Metadata;
-                propSet1 = (IXmlPropertySet)propSet2;
+                propSet1 = propSet2;
                 propSet0 = (IPropertySet)propSet2;
                 // Example: a count of 0 or 2 for "/metadata" makes the source read-only for this
                 // process.

@@ -596,7 +596,7 @@ namespace ESRI.ArcGIS.GpMetadataFunctions.MDPublisher
                     int hdc = export.StartExporting();
                     // The negative height with a start at theight renders the picture flipped
                     // vertically into the export area.
-                    pic.Render(hdc, 0, theight, twidth, -theight, 0, 0, width, height, (System.IntPtr)0);
+                    pic.Render(hdc, 0, theight, twidth, -theight, 0, 0, width, height, System.IntPtr.Zero);
                     export.FinishExporting();
                     base64string = Utils.ExtractBase64FromBinaryFile(jpgfile);
                 }

@@ -257,7 +257,7 @@ namespace ESRI.ArcGIS.GpMetadataFunctions
                 XsltArgumentList argsList = new XsltArgumentList();
                 argsList.AddParam("gpparam", "", xsltParam);
                 argsList.AddExtensionObject("http://www.esri.com/metadata/", new XsltExtFunctions());
-                argsList.AddExtensionObject("http://www.esri.com/metadata/res/", new XsltExtFunctions());
+                argsList.AddExtensionObject(XsltExtFunctions.RESOURCE_NAMESPACE, new XsltExtFunctions());
 
                 // generate the output metadata using the specified XSL
                 XmlDocument output = new XmlDocument();

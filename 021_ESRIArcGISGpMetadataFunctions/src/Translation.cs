@@ -322,8 +322,8 @@ namespace ESRI.ArcGIS.GpMetadataFunctions
 			{
 				log.Info ("importing custom assertions: " + modelImport.Filename);
 				Type type = Type.GetType (modelImport.ImportClassName);
-				object obj = Activator.CreateInstance(type);
-				return obj as IAssertionReader;
+				object instance = Activator.CreateInstance(type);
+				return instance as IAssertionReader;
 			}
 
 			if ("CodelistCatalogue".Equals (modelImport.ImportType))

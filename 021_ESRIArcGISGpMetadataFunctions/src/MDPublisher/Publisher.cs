@@ -92,8 +92,8 @@ namespace ESRI.ArcGIS.GpMetadataFunctions.MDPublisher
                 {
                     throw new Exception("Cannot instantiate class '" + factoryClass + "'");
                 }
-                object o = System.Activator.CreateInstance(type);
-                factoryInstance = (IMetadataDatasetFactory)o;
+                object instance = System.Activator.CreateInstance(type);
+                factoryInstance = (IMetadataDatasetFactory)instance;
             }
             return factoryInstance;
         }
@@ -110,8 +110,8 @@ namespace ESRI.ArcGIS.GpMetadataFunctions.MDPublisher
                 {
                     throw new Exception("Cannot instantiate class '" + publisherHelperClass + "'");
                 }
-                object o = System.Activator.CreateInstance(type);
-                publishHelperInstance = (IMetadataPublishHelper)o;
+                object instance = System.Activator.CreateInstance(type);
+                publishHelperInstance = (IMetadataPublishHelper)instance;
             }
             return publishHelperInstance;
         }
@@ -130,8 +130,8 @@ namespace ESRI.ArcGIS.GpMetadataFunctions.MDPublisher
                 {
                     throw new Exception("Unable to instantiate class '" + publishers[i] + "'");
                 }
-                object o = System.Activator.CreateInstance(type);
-                IMetadataPublisher publisher = (IMetadataPublisher)o;
+                object instance = System.Activator.CreateInstance(type);
+                IMetadataPublisher publisher = (IMetadataPublisher)instance;
                 list[i] = publisher;
             }
             return list;

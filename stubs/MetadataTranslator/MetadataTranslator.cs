@@ -407,10 +407,10 @@ namespace ESRI.ArcGIS.MetadataTranslator.IO
 		protected override void Read(Stream stream, string source)
 		{
 			StreamReader reader = new StreamReader(stream);
-			int n = 0;
+			int lineNumber = 0;
 			for (string line = reader.ReadLine(); line != null; line = reader.ReadLine())
 			{
-				n++;
+				lineNumber++;
 				line = line.Trim();
 				if (line.Length == 0 || line.StartsWith("#"))
 					continue;
@@ -422,12 +422,12 @@ namespace ESRI.ArcGIS.MetadataTranslator.IO
 						model.AddRule(line.Substring(0, rule).Trim(), line.Substring(rule + 2).Trim());
 					else if (0 < eq)
 						model.Assert(line.Substring(0, eq).Trim(), line.Substring(eq + 1).Trim());
-					else if (!Error(source, n, "Cannot read: " + line))
+					else if (!Error(source, lineNumber, "Cannot read: " + line))
 						return;
 				}
 				catch (ArgumentException e)
 				{
-					if (!Error(source, n, e.Message))
+					if (!Error(source, lineNumber, e.Message))
 						return;
 				}
 			}

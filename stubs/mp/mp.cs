@@ -61,10 +61,10 @@ static class MetadataParser
 
 		string title = Text(root, "idinfo/citation/citeinfo/title");
 		string summary = Text(root, "idinfo/descript/abstract");
-		foreach (KeyValuePair<string, string> o in options)
+		foreach (KeyValuePair<string, string> option in options)
 		{
 			StringBuilder sb = new StringBuilder();
-			switch (o.Key)
+			switch (option.Key)
 			{
 				case "-x": sb.Append(doc.OuterXml); break;
 				case "-s": sb.Append(root.OuterXml); break;
@@ -85,7 +85,7 @@ static class MetadataParser
 				default:
 					continue;
 			}
-			File.WriteAllText(o.Value, sb.ToString());
+			File.WriteAllText(option.Value, sb.ToString());
 		}
 		return 0;
 	}

@@ -58,7 +58,7 @@ Partial Friend Class frmSettings
 			Select Case Index
 				Case TabEnumPrintAndExport.OutputSizeLimit
 					m_oPrintAndExport.OutputSizeLimitMB = Val(.Text)
-					lblPrintAndExportByteValue.Text = i18N.ResolveResString(12140, "#1", CStr(VB6.Format(m_oPrintAndExport.OutputSizeLimitBytes, "###,###,##0")))
+					lblPrintAndExportByteValue.Text = i18N.ResolveResString(12140, "#1", VB6.Format(m_oPrintAndExport.OutputSizeLimitBytes, "###,###,##0"))
 				Case TabEnumPrintAndExport.ESRIExportRasterBufferSizeMB
 					m_oPrintAndExport.ESRIExportRasterBufferSizeMB = CInt(Val(.Text))
 				Case TabEnumPrintAndExport.ai_MaxVertices To TabEnumPrintAndExport.svg_MaxVertices

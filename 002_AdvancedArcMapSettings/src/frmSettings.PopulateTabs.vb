@@ -209,7 +209,7 @@ Partial Friend Class frmSettings
 			txtPrintAndExport.Item(TabEnumPrintAndExport.OutputSizeLimit).Text = .OutputSizeLimitMB
 			' Shows the byte limit with thousands separators, for example 1048576 becomes
 			' "1,048,576", in place of "#1" in resource string 12140.
-			lblPrintAndExportByteValue.Text = i18N.ResolveResString(12140, "#1", CStr(VB6.Format(.OutputSizeLimitBytes, "###,###,##0")))
+			lblPrintAndExportByteValue.Text = i18N.ResolveResString(12140, "#1", VB6.Format(.OutputSizeLimitBytes, "###,###,##0"))
 			txtPrintAndExport.Item(TabEnumPrintAndExport.ESRIExportRasterBufferSizeMB).Text = .ESRIExportRasterBufferSizeMB
 			
 			' Each type's text box index is the enum value plus 2, so type 3 fills box 5. Boxes 0

@@ -510,7 +510,7 @@ Friend Class SymbolsAndGraphics
         Registry.CurrentUser, _
         ("Software\ESRI\Desktop" & LicenseInitializer.PRODUCT_VERSION & "\ArcMap\Settings\Annotation"), _
         "RotateSymbolsOnTheFly", _
-        CBool(m_cDFLT_RotateSymbolsOnTheFly))) _
+        m_cDFLT_RotateSymbolsOnTheFly)) _
             Then
       m_ro.WriteBoolRegValue( _
         Registry.CurrentUser, _
@@ -524,7 +524,7 @@ Friend Class SymbolsAndGraphics
         Registry.CurrentUser, _
         ("Software\ESRI\Desktop" & LicenseInitializer.PRODUCT_VERSION & "\ArcMap\Settings\Annotation"), _
         "RotateSymbolsOnConvert", _
-        CBool(m_cDFLT_RotateSymbolsOnConvert))) _
+        m_cDFLT_RotateSymbolsOnConvert)) _
       Then
       m_ro.WriteBoolRegValue( _
         Registry.CurrentUser, _
@@ -538,7 +538,7 @@ Friend Class SymbolsAndGraphics
         Registry.CurrentUser, _
         ("Software\ESRI\Desktop" & LicenseInitializer.PRODUCT_VERSION & "\ArcMap\Settings\Annotation"), _
         "DensifyAnnoBaseline", _
-        CBool(m_cDFLT_DensifyAnnoBaseline))) _
+        m_cDFLT_DensifyAnnoBaseline)) _
       Then
       m_ro.WriteBoolRegValue( _
         Registry.CurrentUser, _

@@ -142,8 +142,8 @@ Friend Class SystemPaths
     m_ro = New RegistryFunctions
     m_ro.RaiseWriteError = True
 
-    ReDim m_sPath(4)
-    ReDim m_sDFLT_Path(4)
+    ReDim m_sPath(SystemPathTypes.TempPrintOutputDir)
+    ReDim m_sDFLT_Path(SystemPathTypes.TempPrintOutputDir)
 
     'populate the default registry paths
     If (InstallVersionNumber >= 9.1) Or (IsStyleDir91) Then
@@ -211,7 +211,7 @@ Friend Class SystemPaths
     m_bSuspendEvents = True
 
     'loop through each enumeration
-    For i = 0 To 4
+    For i = SystemPathTypes.StyleDir To SystemPathTypes.TempPrintOutputDir
       'setup registry key and valuename based on enumeration
       Select Case i
         Case SystemPathTypes.StyleDir
@@ -278,7 +278,7 @@ Friend Class SystemPaths
     Dim bWrite As Boolean
 
     'loop through each enumeration
-    For i = 0 To 4
+    For i = SystemPathTypes.StyleDir To SystemPathTypes.TempPrintOutputDir
 
       'setup registry key and valuename based on enumeration
       bWrite = True
@@ -352,7 +352,7 @@ Friend Class SystemPaths
     '/* reset all properties to the program defaults
     Dim i As Integer
     m_bSuspendEvents = True
-    For i = 0 To 4
+    For i = SystemPathTypes.StyleDir To SystemPathTypes.TempPrintOutputDir
       Path(CType(i, SystemPathTypes)) = m_sDFLT_Path(i)
     Next i
     Call RaiseFlaggedEvents()

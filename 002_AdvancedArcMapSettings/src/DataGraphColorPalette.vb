@@ -208,10 +208,10 @@ Partial Class DataGraphColorPalette
     End Get
     Set(ByVal vNewValue As ColorPalettes.PaletteIndexEnum)
       ' Rangecheck new property value
-      If vNewValue < 0 Or vNewValue > 12 Then
+      If vNewValue < ColorPalettes.PaletteIndexEnum.Color_Default_16 Or vNewValue > ColorPalettes.PaletteIndexEnum.Color_Yellow_Scale_128 Then
         ' This error number is vbObjectError + 1. It is raised before any event, so an
         ' out-of-range value never changes state or notifies listeners.
-        Err.Raise(-2147221503, "DataGraphColorPalette.DefaultPaletteIndex", _
+        Err.Raise(vbObjectError + 1, "DataGraphColorPalette.DefaultPaletteIndex", _
           "DefaultPaletteIndex setting out of range (" & _
           0 & "-" & 12 & "): " & vNewValue)
       End If

@@ -69,9 +69,7 @@ Friend Class SystemPaths
       ' separator, so CSng below parses the joined text under either "." or "," locales.
       strVersion = VB6.Format(1.1, "0.0")
       strDecimal = Mid(strVersion, 2, 1)
-      Dim i As Integer
-      i = UBound(astr)
-      Select Case i
+      Select Case UBound(astr)
         Case 0
           InstallVersionNumber = CSng(astr(0))
         Case 1

@@ -69,9 +69,7 @@ Friend Class SystemPaths
       ' separator, so CSng below parses the joined text under either "." or "," locales.
       strVersion = VB6.Format(1.1, "0.0")
       strDecimal = Mid(strVersion, 2, 1)
-      Dim i As Integer
-      i = UBound(astr)
-      Select Case i
+      Select Case UBound(astr)
         Case 0
           InstallVersionNumber = CSng(astr(0))
         Case 1
@@ -142,8 +140,8 @@ Friend Class SystemPaths
     m_ro = New RegistryFunctions
     m_ro.RaiseWriteError = True
 
-    ReDim m_sPath(4)
-    ReDim m_sDFLT_Path(4)
+    ReDim m_sPath(SystemPathTypes.TempPrintOutputDir)
+    ReDim m_sDFLT_Path(SystemPathTypes.TempPrintOutputDir)
 
     'populate the default registry paths
     If (InstallVersionNumber >= 9.1) Or (IsStyleDir91) Then
@@ -211,7 +209,7 @@ Friend Class SystemPaths
     m_bSuspendEvents = True
 
     'loop through each enumeration
-    For i = 0 To 4
+    For i = SystemPathTypes.StyleDir To SystemPathTypes.TempPrintOutputDir
       'setup registry key and valuename based on enumeration
       Select Case i
         Case SystemPathTypes.StyleDir
@@ -278,7 +276,7 @@ Friend Class SystemPaths
     Dim bWrite As Boolean
 
     'loop through each enumeration
-    For i = 0 To 4
+    For i = SystemPathTypes.StyleDir To SystemPathTypes.TempPrintOutputDir
 
       'setup registry key and valuename based on enumeration
       bWrite = True
@@ -352,7 +350,7 @@ Friend Class SystemPaths
     '/* reset all properties to the program defaults
     Dim i As Integer
     m_bSuspendEvents = True
-    For i = 0 To 4
+    For i = SystemPathTypes.StyleDir To SystemPathTypes.TempPrintOutputDir
       Path(CType(i, SystemPathTypes)) = m_sDFLT_Path(i)
     Next i
     Call RaiseFlaggedEvents()

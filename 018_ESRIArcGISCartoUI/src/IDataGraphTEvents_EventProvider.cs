@@ -52,14 +52,14 @@ namespace ESRI.ArcGIS.CartoUI
                     {
                         this.Init();
                     }
-                    IDataGraphTEvents_SinkHelper obj2 = new IDataGraphTEvents_SinkHelper();
+                    IDataGraphTEvents_SinkHelper helper = new IDataGraphTEvents_SinkHelper();
                     int dwCookie = 0;
                     // Advise runs before the helper is stored. If Advise throws, the list is left
                     // unchanged.
-                    this.m_ConnectionPoint.Advise(obj2, out dwCookie);
-                    obj2.m_dwCookie = dwCookie;
-                    obj2.m_DataGraphTChangedDelegate = value;
-                    this.m_aEventSinkHelpers.Add(obj2);
+                    this.m_ConnectionPoint.Advise(helper, out dwCookie);
+                    helper.m_dwCookie = dwCookie;
+                    helper.m_DataGraphTChangedDelegate = value;
+                    this.m_aEventSinkHelpers.Add(helper);
                 }
                 finally
                 {
@@ -126,12 +126,12 @@ namespace ESRI.ArcGIS.CartoUI
                     {
                         this.Init();
                     }
-                    IDataGraphTEvents_SinkHelper obj2 = new IDataGraphTEvents_SinkHelper();
+                    IDataGraphTEvents_SinkHelper helper = new IDataGraphTEvents_SinkHelper();
                     int dwCookie = 0;
-                    this.m_ConnectionPoint.Advise(obj2, out dwCookie);
-                    obj2.m_dwCookie = dwCookie;
-                    obj2.m_DataGraphTDataSourceEventReceivedDelegate = value;
-                    this.m_aEventSinkHelpers.Add(obj2);
+                    this.m_ConnectionPoint.Advise(helper, out dwCookie);
+                    helper.m_dwCookie = dwCookie;
+                    helper.m_DataGraphTDataSourceEventReceivedDelegate = value;
+                    this.m_aEventSinkHelpers.Add(helper);
                 }
                 finally
                 {
@@ -190,12 +190,12 @@ namespace ESRI.ArcGIS.CartoUI
                     {
                         this.Init();
                     }
-                    IDataGraphTEvents_SinkHelper obj2 = new IDataGraphTEvents_SinkHelper();
+                    IDataGraphTEvents_SinkHelper helper = new IDataGraphTEvents_SinkHelper();
                     int dwCookie = 0;
-                    this.m_ConnectionPoint.Advise(obj2, out dwCookie);
-                    obj2.m_dwCookie = dwCookie;
-                    obj2.m_DataGraphTLoadingStatusDelegate = value;
-                    this.m_aEventSinkHelpers.Add(obj2);
+                    this.m_ConnectionPoint.Advise(helper, out dwCookie);
+                    helper.m_dwCookie = dwCookie;
+                    helper.m_DataGraphTLoadingStatusDelegate = value;
+                    this.m_aEventSinkHelpers.Add(helper);
                 }
                 finally
                 {

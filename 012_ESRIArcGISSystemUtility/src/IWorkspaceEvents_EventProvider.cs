@@ -19,11 +19,11 @@ namespace ESRI.ArcGIS.SystemUtility
 
 		private void Init()
 		{
-			IConnectionPoint tmp = null;
+			IConnectionPoint connectionPoint = null;
 			// The interface ID that the source interface's type declares.
 			System.Guid rIID = typeof(ESRI.ArcGIS.Geodatabase.IWorkspaceEvents).GUID;
-			((IConnectionPointContainer)m_wkConnectionPointContainer.Target).FindConnectionPoint(ref rIID, out tmp);
-			m_ConnectionPoint = tmp;
+			((IConnectionPointContainer)m_wkConnectionPointContainer.Target).FindConnectionPoint(ref rIID, out connectionPoint);
+			m_ConnectionPoint = connectionPoint;
 			m_aEventSinkHelpers = new ArrayList();
 		}
 		// Add the given delegate to the delegate list for the OnCreateDataset event

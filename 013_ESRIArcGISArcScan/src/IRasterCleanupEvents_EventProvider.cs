@@ -28,12 +28,12 @@ namespace ESRI.ArcGIS.ArcScan
 
 		private void Init()
 		{
-			IConnectionPoint tmp = null;
+			IConnectionPoint connectionPoint = null;
 			// The interface ID of the outgoing event interface. FindConnectionPoint uses it to
 			// choose which of the source's connection points to return.
 			System.Guid rIID = new System.Guid(new byte[]{0xf6,0x40,0x29,0x21,0xf7,0x52,0xb7,0x40,0x9e,0x8d,0xe1,0xb5,0x23,0x78,0x9b,0x19});
-			((IConnectionPointContainer)m_wkConnectionPointContainer.Target).FindConnectionPoint(ref rIID, out tmp);
-			m_ConnectionPoint = tmp;
+			((IConnectionPointContainer)m_wkConnectionPointContainer.Target).FindConnectionPoint(ref rIID, out connectionPoint);
+			m_ConnectionPoint = connectionPoint;
 			m_aEventSinkHelpers = new ArrayList();
 		}
 		// Add the given delegate to the delegate list for the OnStartRasterCleanup event

@@ -28,12 +28,12 @@ namespace ESRI.ArcGIS.ArcScan
 
 		private void Init()
 		{
-			IConnectionPoint tmp = null;
+			IConnectionPoint connectionPoint = null;
 			// Selects the connection point for the outgoing event interface. FindConnectionPoint
 			// is asked for exactly this interface ID.
 			System.Guid rIID = new System.Guid(new byte[]{0x05,0x51,0x24,0x84,0x94,0x8c,0x77,0x45,0x88,0x54,0xbd,0x25,0xd4,0xca,0x79,0x2f});
-			((IConnectionPointContainer)m_wkConnectionPointContainer.Target).FindConnectionPoint(ref rIID, out tmp);
-			m_ConnectionPoint = tmp;
+			((IConnectionPointContainer)m_wkConnectionPointContainer.Target).FindConnectionPoint(ref rIID, out connectionPoint);
+			m_ConnectionPoint = connectionPoint;
 			// Each new connection point gets a fresh, empty list, so cookies from an earlier
 			// connection are never unadvised against it.
 			m_aEventSinkHelpers = new ArrayList();

@@ -154,7 +154,7 @@ namespace ESRI.ArcGIS.CadastralUI
 					// Advise runs before the delegate is stored. If it throws, the sink never
 					// reaches the list. A callback that arrives before the next line assigns the
 					// delegate finds it null and is ignored.
-					m_ConnectionPoint.Advise((object)SinkHelper, out dwCookie);
+					m_ConnectionPoint.Advise(SinkHelper, out dwCookie);
 					SinkHelper.m_dwCookie = dwCookie;
 					SinkHelper.m_PacketOpenedDelegate = value;
 					m_aEventSinkHelpers.Add(SinkHelper);
@@ -212,7 +212,7 @@ namespace ESRI.ArcGIS.CadastralUI
 					if (m_ConnectionPoint == null) Init();
 					ICadastralPacketEvents_SinkHelper SinkHelper = new ICadastralPacketEvents_SinkHelper();
 					int dwCookie = 0;
-					m_ConnectionPoint.Advise((object)SinkHelper, out dwCookie);
+					m_ConnectionPoint.Advise(SinkHelper, out dwCookie);
 					SinkHelper.m_dwCookie = dwCookie;
 					SinkHelper.m_BeforePacketCloseDelegate = value;
 					m_aEventSinkHelpers.Add(SinkHelper);
@@ -259,7 +259,7 @@ namespace ESRI.ArcGIS.CadastralUI
 					if (m_ConnectionPoint == null) Init();
 					ICadastralPacketEvents_SinkHelper SinkHelper = new ICadastralPacketEvents_SinkHelper();
 					int dwCookie = 0;
-					m_ConnectionPoint.Advise((object)SinkHelper, out dwCookie);
+					m_ConnectionPoint.Advise(SinkHelper, out dwCookie);
 					SinkHelper.m_dwCookie = dwCookie;
 					SinkHelper.m_AfterPacketCloseDelegate = value;
 					m_aEventSinkHelpers.Add(SinkHelper);
@@ -306,7 +306,7 @@ namespace ESRI.ArcGIS.CadastralUI
 					if (m_ConnectionPoint == null) Init();
 					ICadastralPacketEvents_SinkHelper SinkHelper = new ICadastralPacketEvents_SinkHelper();
 					int dwCookie = 0;
-					m_ConnectionPoint.Advise((object)SinkHelper, out dwCookie);
+					m_ConnectionPoint.Advise(SinkHelper, out dwCookie);
 					SinkHelper.m_dwCookie = dwCookie;
 					SinkHelper.m_ParcelSelectionChangedDelegate = value;
 					m_aEventSinkHelpers.Add(SinkHelper);
@@ -353,7 +353,7 @@ namespace ESRI.ArcGIS.CadastralUI
 					if (m_ConnectionPoint == null) Init();
 					ICadastralPacketEvents_SinkHelper SinkHelper = new ICadastralPacketEvents_SinkHelper();
 					int dwCookie = 0;
-					m_ConnectionPoint.Advise((object)SinkHelper, out dwCookie);
+					m_ConnectionPoint.Advise(SinkHelper, out dwCookie);
 					SinkHelper.m_dwCookie = dwCookie;
 					SinkHelper.m_PlanSelectionChangedDelegate = value;
 					m_aEventSinkHelpers.Add(SinkHelper);
@@ -505,7 +505,7 @@ namespace ESRI.ArcGIS.CadastralUI
 					if (m_ConnectionPoint == null) Init();
 					IBuildEvents_SinkHelper SinkHelper = new IBuildEvents_SinkHelper();
 					int dwCookie = 0;
-					m_ConnectionPoint.Advise((object)SinkHelper, out dwCookie);
+					m_ConnectionPoint.Advise(SinkHelper, out dwCookie);
 					SinkHelper.m_dwCookie = dwCookie;
 					SinkHelper.m_OnCurrentMethodChangedDelegate = value;
 					m_aEventSinkHelpers.Add(SinkHelper);

@@ -38,10 +38,10 @@ namespace ESRI.ArcGIS.CadastralUI
 				IActiveViewEvents_SinkHelper sinkHelper = new IActiveViewEvents_SinkHelper();
 
 				int cookie = 0;
-				m_ConnectionPoint.Advise((object)sinkHelper, out cookie);
+				m_ConnectionPoint.Advise(sinkHelper, out cookie);
 				sinkHelper.m_dwCookie = cookie;
 				sinkHelper.m_AfterDrawDelegate = value;
-				m_aEventSinkHelpers.Add((object)sinkHelper);
+				m_aEventSinkHelpers.Add(sinkHelper);
 			}
 		}
 		remove
@@ -84,10 +84,10 @@ namespace ESRI.ArcGIS.CadastralUI
 				IActiveViewEvents_SinkHelper sinkHelper = new IActiveViewEvents_SinkHelper();
 
 				int cookie = 0;
-				m_ConnectionPoint.Advise((object)sinkHelper, out cookie);
+				m_ConnectionPoint.Advise(sinkHelper, out cookie);
 				sinkHelper.m_dwCookie = cookie;
 				sinkHelper.m_ContentsChangedDelegate = value;
-				m_aEventSinkHelpers.Add((object)sinkHelper);
+				m_aEventSinkHelpers.Add(sinkHelper);
 			}
 		}
 		remove
@@ -130,10 +130,10 @@ namespace ESRI.ArcGIS.CadastralUI
 				IActiveViewEvents_SinkHelper sinkHelper = new IActiveViewEvents_SinkHelper();
 
 				int cookie = 0;
-				m_ConnectionPoint.Advise((object)sinkHelper, out cookie);
+				m_ConnectionPoint.Advise(sinkHelper, out cookie);
 				sinkHelper.m_dwCookie = cookie;
 				sinkHelper.m_ContentsClearedDelegate = value;
-				m_aEventSinkHelpers.Add((object)sinkHelper);
+				m_aEventSinkHelpers.Add(sinkHelper);
 			}
 		}
 		remove
@@ -176,10 +176,10 @@ namespace ESRI.ArcGIS.CadastralUI
 				IActiveViewEvents_SinkHelper sinkHelper = new IActiveViewEvents_SinkHelper();
 
 				int cookie = 0;
-				m_ConnectionPoint.Advise((object)sinkHelper, out cookie);
+				m_ConnectionPoint.Advise(sinkHelper, out cookie);
 				sinkHelper.m_dwCookie = cookie;
 				sinkHelper.m_FocusMapChangedDelegate = value;
-				m_aEventSinkHelpers.Add((object)sinkHelper);
+				m_aEventSinkHelpers.Add(sinkHelper);
 			}
 		}
 		remove
@@ -222,10 +222,10 @@ namespace ESRI.ArcGIS.CadastralUI
 				IActiveViewEvents_SinkHelper sinkHelper = new IActiveViewEvents_SinkHelper();
 
 				int cookie = 0;
-				m_ConnectionPoint.Advise((object)sinkHelper, out cookie);
+				m_ConnectionPoint.Advise(sinkHelper, out cookie);
 				sinkHelper.m_dwCookie = cookie;
 				sinkHelper.m_SelectionChangedDelegate = value;
-				m_aEventSinkHelpers.Add((object)sinkHelper);
+				m_aEventSinkHelpers.Add(sinkHelper);
 			}
 		}
 		remove
@@ -268,10 +268,10 @@ namespace ESRI.ArcGIS.CadastralUI
 				IActiveViewEvents_SinkHelper sinkHelper = new IActiveViewEvents_SinkHelper();
 
 				int cookie = 0;
-				m_ConnectionPoint.Advise((object)sinkHelper, out cookie);
+				m_ConnectionPoint.Advise(sinkHelper, out cookie);
 				sinkHelper.m_dwCookie = cookie;
 				sinkHelper.m_SpatialReferenceChangedDelegate = value;
-				m_aEventSinkHelpers.Add((object)sinkHelper);
+				m_aEventSinkHelpers.Add(sinkHelper);
 			}
 		}
 		remove

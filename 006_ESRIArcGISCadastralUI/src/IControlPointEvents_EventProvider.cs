@@ -65,11 +65,11 @@ namespace ESRI.ArcGIS.CadastralUI {
                     int pdwCookie = 0;
                     // Each add advises its own sink, so a delegate added twice needs two removes.
                     // If Advise throws, the helper is not listed.
-                    this.m_ConnectionPoint.Advise(((object)(sinkHelper)), out pdwCookie);
+                    this.m_ConnectionPoint.Advise(sinkHelper, out pdwCookie);
                     // The cookie is the only handle Unadvise accepts for this sink.
                     sinkHelper.m_dwCookie = pdwCookie;
                     sinkHelper.m_OnControlPointMatchedDelegate = value;
-                    this.m_aEventSinkHelpers.Add(((object)(sinkHelper)));
+                    this.m_aEventSinkHelpers.Add(sinkHelper);
                 }
                 finally {
                     if (lockTaken) {

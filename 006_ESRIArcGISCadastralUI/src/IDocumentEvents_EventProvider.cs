@@ -60,10 +60,10 @@ namespace ESRI.ArcGIS.CadastralUI
 				int cookie = 0;
 				// Advise runs before anything is recorded, so if it throws, the list is left as it
 				// was.
-				m_ConnectionPoint.Advise((object)sinkHelper, out cookie);
+				m_ConnectionPoint.Advise(sinkHelper, out cookie);
 				sinkHelper.m_dwCookie = cookie;
 				sinkHelper.m_ActiveViewChangedDelegate = value;
-				m_aEventSinkHelpers.Add((object)sinkHelper);
+				m_aEventSinkHelpers.Add(sinkHelper);
 			}
 		}
 		/// <summary>
@@ -119,10 +119,10 @@ namespace ESRI.ArcGIS.CadastralUI
 				IDocumentEvents_SinkHelper sinkHelper = new IDocumentEvents_SinkHelper();
 
 				int cookie = 0;
-				m_ConnectionPoint.Advise((object)sinkHelper, out cookie);
+				m_ConnectionPoint.Advise(sinkHelper, out cookie);
 				sinkHelper.m_dwCookie = cookie;
 				sinkHelper.m_MapsChangedDelegate = value;
-				m_aEventSinkHelpers.Add((object)sinkHelper);
+				m_aEventSinkHelpers.Add(sinkHelper);
 			}
 		}
 		/// <summary>
@@ -168,10 +168,10 @@ namespace ESRI.ArcGIS.CadastralUI
 				IDocumentEvents_SinkHelper sinkHelper = new IDocumentEvents_SinkHelper();
 
 				int cookie = 0;
-				m_ConnectionPoint.Advise((object)sinkHelper, out cookie);
+				m_ConnectionPoint.Advise(sinkHelper, out cookie);
 				sinkHelper.m_dwCookie = cookie;
 				sinkHelper.m_OnContextMenuDelegate = value;
-				m_aEventSinkHelpers.Add((object)sinkHelper);
+				m_aEventSinkHelpers.Add(sinkHelper);
 			}
 		}
 		remove
@@ -214,10 +214,10 @@ namespace ESRI.ArcGIS.CadastralUI
 				IDocumentEvents_SinkHelper sinkHelper = new IDocumentEvents_SinkHelper();
 
 				int cookie = 0;
-				m_ConnectionPoint.Advise((object)sinkHelper, out cookie);
+				m_ConnectionPoint.Advise(sinkHelper, out cookie);
 				sinkHelper.m_dwCookie = cookie;
 				sinkHelper.m_NewDocumentDelegate = value;
-				m_aEventSinkHelpers.Add((object)sinkHelper);
+				m_aEventSinkHelpers.Add(sinkHelper);
 			}
 		}
 		remove
@@ -260,10 +260,10 @@ namespace ESRI.ArcGIS.CadastralUI
 				IDocumentEvents_SinkHelper sinkHelper = new IDocumentEvents_SinkHelper();
 
 				int cookie = 0;
-				m_ConnectionPoint.Advise((object)sinkHelper, out cookie);
+				m_ConnectionPoint.Advise(sinkHelper, out cookie);
 				sinkHelper.m_dwCookie = cookie;
 				sinkHelper.m_OpenDocumentDelegate = value;
-				m_aEventSinkHelpers.Add((object)sinkHelper);
+				m_aEventSinkHelpers.Add(sinkHelper);
 			}
 		}
 		remove
@@ -306,10 +306,10 @@ namespace ESRI.ArcGIS.CadastralUI
 				IDocumentEvents_SinkHelper sinkHelper = new IDocumentEvents_SinkHelper();
 
 				int cookie = 0;
-				m_ConnectionPoint.Advise((object)sinkHelper, out cookie);
+				m_ConnectionPoint.Advise(sinkHelper, out cookie);
 				sinkHelper.m_dwCookie = cookie;
 				sinkHelper.m_BeforeCloseDocumentDelegate = value;
-				m_aEventSinkHelpers.Add((object)sinkHelper);
+				m_aEventSinkHelpers.Add(sinkHelper);
 			}
 		}
 		remove
@@ -352,10 +352,10 @@ namespace ESRI.ArcGIS.CadastralUI
 				IDocumentEvents_SinkHelper sinkHelper = new IDocumentEvents_SinkHelper();
 
 				int cookie = 0;
-				m_ConnectionPoint.Advise((object)sinkHelper, out cookie);
+				m_ConnectionPoint.Advise(sinkHelper, out cookie);
 				sinkHelper.m_dwCookie = cookie;
 				sinkHelper.m_CloseDocumentDelegate = value;
-				m_aEventSinkHelpers.Add((object)sinkHelper);
+				m_aEventSinkHelpers.Add(sinkHelper);
 			}
 		}
 		remove

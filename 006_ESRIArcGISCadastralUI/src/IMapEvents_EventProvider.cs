@@ -38,10 +38,10 @@ namespace ESRI.ArcGIS.CadastralUI
 				IMapEvents_SinkHelper sinkHelper = new IMapEvents_SinkHelper();
 
 				int cookie = 0;
-				m_ConnectionPoint.Advise((object)sinkHelper, out cookie);
+				m_ConnectionPoint.Advise(sinkHelper, out cookie);
 				sinkHelper.m_dwCookie = cookie;
 				sinkHelper.m_FeatureClassChangedDelegate = value;
-				m_aEventSinkHelpers.Add((object)sinkHelper);
+				m_aEventSinkHelpers.Add(sinkHelper);
 			}
 		}
 		remove
@@ -84,10 +84,10 @@ namespace ESRI.ArcGIS.CadastralUI
 				IMapEvents_SinkHelper sinkHelper = new IMapEvents_SinkHelper();
 
 				int cookie = 0;
-				m_ConnectionPoint.Advise((object)sinkHelper, out cookie);
+				m_ConnectionPoint.Advise(sinkHelper, out cookie);
 				sinkHelper.m_dwCookie = cookie;
 				sinkHelper.m_VersionChangedDelegate = value;
-				m_aEventSinkHelpers.Add((object)sinkHelper);
+				m_aEventSinkHelpers.Add(sinkHelper);
 			}
 		}
 		remove

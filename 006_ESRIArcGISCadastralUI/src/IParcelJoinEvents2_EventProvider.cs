@@ -72,12 +72,12 @@ namespace ESRI.ArcGIS.CadastralUI {
                     // Each add advises a separate sink, so the same delegate added twice is
                     // connected twice and must be removed twice. If Advise throws, nothing is
                     // added to the list.
-                    this.m_ConnectionPoint.Advise(((object)(sinkHelper)), out pdwCookie);
+                    this.m_ConnectionPoint.Advise(sinkHelper, out pdwCookie);
                     // Unadvise identifies this sink only by this cookie, so it must be kept with
                     // the helper.
                     sinkHelper.m_dwCookie = pdwCookie;
                     sinkHelper.m_OnJoinLinkAddedDelegate = value;
-                    this.m_aEventSinkHelpers.Add(((object)(sinkHelper)));
+                    this.m_aEventSinkHelpers.Add(sinkHelper);
                 }
                 finally {
                     if (lockTaken) {
@@ -144,10 +144,10 @@ namespace ESRI.ArcGIS.CadastralUI {
                     ESRI.ArcGIS.CadastralUI.IParcelJoinEvents2_SinkHelper sinkHelper = new ESRI.ArcGIS.CadastralUI.IParcelJoinEvents2_SinkHelper();
                     int pdwCookie = 0;
                     // Same pattern as OnJoinLinkAdded: one advised sink and cookie per add.
-                    this.m_ConnectionPoint.Advise(((object)(sinkHelper)), out pdwCookie);
+                    this.m_ConnectionPoint.Advise(sinkHelper, out pdwCookie);
                     sinkHelper.m_dwCookie = pdwCookie;
                     sinkHelper.m_OnJoinDelegate = value;
-                    this.m_aEventSinkHelpers.Add(((object)(sinkHelper)));
+                    this.m_aEventSinkHelpers.Add(sinkHelper);
                 }
                 finally {
                     if (lockTaken) {
@@ -205,10 +205,10 @@ namespace ESRI.ArcGIS.CadastralUI {
                     ESRI.ArcGIS.CadastralUI.IParcelJoinEvents2_SinkHelper sinkHelper = new ESRI.ArcGIS.CadastralUI.IParcelJoinEvents2_SinkHelper();
                     int pdwCookie = 0;
                     // One advised sink per add, even for a delegate already subscribed.
-                    this.m_ConnectionPoint.Advise(((object)(sinkHelper)), out pdwCookie);
+                    this.m_ConnectionPoint.Advise(sinkHelper, out pdwCookie);
                     sinkHelper.m_dwCookie = pdwCookie;
                     sinkHelper.m_OnStartJoiningDelegate = value;
-                    this.m_aEventSinkHelpers.Add(((object)(sinkHelper)));
+                    this.m_aEventSinkHelpers.Add(sinkHelper);
                 }
                 finally {
                     if (lockTaken) {
@@ -265,10 +265,10 @@ namespace ESRI.ArcGIS.CadastralUI {
                     ESRI.ArcGIS.CadastralUI.IParcelJoinEvents2_SinkHelper sinkHelper = new ESRI.ArcGIS.CadastralUI.IParcelJoinEvents2_SinkHelper();
                     int pdwCookie = 0;
                     // One advised sink per add, even for a delegate already subscribed.
-                    this.m_ConnectionPoint.Advise(((object)(sinkHelper)), out pdwCookie);
+                    this.m_ConnectionPoint.Advise(sinkHelper, out pdwCookie);
                     sinkHelper.m_dwCookie = pdwCookie;
                     sinkHelper.m_OnEndJoiningDelegate = value;
-                    this.m_aEventSinkHelpers.Add(((object)(sinkHelper)));
+                    this.m_aEventSinkHelpers.Add(sinkHelper);
                 }
                 finally {
                     if (lockTaken) {

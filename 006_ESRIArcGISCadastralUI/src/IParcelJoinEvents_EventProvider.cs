@@ -72,11 +72,11 @@ namespace ESRI.ArcGIS.CadastralUI {
                     // Every add advises a new sink, so adding the same delegate twice yields two
                     // connections and needs two removes. If Advise throws, the helper never
                     // reaches the list.
-                    this.m_ConnectionPoint.Advise(((object)(sinkHelper)), out pdwCookie);
+                    this.m_ConnectionPoint.Advise(sinkHelper, out pdwCookie);
                     // The cookie is the only handle Unadvise accepts for this sink.
                     sinkHelper.m_dwCookie = pdwCookie;
                     sinkHelper.m_OnJoinLinkRemovedDelegate = value;
-                    this.m_aEventSinkHelpers.Add(((object)(sinkHelper)));
+                    this.m_aEventSinkHelpers.Add(sinkHelper);
                 }
                 finally {
                     if (lockTaken) {
@@ -143,10 +143,10 @@ namespace ESRI.ArcGIS.CadastralUI {
                     int pdwCookie = 0;
                     // As with OnJoinLinkRemoved, each add advises its own sink and stores its
                     // cookie for the matching remove.
-                    this.m_ConnectionPoint.Advise(((object)(sinkHelper)), out pdwCookie);
+                    this.m_ConnectionPoint.Advise(sinkHelper, out pdwCookie);
                     sinkHelper.m_dwCookie = pdwCookie;
                     sinkHelper.m_OnAutoJoinDelegate = value;
-                    this.m_aEventSinkHelpers.Add(((object)(sinkHelper)));
+                    this.m_aEventSinkHelpers.Add(sinkHelper);
                 }
                 finally {
                     if (lockTaken) {

@@ -66,11 +66,11 @@ namespace ESRI.ArcGIS.ArcScene
 				int cookie = 0;
 				// Advise must succeed before the helper is stored. The cookie it returns is the
 				// only handle Unadvise accepts later.
-				this.m_ConnectionPoint.Advise((object) helper, out cookie);
+				this.m_ConnectionPoint.Advise(helper, out cookie);
 
 				helper.m_dwCookie                  = cookie;
 				helper.m_OnContextMenuDelegate = value;
-				this.m_aEventSinkHelpers.Add((object) helper);
+				this.m_aEventSinkHelpers.Add(helper);
 			}
 		}
 
@@ -125,11 +125,11 @@ namespace ESRI.ArcGIS.ArcScene
 
 				ISxDocumentEventsDisp_SinkHelper helper = new ISxDocumentEventsDisp_SinkHelper();
 				int cookie = 0;
-				this.m_ConnectionPoint.Advise((object) helper, out cookie);
+				this.m_ConnectionPoint.Advise(helper, out cookie);
 
 				helper.m_dwCookie                  = cookie;
 				helper.m_NewDocumentDelegate = value;
-				this.m_aEventSinkHelpers.Add((object) helper);
+				this.m_aEventSinkHelpers.Add(helper);
 			}
 		}
 
@@ -177,11 +177,11 @@ namespace ESRI.ArcGIS.ArcScene
 
 				ISxDocumentEventsDisp_SinkHelper helper = new ISxDocumentEventsDisp_SinkHelper();
 				int cookie = 0;
-				this.m_ConnectionPoint.Advise((object) helper, out cookie);
+				this.m_ConnectionPoint.Advise(helper, out cookie);
 
 				helper.m_dwCookie                   = cookie;
 				helper.m_OpenDocumentDelegate = value;
-				this.m_aEventSinkHelpers.Add((object) helper);
+				this.m_aEventSinkHelpers.Add(helper);
 			}
 		}
 
@@ -225,11 +225,11 @@ namespace ESRI.ArcGIS.ArcScene
 
 				ISxDocumentEventsDisp_SinkHelper helper = new ISxDocumentEventsDisp_SinkHelper();
 				int cookie = 0;
-				this.m_ConnectionPoint.Advise((object) helper, out cookie);
+				this.m_ConnectionPoint.Advise(helper, out cookie);
 
 				helper.m_dwCookie                         = cookie;
 				helper.m_BeforeCloseDocumentDelegate = value;
-				this.m_aEventSinkHelpers.Add((object) helper);
+				this.m_aEventSinkHelpers.Add(helper);
 			}
 		}
 
@@ -273,11 +273,11 @@ namespace ESRI.ArcGIS.ArcScene
 
 				ISxDocumentEventsDisp_SinkHelper helper = new ISxDocumentEventsDisp_SinkHelper();
 				int cookie = 0;
-				this.m_ConnectionPoint.Advise((object) helper, out cookie);
+				this.m_ConnectionPoint.Advise(helper, out cookie);
 
 				helper.m_dwCookie                    = cookie;
 				helper.m_CloseDocumentDelegate = value;
-				this.m_aEventSinkHelpers.Add((object) helper);
+				this.m_aEventSinkHelpers.Add(helper);
 			}
 		}
 
@@ -321,11 +321,11 @@ namespace ESRI.ArcGIS.ArcScene
 
 				ISxDocumentEventsDisp_SinkHelper helper = new ISxDocumentEventsDisp_SinkHelper();
 				int cookie = 0;
-				this.m_ConnectionPoint.Advise((object) helper, out cookie);
+				this.m_ConnectionPoint.Advise(helper, out cookie);
 
 				helper.m_dwCookie                = cookie;
 				helper.m_VBAResetDelegate = value;
-				this.m_aEventSinkHelpers.Add((object) helper);
+				this.m_aEventSinkHelpers.Add(helper);
 			}
 		}
 

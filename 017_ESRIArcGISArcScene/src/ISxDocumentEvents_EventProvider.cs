@@ -66,11 +66,11 @@ namespace ESRI.ArcGIS.ArcScene
 						int cookie = 0;
 						// The returned cookie is stored on the helper, because Unadvise needs it
 						// to detach this exact sink.
-						m_ConnectionPoint.Advise((object) helper, out cookie);
+						m_ConnectionPoint.Advise(helper, out cookie);
 
 						helper.m_dwCookie = cookie;
 						helper.m_OnContextMenuDelegate = value;
-						m_aEventSinkHelpers.Add((object) helper);
+						m_aEventSinkHelpers.Add(helper);
 					}
 				}
 
@@ -123,11 +123,11 @@ namespace ESRI.ArcGIS.ArcScene
 
 						ISxDocumentEvents_SinkHelper helper = new ISxDocumentEvents_SinkHelper();
 						int cookie = 0;
-						this.m_ConnectionPoint.Advise((object) helper, out cookie);
+						this.m_ConnectionPoint.Advise(helper, out cookie);
 
 						helper.m_dwCookie = cookie;
 						helper.m_NewDocumentDelegate = value;
-						this.m_aEventSinkHelpers.Add((object) helper);
+						this.m_aEventSinkHelpers.Add(helper);
 					}
 				}
 
@@ -171,11 +171,11 @@ namespace ESRI.ArcGIS.ArcScene
 
 						ISxDocumentEvents_SinkHelper helper = new ISxDocumentEvents_SinkHelper();
 						int cookie = 0;
-						this.m_ConnectionPoint.Advise((object) helper, out cookie);
+						this.m_ConnectionPoint.Advise(helper, out cookie);
 
 						helper.m_dwCookie = cookie;
 						helper.m_OpenDocumentDelegate = value;
-						this.m_aEventSinkHelpers.Add((object) helper);
+						this.m_aEventSinkHelpers.Add(helper);
 					}
 				}
 
@@ -219,11 +219,11 @@ namespace ESRI.ArcGIS.ArcScene
 
 						ISxDocumentEvents_SinkHelper helper = new ISxDocumentEvents_SinkHelper();
 						int cookie = 0;
-						this.m_ConnectionPoint.Advise((object) helper, out cookie);
+						this.m_ConnectionPoint.Advise(helper, out cookie);
 
 						helper.m_dwCookie = cookie;
 						helper.m_BeforeCloseDocumentDelegate = value;
-						this.m_aEventSinkHelpers.Add((object) helper);
+						this.m_aEventSinkHelpers.Add(helper);
 					}
 				}
 
@@ -268,11 +268,11 @@ namespace ESRI.ArcGIS.ArcScene
 
 						ISxDocumentEvents_SinkHelper helper = new ISxDocumentEvents_SinkHelper();
 						int cookie = 0;
-						this.m_ConnectionPoint.Advise((object) helper, out cookie);
+						this.m_ConnectionPoint.Advise(helper, out cookie);
 
 						helper.m_dwCookie = cookie;
 						helper.m_CloseDocumentDelegate = value;
-						this.m_aEventSinkHelpers.Add((object) helper);
+						this.m_aEventSinkHelpers.Add(helper);
 					}
 				}
 

@@ -193,32 +193,32 @@ namespace ESRI.ArcGIS.MapCenter
 
     private void AddButton_Click(object sender, System.Windows.RoutedEventArgs e)
     {
-      var v = Utilities.GetParentOfType<ListBoxItem>(sender as DependencyObject);
+      var item = Utilities.GetParentOfType<ListBoxItem>(sender as DependencyObject);
       // Selecting the row first makes SelectedItem the item whose button was clicked.
-      v.IsSelected = true;
+      item.IsSelected = true;
       
       OnlineSearchItem osi = (OnlineSearchItem)this.ResultListBox.SelectedItem;
       if (osi == null)
         return;
 
       this.Cursor = System.Windows.Input.Cursors.Wait;
-      var p = Utilities.GetParentOfType<System.Windows.Window>(sender as DependencyObject);
+      var parentWindow = Utilities.GetParentOfType<System.Windows.Window>(sender as DependencyObject);
       // The window is closed before the item is added to the desktop map.
-      p.Close();
+      parentWindow.Close();
       Utilities.AddArcGISOnlineItemToDesktopApp(osi);
     }
 
     private void Details_Click(object sender, System.Windows.RoutedEventArgs e)
     {
       
-      var v = Utilities.GetParentOfType<ListBoxItem>((Button)sender);
+      var item = Utilities.GetParentOfType<ListBoxItem>((Button)sender);
 
       // Column3 starts at width zero; the details pane is opened at the last saved width only if
       // it is currently closed.
       if ((int)Column3.Width.Value == 0)
         Column3.Width = MapCenterEnvironment.DetailsWindowWidth;
 
-      this.ResultListBox.SelectedItem = v.DataContext;
+      this.ResultListBox.SelectedItem = item.DataContext;
       this.ItemDetailsControl.Visibility = System.Windows.Visibility.Visible;
       this.VSplitter.Visibility = System.Windows.Visibility.Visible;
       this.GroupTitleDetails.Visibility = System.Windows.Visibility.Visible;
@@ -271,8 +271,8 @@ namespace ESRI.ArcGIS.MapCenter
         MapCenterEnvironment.OnlineSearch.SignIn(
          (ex) =>
           {
-            var p = Utilities.GetParentOfType<MapCenterWindow>(sender as DependencyObject);
-            p.UpdateSignInControls();
+            var window = Utilities.GetParentOfType<MapCenterWindow>(sender as DependencyObject);
+            window.UpdateSignInControls();
             MapCenterEnvironment.OnlineSearch.JoinGroup(_group.Id, new EventHandler<GroupOpEventArgs>(GroupDetailsPage_JoinGroupCompleted));
           });
       else
@@ -287,8 +287,8 @@ namespace ESRI.ArcGIS.MapCenter
         {
           MessageBox.Show(Properties.Resources.JoinOk, Properties.Resources.JoinCaption);
           JoinButton.Visibility = System.Windows.Visibility.Collapsed;
-          var p = Utilities.GetParentOfType<MapCenterWindow>(this);
-          p.UpdateSignInControls();
+          var window = Utilities.GetParentOfType<MapCenterWindow>(this);
+          window.UpdateSignInControls();
           return; // success
         }
 
@@ -318,8 +318,8 @@ namespace ESRI.ArcGIS.MapCenter
     {
       if ((e.Error == null) && e.result.Success)
       {
-        var p = Utilities.GetParentOfType<MapCenterWindow>(this);
-        RemoveGroup(p);
+        var window = Utilities.GetParentOfType<MapCenterWindow>(this);
+        RemoveGroup(window);
         return;
       }
       string finalerr = Properties.Resources.LeaveGroupFail;
@@ -330,11 +330,11 @@ namespace ESRI.ArcGIS.MapCenter
 
     private void Delete_Button_Click(object sender, System.Windows.RoutedEventArgs e)
     {
-      var p = Utilities.GetParentOfType<MapCenterWindow>(sender as DependencyObject);
+      var window = Utilities.GetParentOfType<MapCenterWindow>(sender as DependencyObject);
       string msg = string.Format(Properties.Resources.DeleteMsg, _group.Title);
       string caption = Properties.Resources.DeleteCaption;
       // Only an explicit Yes deletes; No and Cancel both abort.
-      if (MessageBox.Show(p, msg, caption, System.Windows.MessageBoxButton.YesNoCancel, System.Windows.MessageBoxImage.Question) != MessageBoxResult.Yes)
+      if (MessageBox.Show(window, msg, caption, System.Windows.MessageBoxButton.YesNoCancel, System.Windows.MessageBoxImage.Question) != MessageBoxResult.Yes)
         return;
 
       MapCenterEnvironment.OnlineSearch.DeleteGroup(_group.Id, new EventHandler<GroupOpEventArgs>(GroupDetailsPage_DeleteGroupCompleted));
@@ -344,12 +344,12 @@ namespace ESRI.ArcGIS.MapCenter
     {
       if ((e.Error == null) && e.result.Success)
       {
-        var p = Utilities.GetParentOfType<MapCenterWindow>(this);
+        var window = Utilities.GetParentOfType<MapCenterWindow>(this);
         // With no group list to update, the window is sent to My Groups before RemoveGroup, which
         // itself does nothing without a list.
         if (_groups == null)
-          p.ShowMyGroups();
-        RemoveGroup(p);
+          window.ShowMyGroups();
+        RemoveGroup(window);
 
         return; //success
       }
@@ -362,8 +362,8 @@ namespace ESRI.ArcGIS.MapCenter
     private void Invite_Button_Click(object sender, System.Windows.RoutedEventArgs e)
     {
       var inv = new InviteDialog(_group);
-      var p = Utilities.GetParentOfType<MapCenterWindow>(sender as DependencyObject);
-      inv.Owner = p;
+      var window = Utilities.GetParentOfType<MapCenterWindow>(sender as DependencyObject);
+      inv.Owner = window;
       inv.ShowInTaskbar = false;
       inv.ShowDialog();
     }
@@ -371,8 +371,8 @@ namespace ESRI.ArcGIS.MapCenter
     private void Add_Button_Click(object sender, System.Windows.RoutedEventArgs e)
     {
       var add = new ShareItemsDialog(_group, _searchResult.Results);      
-      var p = Utilities.GetParentOfType<MapCenterWindow>(sender as DependencyObject);
-      add.Owner = p;
+      var window = Utilities.GetParentOfType<MapCenterWindow>(sender as DependencyObject);
+      add.Owner = window;
       add.ShowInTaskbar = false;      
       add.ShowDialog();
     }
@@ -396,8 +396,8 @@ namespace ESRI.ArcGIS.MapCenter
     private void Members_Button_Click(object sender, RoutedEventArgs e)
     {
       var mgrp = new GroupMembersDialog(_group);
-      var p = Utilities.GetParentOfType<MapCenterWindow>(sender as DependencyObject);
-      mgrp.Owner = p;
+      var window = Utilities.GetParentOfType<MapCenterWindow>(sender as DependencyObject);
+      mgrp.Owner = window;
       mgrp.ShowInTaskbar = false;
       mgrp.ShowDialog();      
     }

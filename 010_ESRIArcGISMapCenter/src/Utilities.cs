@@ -223,7 +223,7 @@ namespace ESRI.ArcGIS.MapCenter
             try
             {
                 //Set the desired locale in this application to match that of the current ArcGIS application's locale.
-                ESRI.ArcGIS.esriSystem.IArcGISLocale arcGISLocale = new ESRI.ArcGIS.esriSystem.ArcGISLocaleClass() as ESRI.ArcGIS.esriSystem.IArcGISLocale;
+                ESRI.ArcGIS.esriSystem.IArcGISLocale arcGISLocale = new ESRI.ArcGIS.esriSystem.ArcGISLocaleClass();
                 arcGISLocale.SetThreadLocale();
                 arcGISLocale.SetLocale();
 

@@ -117,8 +117,8 @@ namespace AddInHost
          tool.InternalMouseEvent(0, 1, 1, 10, 20);
          tool.InternalMouseEvent(1, 1, 1, 11, 21);
          tool.InternalMouseEvent(2, 1, 1, 11, 21);
-         tool.InternalKeyEvent(true, 65, 2);
-         tool.InternalKeyEvent(false, 65, 2);
+         tool.InternalKeyEvent(true, (int)System.Windows.Forms.Keys.A, 2);
+         tool.InternalKeyEvent(false, (int)System.Windows.Forms.Keys.A, 2);
          int cursor = 0;
          Console.WriteLine("{0}: mouse and keys sent, custom cursor {1}", type.FullName, tool.InternalGetCustomCursor(ref cursor));
          Console.WriteLine("{0}: deactivated {1}", type.FullName, tool.OnDeactivate());

@@ -322,7 +322,7 @@ namespace ESRI.ArcGIS.CadastralUI
 		esriCadastralCacheLine = 8,
 		esriCadastralCacheLinePoint = 16,
 		esriCadastralCacheControlPoint = 32,
-		esriCadastralCacheObjectsAll = 48
+		esriCadastralCacheObjectsAll = 63
 	}
 
 	[Guid("58A73A06-0978-4A47-8A04-FBFCBACBDBB0")]

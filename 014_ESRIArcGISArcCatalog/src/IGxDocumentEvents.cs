@@ -10,20 +10,27 @@ namespace ESRI.ArcGIS.ArcCatalog
 	/// than vtable order, and it carries VBAReset, which the vtable form lacks.
 	/// </summary>
 	[Guid("9D0DD4E7-62E7-11D2-8D47-080009EE4E51")]
+	[InterfaceType(ComInterfaceType.InterfaceIsIDispatch)]
 	[TypeLibType(TypeLibTypeFlags.FOleAutomation | TypeLibTypeFlags.FDispatchable)]
 	[ComImport]
 	public interface IGxDocumentEventsDisp
 	{
+		[DispId(1)]
 		void ActiveViewChanged();
 
+		[DispId(2)]
 		bool OnContextMenu([In] int x, [In] int y);
 
+		[DispId(3)]
 		void NewDocument();
 
+		[DispId(4)]
 		void OpenDocument();
 
+		[DispId(5)]
 		void CloseDocument();
 
+		[DispId(6)]
 		void VBAReset();
 	}
 

@@ -24,20 +24,27 @@ namespace ESRI.ArcGIS.ArcGlobe
 	/// lacks.
 	/// </summary>
 	[Guid("B461CDD2-216D-11D6-B2B3-00508BCDDE28")]
+	[InterfaceType(ComInterfaceType.InterfaceIsIDispatch)]
 	[TypeLibType(TypeLibTypeFlags.FOleAutomation | TypeLibTypeFlags.FDispatchable)]
 	[ComImport]
 	public interface IGMxDocumentEventsDisp
 	{
+		[DispId(1)]
 		bool OnContextMenu([In] int x, [In] int y);
 
+		[DispId(2)]
 		void NewDocument();
 
+		[DispId(3)]
 		void OpenDocument();
 
+		[DispId(4)]
 		bool BeforeCloseDocument();
 
+		[DispId(5)]
 		void CloseDocument();
 
+		[DispId(6)]
 		void VBAReset();
 	}
 

@@ -84,20 +84,27 @@ namespace ESRI.ArcGIS.ArcScene
     /// the vtable form lacks.
     /// </summary>
     [Guid("FDC30BA0-A364-11D3-8206-0080C7597E71")]
+    [InterfaceType(ComInterfaceType.InterfaceIsIDispatch)]
     [TypeLibType(TypeLibTypeFlags.FOleAutomation | TypeLibTypeFlags.FDispatchable)]
     [ComImport]
     public interface ISxDocumentEventsDisp
     {
+        [DispId(1)]
         bool OnContextMenu([In] int x, [In] int y);
 
+        [DispId(2)]
         void NewDocument();
 
+        [DispId(3)]
         void OpenDocument();
 
+        [DispId(4)]
         bool BeforeCloseDocument();
 
+        [DispId(5)]
         void CloseDocument();
 
+        [DispId(6)]
         void VBAReset();
     }
 

@@ -323,10 +323,10 @@ namespace ESRI.ArcGIS.MapCenter
                 WebResponse response = base.GetWebResponse(request, result);
                 HttpWebResponse http_response = response as HttpWebResponse;
                 int count = 0;
-                // Each 302 (Found) is followed by hand because AllowAutoRedirect is off, so
-                // cookies set on every hop reach the shared container before the next request. The
-                // loop allows MaximumAutomaticRedirectionAttempts + 1 hops before it throws.
-                while (http_response.StatusCode == HttpStatusCode.Found)
+                // Each redirect (301, 302, 303, 307) is followed by hand because AllowAutoRedirect
+                // is off, so cookies set on every hop reach the shared container before the next
+                // request. The loop allows MaximumAutomaticRedirectionAttempts + 1 hops before it throws.
+                while (IsRedirect(http_response.StatusCode))
                 {
                     // Any redirect turns on manual cookie handling for this client, so later
                     // responses also get their cookies read.
@@ -374,8 +374,8 @@ namespace ESRI.ArcGIS.MapCenter
                 int count = 0;
 
                 // Unlike the async overload, this loop does not turn on manual cookie handling, so
-                // an http redirect chain only reads cookies on the 302 hops.
-                while (http_response.StatusCode == HttpStatusCode.Found)
+                // an http redirect chain only reads cookies on the redirect hops.
+                while (IsRedirect(http_response.StatusCode))
                 {
                     if (count > MaximumAutomaticRedirectionAttempts)
                     {
@@ -407,6 +407,12 @@ namespace ESRI.ArcGIS.MapCenter
                 }
 
                 return response;
+            }
+
+            static bool IsRedirect(HttpStatusCode status)
+            {
+                return status == HttpStatusCode.MovedPermanently || status == HttpStatusCode.Found
+                    || status == HttpStatusCode.SeeOther || status == HttpStatusCode.TemporaryRedirect;
             }
 
             void ReadCookies(HttpWebResponse r)

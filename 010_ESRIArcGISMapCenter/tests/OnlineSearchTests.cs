@@ -230,7 +230,7 @@ namespace ESRI.ArcGIS.MapCenter.Tests
             using (var first = new TestPortal())
             using (var second = new TestPortal())
             {
-                first.Answer("/item.pkinfo", "302 " + second.Url + "moved");
+                first.Answer("/item.pkinfo", "301 " + second.Url + "moved");
                 second.Answer("/moved", "302 sharing/item.pkinfo");
                 second.Answer("/sharing/item.pkinfo", "{}");
                 var search = Open(first, null);

@@ -56,18 +56,18 @@ namespace ESRI.ArcGIS.MapCenter.Tests
                     {
                         Referer = context.Request.Headers["Referer"];
                         Form = new StreamReader(context.Request.InputStream).ReadToEnd();
-                        // The answer would go to the window's dispatcher, which Mono doesn't run: an
-                        // HTTP error ends the write call at its request.
+                        // Every answer to a write call, failed or not, goes to the window's
+                        // dispatcher, which Mono doesn't run, so only the request is checked.
                         context.Response.StatusCode = 500;
                     }
                     Requests.Add(context.Request.Url.PathAndQuery);
                     if (!_answers.TryGetValue(context.Request.Url.AbsolutePath, out json))
                         json = "{\"error\":{\"code\":400,\"message\":\"Invalid URL\"}}";
                 }
-                // An answer "302 <location>" redirects there.
-                if (json.StartsWith("302 "))
+                // An answer "30x <location>" redirects there.
+                if (json.StartsWith("30"))
                 {
-                    context.Response.StatusCode = 302;
+                    context.Response.StatusCode = int.Parse(json.Substring(0, 3));
                     context.Response.RedirectLocation = json.Substring(4);
                     json = "";
                 }

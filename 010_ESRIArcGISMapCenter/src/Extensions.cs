@@ -63,6 +63,9 @@ namespace ESRI.ArcGIS.MapCenter
                 catch (Exception ex)
                 {
                     System.Diagnostics.Trace.WriteLine(ex.Message);
+                    // The failed request fails its response too, so callback's EndGetResponse
+                    // gets the error.
+                    request.BeginGetResponse(callback, null);
                 }
             }, null);
         }

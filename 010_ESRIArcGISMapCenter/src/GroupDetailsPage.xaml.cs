@@ -508,8 +508,8 @@ namespace ESRI.ArcGIS.MapCenter
 
     private void GroupDetailsPage_UnshareItemsCompleted(object sender, UnshareItemsEventArgs e)
     {
-      // On a transport error the list is left unchanged.
-      if (e.Error != null)
+      // On a transport error or a failed post the list is left unchanged.
+      if (e.Error != null || e.Result.Results == null)
         return;
 
       // remove from the list

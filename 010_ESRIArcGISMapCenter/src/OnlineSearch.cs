@@ -1278,7 +1278,7 @@ namespace ESRI.ArcGIS.MapCenter
           catch (WebException ex)
           {
             // A 407 from the default proxy triggers one retry through the proxy configured in the
-            // ArcGIS options. Any other WebException ends the call with no callback at all.
+            // ArcGIS options. Any other WebException reaches the handler as a failed result.
             if (ex.Response is HttpWebResponse && ((HttpWebResponse)ex.Response).StatusCode == HttpStatusCode.ProxyAuthenticationRequired)
             {
               //Try again this time using the proxy
@@ -1289,7 +1289,16 @@ namespace ESRI.ArcGIS.MapCenter
               newRequest.PostMultiPartAsync(items, (asyncResult2) =>
               {
                 // The request has completed, process the response
-                HttpWebResponse httpResponse = (HttpWebResponse)newRequest.EndGetResponse(asyncResult2);
+                HttpWebResponse httpResponse;
+                try
+                {
+                  httpResponse = (HttpWebResponse)newRequest.EndGetResponse(asyncResult2);
+                }
+                catch (WebException ex2)
+                {
+                  FinishFailedUpdate(ex2, FinishUpdate, callback);
+                  return;
+                }
 
                 // Read the entire response body into a string.
                 string result = new StreamReader(httpResponse.GetResponseStream()).ReadToEnd();
@@ -1303,10 +1312,26 @@ namespace ESRI.ArcGIS.MapCenter
                 httpResponse.Close();
               }, this.Certificate, this.AuthenticationScheme == PortalAuthenticationScheme.IWA);
             }
+            else
+              FinishFailedUpdate(ex, FinishUpdate, callback);
           }
         }, this.Certificate, this.AuthenticationScheme == PortalAuthenticationScheme.IWA);
       }
       catch { }
+    }
+
+    /// <summary>
+    /// Hands a failed post to FinishUpdate as the portal's error form, {"error": {"code", "message"}},
+    /// so the caller's handler gets a result that is not a success.
+    /// </summary>
+    private void FinishFailedUpdate(WebException ex, System.Delegate FinishUpdate, object callback)
+    {
+      HttpWebResponse failed = ex.Response as HttpWebResponse;
+      CallState callstate = new CallState();
+      callstate.Callback = callback;
+      callstate.Data = new JavaScriptSerializer().Serialize(new { error = new { code = failed != null ? (int)failed.StatusCode : 0, message = ex.Message } });
+      if (FinishUpdate != null)
+        _dispatcher.BeginInvoke(FinishUpdate, callstate);
     }
 
     private void FinishedUpdateItemImage(CallState callstate)
@@ -1574,16 +1599,17 @@ namespace ESRI.ArcGIS.MapCenter
     }
 
     /// <summary>
-    /// Success is reported as true whatever the response parsed to. The deserialize only logs when
-    /// the body is not a list of user names.
+    /// Success is reported for any response but the portal's error form. The deserialize only logs
+    /// when the body is not an object, such as a list of user names.
     /// </summary>
     private void OnlineSearch_RemoveGroupMember_Completed(CallState callstate)
     {
       //positive result does not have statuses, it yields: result = ["username1", "username2"]
+      GroupOpResult result = null;
       try
       {
         JavaScriptSerializer ser = new JavaScriptSerializer();
-        ser.Deserialize<List<string>>((string)callstate.Data);
+        result = ser.Deserialize<GroupOpResult>((string)callstate.Data);
       }
       catch (Exception ex)
       {
@@ -1591,7 +1617,7 @@ namespace ESRI.ArcGIS.MapCenter
       }
 
       EventHandler<GroupOpEventArgs> handler = callstate.Callback as EventHandler<GroupOpEventArgs>;
-      GroupOpEventArgs goea = new GroupOpEventArgs() { result = new GroupOpResult { Success = true } };
+      GroupOpEventArgs goea = new GroupOpEventArgs() { result = new GroupOpResult { Success = result == null || result.Error == null } };
       if (handler != null)
         handler.Invoke(this, goea);
     }

@@ -580,8 +580,8 @@ namespace ESRI.ArcGIS.MapCenter
     }
 
     /// <summary>
-    /// On success this also refreshes FullUserName and the shared User. On failure, the exception
-    /// is returned in result.Error rather than thrown.
+    /// On success for the signed-in user this also refreshes FullUserName and the shared User. On
+    /// failure, the exception is returned in result.Error rather than thrown.
     /// </summary>
     private void OnlineSearch_DownloadMyNameCompleted(object sender, DownloadStringCompletedEventArgs2 e)
     {
@@ -591,8 +591,11 @@ namespace ESRI.ArcGIS.MapCenter
       {
         JavaScriptSerializer ser = new JavaScriptSerializer();
         OnlineFindUserResponse fur = ser.Deserialize<OnlineFindUserResponse>(e.Result);
-        FullUserName = fur.FullName;
-        MapCenterEnvironment.OnlineSearch.User = fur;
+        if (string.Equals(fur.Username, m_user, StringComparison.OrdinalIgnoreCase))
+        {
+          FullUserName = fur.FullName;
+          MapCenterEnvironment.OnlineSearch.User = fur;
+        }
         result.result = fur;
         result.Data = ((CallState)e.UserState).Data;
       }

@@ -147,6 +147,7 @@ namespace ESRI.ArcGIS.MapCenter.Tests
                 portal.Answer("/sharing/community/groups/g1", "{\"id\":\"g1\",\"isInvitationOnly\":true,\"userMembership\":{\"memberType\":\"owner\"}}");
                 portal.Answer("/sharing/community/groups/g1/users", "{\"owner\":\"jdoe\",\"users\":[\"ann\",\"bob\"]}");
                 portal.Answer("/sharing/community/groups/g1/applications", "{\"applications\":[{\"username\":\"carl\",\"received\":1328221046000}]}");
+                portal.Answer("/sharing/community/users/carl", "{\"username\":\"carl\",\"fullName\":\"Carl Berg\",\"role\":\"account_user\"}");
                 var search = Open(portal, "jdoe");
 
                 var me = Call<FindUserNameEventArgs>(cb => search.FindUserName((s, e) => cb(e)));
@@ -163,6 +164,11 @@ namespace ESRI.ArcGIS.MapCenter.Tests
                 Assert.Equal(new[] { "ann", "bob" }, members.Users);
                 Assert.Same(mine, applications.UserState);
                 Assert.Equal("carl", Parse<OnlineGroupApplicationsResponse>(applications).Applications.Single().Username);
+                // The applicant's name is looked up without replacing the signed-in user.
+                var applicant = Call<FindUserNameEventArgs>(cb => search.FindUserName("carl", (s, e) => cb(e), null));
+                Assert.Equal("Carl Berg", applicant.result.FullName);
+                Assert.Equal("Jane Doe", search.FullUserName);
+                Assert.Same(me.result, search.User);
             }
         }
 

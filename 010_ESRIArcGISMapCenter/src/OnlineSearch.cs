@@ -1289,6 +1289,7 @@ namespace ESRI.ArcGIS.MapCenter
               // InitializeWebProxy returns null when the portal host bypasses the system proxy. In
               // that case the retry goes out with no proxy.
               newRequest.Proxy = InitializeWebProxy();
+              newRequest.Referer = m_referer;
               newRequest.PostMultiPartAsync(items, (asyncResult2) =>
               {
                 // The request has completed, process the response

@@ -580,8 +580,8 @@ namespace ESRI.ArcGIS.MapCenter
     }
 
     /// <summary>
-    /// On success this also refreshes FullUserName and the shared User. On failure, the exception
-    /// is returned in result.Error rather than thrown.
+    /// On success for the signed-in user this also refreshes FullUserName and the shared User. On
+    /// failure, the exception is returned in result.Error rather than thrown.
     /// </summary>
     private void OnlineSearch_DownloadMyNameCompleted(object sender, DownloadStringCompletedEventArgs2 e)
     {
@@ -591,8 +591,11 @@ namespace ESRI.ArcGIS.MapCenter
       {
         JavaScriptSerializer ser = new JavaScriptSerializer();
         OnlineFindUserResponse fur = ser.Deserialize<OnlineFindUserResponse>(e.Result);
-        FullUserName = fur.FullName;
-        MapCenterEnvironment.OnlineSearch.User = fur;
+        if (string.Equals(fur.Username, m_user, StringComparison.OrdinalIgnoreCase))
+        {
+          FullUserName = fur.FullName;
+          MapCenterEnvironment.OnlineSearch.User = fur;
+        }
         result.result = fur;
         result.Data = ((CallState)e.UserState).Data;
       }
@@ -1278,7 +1281,7 @@ namespace ESRI.ArcGIS.MapCenter
           catch (WebException ex)
           {
             // A 407 from the default proxy triggers one retry through the proxy configured in the
-            // ArcGIS options. Any other WebException ends the call with no callback at all.
+            // ArcGIS options. Any other WebException reaches the handler as a failed result.
             if (ex.Response is HttpWebResponse && ((HttpWebResponse)ex.Response).StatusCode == HttpStatusCode.ProxyAuthenticationRequired)
             {
               //Try again this time using the proxy
@@ -1286,10 +1289,20 @@ namespace ESRI.ArcGIS.MapCenter
               // InitializeWebProxy returns null when the portal host bypasses the system proxy. In
               // that case the retry goes out with no proxy.
               newRequest.Proxy = InitializeWebProxy();
+              newRequest.Referer = m_referer;
               newRequest.PostMultiPartAsync(items, (asyncResult2) =>
               {
                 // The request has completed, process the response
-                HttpWebResponse httpResponse = (HttpWebResponse)newRequest.EndGetResponse(asyncResult2);
+                HttpWebResponse httpResponse;
+                try
+                {
+                  httpResponse = (HttpWebResponse)newRequest.EndGetResponse(asyncResult2);
+                }
+                catch (WebException ex2)
+                {
+                  FinishFailedUpdate(ex2, FinishUpdate, callback);
+                  return;
+                }
 
                 // Read the entire response body into a string.
                 string result = new StreamReader(httpResponse.GetResponseStream()).ReadToEnd();
@@ -1303,10 +1316,26 @@ namespace ESRI.ArcGIS.MapCenter
                 httpResponse.Close();
               }, this.Certificate, this.AuthenticationScheme == PortalAuthenticationScheme.IWA);
             }
+            else
+              FinishFailedUpdate(ex, FinishUpdate, callback);
           }
         }, this.Certificate, this.AuthenticationScheme == PortalAuthenticationScheme.IWA);
       }
       catch { }
+    }
+
+    /// <summary>
+    /// Hands a failed post to FinishUpdate as the portal's error form, {"error": {"code", "message"}},
+    /// so the caller's handler gets a result that is not a success.
+    /// </summary>
+    private void FinishFailedUpdate(WebException ex, System.Delegate FinishUpdate, object callback)
+    {
+      HttpWebResponse failed = ex.Response as HttpWebResponse;
+      CallState callstate = new CallState();
+      callstate.Callback = callback;
+      callstate.Data = new JavaScriptSerializer().Serialize(new { error = new { code = failed != null ? (int)failed.StatusCode : 0, message = ex.Message } });
+      if (FinishUpdate != null)
+        _dispatcher.BeginInvoke(FinishUpdate, callstate);
     }
 
     private void FinishedUpdateItemImage(CallState callstate)
@@ -1574,16 +1603,17 @@ namespace ESRI.ArcGIS.MapCenter
     }
 
     /// <summary>
-    /// Success is reported as true whatever the response parsed to. The deserialize only logs when
-    /// the body is not a list of user names.
+    /// Success is reported for any response but the portal's error form. The deserialize only logs
+    /// when the body is not an object, such as a list of user names.
     /// </summary>
     private void OnlineSearch_RemoveGroupMember_Completed(CallState callstate)
     {
       //positive result does not have statuses, it yields: result = ["username1", "username2"]
+      GroupOpResult result = null;
       try
       {
         JavaScriptSerializer ser = new JavaScriptSerializer();
-        ser.Deserialize<List<string>>((string)callstate.Data);
+        result = ser.Deserialize<GroupOpResult>((string)callstate.Data);
       }
       catch (Exception ex)
       {
@@ -1591,7 +1621,7 @@ namespace ESRI.ArcGIS.MapCenter
       }
 
       EventHandler<GroupOpEventArgs> handler = callstate.Callback as EventHandler<GroupOpEventArgs>;
-      GroupOpEventArgs goea = new GroupOpEventArgs() { result = new GroupOpResult { Success = true } };
+      GroupOpEventArgs goea = new GroupOpEventArgs() { result = new GroupOpResult { Success = result == null || result.Error == null } };
       if (handler != null)
         handler.Invoke(this, goea);
     }
